@@ -1,0 +1,12 @@
+namespace Dalrivex.GraphicsMill
+{
+  /// <summary>
+  /// Static-only helper; the private constructor blocks instantiation.
+  /// </summary>
+  internal class Validator
+  {
+    private Validator()
+    {
+    }
+  }
+}

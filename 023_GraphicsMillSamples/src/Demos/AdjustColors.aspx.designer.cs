@@ -1,0 +1,7 @@
+namespace GraphicsMillSamples.Demos
+{
+    public partial class AdjustingColors
+    {
+        protected global::System.Web.UI.WebControls.Image adjustingImage;
+    }
+}
