@@ -1,0 +1,198 @@
+using System;
+using System.ComponentModel;
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace Dalrivex.GraphicsMill.WinControls
+{
+	/// <summary>
+	/// Shows a Bitmap at a zoom, with scroll bars when it is larger than the control. It starts
+	/// with an empty Bitmap; a Bitmap set here is shown as it is, not copied.
+	/// </summary>
+	public class BitmapViewer : ScrollableControl
+	{
+		private Bitmap m_pBitmap = new Bitmap();
+		private float m_fltZoom = 1f;
+		private float m_fltMinZoom = 0.01f;
+		private float m_fltMaxZoom = 32f;
+		private ZoomMode m_enuZoomMode = ZoomMode.None;
+		private Cursor m_pDefaultCursor = Cursors.Default;
+
+		public BitmapViewer()
+		{
+			SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
+			AutoScroll = true;
+		}
+
+		[Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+		public Bitmap Bitmap
+		{
+			get
+			{
+				return m_pBitmap;
+			}
+			set
+			{
+				m_pBitmap = value;
+				UpdateZoom();
+			}
+		}
+
+		public float Zoom
+		{
+			get
+			{
+				return m_fltZoom;
+			}
+			set
+			{
+				if (value <= 0f)
+					throw new ArgumentOutOfRangeException("value");
+				m_fltZoom = Math.Max(m_fltMinZoom, Math.Min(m_fltMaxZoom, value));
+				UpdateLayout();
+			}
+		}
+
+		public float MinZoom
+		{
+			get
+			{
+				return m_fltMinZoom;
+			}
+			set
+			{
+				m_fltMinZoom = value;
+			}
+		}
+
+		public float MaxZoom
+		{
+			get
+			{
+				return m_fltMaxZoom;
+			}
+			set
+			{
+				m_fltMaxZoom = value;
+			}
+		}
+
+		public ZoomMode ZoomMode
+		{
+			get
+			{
+				return m_enuZoomMode;
+			}
+			set
+			{
+				m_enuZoomMode = value;
+				UpdateZoom();
+			}
+		}
+
+		/// <summary>
+		/// The point of the zoomed image shown at the control's top left corner.
+		/// </summary>
+		public Point ScrollingPosition
+		{
+			get
+			{
+				return new Point(-AutoScrollPosition.X, -AutoScrollPosition.Y);
+			}
+			set
+			{
+				AutoScrollPosition = value;
+			}
+		}
+
+		/// <summary>
+		/// The cursor shown over the control when no other is asked for.
+		/// </summary>
+		public new Cursor DefaultCursor
+		{
+			get
+			{
+				return m_pDefaultCursor;
+			}
+			set
+			{
+				m_pDefaultCursor = value;
+				Cursor = value;
+			}
+		}
+
+		private bool HasImage
+		{
+			get
+			{
+				return m_pBitmap != null && !m_pBitmap.IsEmpty;
+			}
+		}
+
+		private void UpdateZoom()
+		{
+			if (HasImage && m_enuZoomMode != ZoomMode.None)
+			{
+				float fit = Math.Min((float)ClientSize.Width / m_pBitmap.Width, (float)ClientSize.Height / m_pBitmap.Height);
+				if (m_enuZoomMode == ZoomMode.BestFit)
+					fit = Math.Min(1f, fit);
+				if (fit > 0f)
+				{
+					Zoom = fit;
+					return;
+				}
+			}
+			UpdateLayout();
+		}
+
+		private void UpdateLayout()
+		{
+			AutoScrollMinSize = HasImage && m_enuZoomMode == ZoomMode.None
+				? new Size((int)Math.Ceiling(m_pBitmap.Width * m_fltZoom), (int)Math.Ceiling(m_pBitmap.Height * m_fltZoom))
+				: Size.Empty;
+			Invalidate();
+		}
+
+		/// <summary>
+		/// Where the zoomed image lies in client coordinates: centred when smaller than the control.
+		/// </summary>
+		private Rectangle ImageRectangle
+		{
+			get
+			{
+				if (!HasImage)
+					return Rectangle.Empty;
+				int width = (int)Math.Round(m_pBitmap.Width * m_fltZoom);
+				int height = (int)Math.Round(m_pBitmap.Height * m_fltZoom);
+				int x = width < ClientSize.Width ? (ClientSize.Width - width) / 2 : AutoScrollPosition.X;
+				int y = height < ClientSize.Height ? (ClientSize.Height - height) / 2 : AutoScrollPosition.Y;
+				return new Rectangle(x, y, width, height);
+			}
+		}
+
+		protected override void OnResize(EventArgs e)
+		{
+			base.OnResize(e);
+			UpdateZoom();
+		}
+
+		protected override void OnPaint(PaintEventArgs e)
+		{
+			base.OnPaint(e);
+			if (!HasImage)
+				return;
+			m_pBitmap.Lock();
+			try
+			{
+				e.Graphics.InterpolationMode = m_fltZoom < 1f
+					? System.Drawing.Drawing2D.InterpolationMode.HighQualityBilinear
+					: System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
+				e.Graphics.DrawImage(m_pBitmap._GdiBitmap, ImageRectangle);
+			}
+			finally
+			{
+				m_pBitmap.Unlock();
+			}
+		}
+	}
+}

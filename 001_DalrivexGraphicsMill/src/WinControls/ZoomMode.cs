@@ -1,0 +1,20 @@
+namespace Dalrivex.GraphicsMill.WinControls
+{
+	public enum ZoomMode
+	{
+		/// <summary>
+		/// The Zoom property is kept as it is.
+		/// </summary>
+		None = 0,
+
+		/// <summary>
+		/// The whole image fits the control, keeping its aspect ratio; it is never enlarged.
+		/// </summary>
+		BestFit = 1,
+
+		/// <summary>
+		/// The whole image fits the control, keeping its aspect ratio, enlarged or reduced.
+		/// </summary>
+		AspectRatioFit = 2,
+	}
+}

@@ -1,0 +1,67 @@
+using System.Drawing;
+using Dalrivex.GraphicsMill;
+using Dalrivex.GraphicsMill.Transforms;
+using Xunit;
+
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
+namespace CSharpTests
+{
+	public class BitmapTransformTests
+	{
+		internal static Dalrivex.GraphicsMill.Bitmap Solid(int width, int height, Color color)
+		{
+			System.Drawing.Bitmap picture = new System.Drawing.Bitmap(width, height, System.Drawing.Imaging.PixelFormat.Format24bppRgb);
+			using (Graphics g = Graphics.FromImage(picture))
+				g.Clear(color);
+			return new Dalrivex.GraphicsMill.Bitmap(picture);
+		}
+
+		[Fact]
+		public void SyncModeStoresTheResultAndReportsSuccessBeforeReturning()
+		{
+			Dalrivex.GraphicsMill.Bitmap source = Solid(8, 4, Color.FromArgb(0, 128, 255));
+			Dalrivex.GraphicsMill.Bitmap result = new Dalrivex.GraphicsMill.Bitmap();
+			Contrast contrast = new Contrast(-1f);
+			ErrorEventArgs stopped = null;
+			contrast.Stopped += delegate(object sender, ErrorEventArgs e) { stopped = e; };
+
+			contrast.ApplyTransform(source, result);
+
+			Assert.True(contrast.Completed);
+			Assert.NotNull(stopped);
+			Assert.Null(stopped.Exception);
+			using (System.Drawing.Bitmap pixels = result.ToGdiplusBitmap())
+				Assert.Equal(Color.FromArgb(128, 128, 128), pixels.GetPixel(7, 3));
+			using (System.Drawing.Bitmap pixels = source.ToGdiplusBitmap())
+				Assert.Equal(Color.FromArgb(0, 128, 255), pixels.GetPixel(0, 0));
+		}
+
+		[Fact]
+		public void AbortLeavesTheResultUntouchedAndStopsWithCancellation()
+		{
+			Dalrivex.GraphicsMill.Bitmap source = Solid(2000, 2000, Color.Red);
+			Dalrivex.GraphicsMill.Bitmap result = new Dalrivex.GraphicsMill.Bitmap();
+			Contrast contrast = new Contrast(0.5f);
+			contrast.SynchronizationMode = SynchronizationMode.Synchronized;
+			System.Threading.ManualResetEvent done = new System.Threading.ManualResetEvent(false);
+			ErrorEventArgs stopped = null;
+			contrast.Stopped += delegate(object sender, ErrorEventArgs e) { stopped = e; done.Set(); };
+
+			contrast.ApplyTransform(source, result);
+			Assert.False(contrast.Completed);
+			contrast.Abort();
+
+			Assert.True(contrast.Completed);
+			Assert.True(done.WaitOne(10000));
+			Assert.IsType<OperationCancelledException>(stopped.Exception);
+			Assert.True(result.IsEmpty);
+		}
+
+		[Fact]
+		public void AnEmptySourceIsRefused()
+		{
+			Assert.Throws<Dalrivex.GraphicsMill.Exception>(() => new Contrast().ApplyTransform(new Dalrivex.GraphicsMill.Bitmap()));
+		}
+	}
+}

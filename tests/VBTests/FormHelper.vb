@@ -1,0 +1,47 @@
+Imports System.Reflection
+
+' Reaches a form's private fields and handlers, as the user's clicks would, and makes test images.
+Friend Module FormHelper
+
+    Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+    ' A WithEvents field is a property over a hidden field.
+    Function GetField(ByVal target As Object, ByVal name As String) As Object
+        Dim field As FieldInfo = target.GetType().GetField(name, Flags)
+        If field Is Nothing Then Return target.GetType().GetProperty(name, Flags).GetValue(target, Nothing)
+        Return field.GetValue(target)
+    End Function
+
+    Function CallMethod(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
+    End Function
+
+    ' Runs the message loop until the condition holds (or ten seconds pass).
+    Sub PumpUntil(ByVal condition As Func(Of Boolean))
+        Dim deadline As DateTime = DateTime.Now.AddSeconds(10)
+        Do Until condition() OrElse DateTime.Now > deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        Loop
+        Assert.True(condition())
+    End Sub
+
+    ' A picture of one colour, saved where the test can load it.
+    Function SolidImageFile(ByVal width As Integer, ByVal height As Integer, ByVal color As Color, ByVal extension As String) As String
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & extension)
+        Using picture As New System.Drawing.Bitmap(width, height, Imaging.PixelFormat.Format24bppRgb)
+            Using g As Graphics = Graphics.FromImage(picture)
+                g.Clear(color)
+            End Using
+            picture.Save(path)
+        End Using
+        Return path
+    End Function
+
+    Function PixelOf(ByVal bitmap As Dalrivex.GraphicsMill.Bitmap, ByVal x As Integer, ByVal y As Integer) As Color
+        Using copy As System.Drawing.Bitmap = bitmap.ToGdiplusBitmap()
+            Return copy.GetPixel(x, y)
+        End Using
+    End Function
+
+End Module
