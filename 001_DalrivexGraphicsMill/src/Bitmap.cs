@@ -7,7 +7,7 @@ namespace Dalrivex.GraphicsMill
 	/// A raster image. The pixels are held by a System.Drawing bitmap (GDI+), which does the
 	/// loading, saving and drawing.
 	/// </summary>
-	public class Bitmap : LockableObject, IDisposable, ICloneable
+	public partial class Bitmap : LockableObject, IDisposable, ICloneable
 	{
 		private System.Drawing.Bitmap m_pGdiBitmap;
 

@@ -24,3 +24,16 @@ namespace Dalrivex.GraphicsMill
 		}
 	}
 }
+
+namespace Dalrivex.GraphicsMill
+{
+	/// <summary>
+	/// A failure that should not happen: an internal error or inconsistent input.
+	/// </summary>
+	public class UnexpectedException : Exception
+	{
+		public UnexpectedException(string message) : base(message)
+		{
+		}
+	}
+}

@@ -8,7 +8,7 @@ namespace Dalrivex.GraphicsMill
 	/// Process-wide singleton for the AVI processor library. Codec types call GetInstance before
 	/// touching native state so that the module exists first.
 	/// </summary>
-	public
+	internal
 	class AviProcessorLibraryModule : LibraryModuleAbstract
 	{
 		/// <summary>

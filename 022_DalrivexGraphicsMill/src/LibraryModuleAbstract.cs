@@ -89,13 +89,12 @@ namespace Dalrivex.GraphicsMill
 		#region Dispose pattern
 
 		/// <summary>
-		/// Suppresses finalization, then runs the finalizer body directly so cleanup happens once
-		/// and now.
+		/// Suppresses finalization, then disposes directly so cleanup happens once and now.
 		/// </summary>
 		public void __dtor()
 		{
 			GC.SuppressFinalize(this);
-			Finalize();
+			Dispose(true);
 		}
 
 		#endregion

@@ -16,6 +16,18 @@ Friend Module FormHelper
         Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
     End Function
 
+    ' Creates a form without running its own constructor, whose licence check ends the program
+    ' when no key is found: the base Form constructor runs on the bare object, then setUp sets
+    ' what that constructor would have set (field initialisers, MyBase event handlers), then
+    ' InitializeComponent runs.
+    Function CreateBehindLicenceCheck(Of T As Form)(Optional ByVal setUp As Action(Of T) = Nothing) As T
+        Dim form As T = CType(Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(T)), T)
+        GetType(Form).GetConstructor(Type.EmptyTypes).Invoke(form, Nothing)
+        If setUp IsNot Nothing Then setUp(form)
+        CallMethod(form, "InitializeComponent")
+        Return form
+    End Function
+
     ' Runs the message loop until the condition holds (or ten seconds pass).
     Sub PumpUntil(ByVal condition As Func(Of Boolean))
         Dim deadline As DateTime = DateTime.Now.AddSeconds(10)

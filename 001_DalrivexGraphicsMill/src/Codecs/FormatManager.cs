@@ -3,7 +3,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 	/// <summary>
 	/// The image formats that the library reads and writes, and the file dialog filters for them.
 	/// </summary>
-	public sealed class FormatManager
+	public sealed partial class FormatManager
 	{
 		private FormatManager()
 		{

@@ -5,10 +5,10 @@ namespace Dalrivex.GraphicsMill.Licensing
     internal class AdvancedPsdLicense : TimeBombLicenseAbstract
     {
         /// <summary>
-        /// Public licenses always carry the fixed internal key 39.
+        /// Public licenses are decoded for product 39.
         /// </summary>
         public AdvancedPsdLicense(string key, LicenseKeySource keySource)
-            : base(key, keySource, (System.IntPtr)39)
+            : base(key, keySource, 39)
         {
         }
 

@@ -10,7 +10,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 	/// thread (Synchronized), reports Progress and ends with Stopped; Abort cancels a running
 	/// transform and waits for its thread.
 	/// </summary>
-	public abstract class BitmapTransform : LockableObject
+	public abstract partial class BitmapTransform : LockableObject
 	{
 		/// <summary>
 		/// One call of ApplyTransform. Aborted is set under the run's lock, so the result is either

@@ -9,7 +9,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 	/// Shows a Bitmap at a zoom, with scroll bars when it is larger than the control. It starts
 	/// with an empty Bitmap; a Bitmap set here is shown as it is, not copied.
 	/// </summary>
-	public class BitmapViewer : ScrollableControl
+	public partial class BitmapViewer : ScrollableControl
 	{
 		private Bitmap m_pBitmap = new Bitmap();
 		private float m_fltZoom = 1f;

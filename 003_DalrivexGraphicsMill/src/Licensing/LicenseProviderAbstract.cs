@@ -17,7 +17,7 @@ namespace Dalrivex.GraphicsMill.Licensing
 		protected static Hashtable s_pLicenses;
 		protected static Mutex s_pSyncObject;
 
-		protected abstract LicenseAbstract CreateLicense(string key);
+		protected abstract LicenseAbstract CreateLicense(LicenseKey license);
 		protected abstract string GetRegistryKey();
 		protected abstract string GetRegistryValueName();
 		protected abstract string GetLicensedTypeName();
@@ -82,15 +82,13 @@ namespace Dalrivex.GraphicsMill.Licensing
 				throw new ArgumentNullException("context");
 			if (type == null)
 				throw new ArgumentNullException("type");
-			if (instance == null)
-				throw new ArgumentNullException("instance");
 		
 			key = GetKey(context, type);		
 		
 			// Only the first call for a provider creates a licence; later calls reuse the cached
 			// one, whatever key they find.
 			if (LoadLicense(this.GetType()) == null)
-				SaveLicense(this.GetType(), CreateLicense(key));
+				SaveLicense(this.GetType(), CreateLicense(new LicenseKey(key, LicenseKeySource.Default)));
 		
 			// Saving the key lets a runtime context return it from GetSavedLicenseKey without
 			// searching the registry or files again.
