@@ -2,7 +2,7 @@ Imports Dalrivex.GraphicsMill.Transforms
 
 Public Class ButtonizePropertyPage
     Inherits System.Windows.Forms.UserControl
-    Implements ITransformPropertyPage
+    Implements ITransformPropertyPage, IBorderTrackBarContainer
 
     Public Sub New()
         ' This call is required by the Windows Form Designer.

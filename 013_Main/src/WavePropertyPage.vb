@@ -16,7 +16,7 @@ Partial Public Class WavePropertyPage
     End Sub
 
     Private WithEvents _bitmap As Dalrivex.GraphicsMill.Bitmap
-    Public Property Bitmap() As Dalrivex.GraphicsMill.Bitmap
+    Public Property Bitmap() As Dalrivex.GraphicsMill.Bitmap Implements ITransformPropertyPage.Bitmap
         Get
             Return Me._bitmap
         End Get
