@@ -224,7 +224,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 			int bytesPerPixel = format == System.Drawing.Imaging.PixelFormat.Format24bppRgb ? 3 : 4;
 			System.Drawing.Rectangle bounds = new System.Drawing.Rectangle(0, 0, source.Width, source.Height);
 			System.Drawing.Bitmap result = source.Clone(bounds, format);
-			BitmapData data = result.LockBits(bounds, ImageLockMode.ReadWrite, format);
+			System.Drawing.Imaging.BitmapData data = result.LockBits(bounds, ImageLockMode.ReadWrite, format);
 			try
 			{
 				byte[] row = new byte[source.Width * bytesPerPixel];
