@@ -61,7 +61,7 @@ Partial Public Class Form2
     Me._bitmapViewer.Size = New System.Drawing.Size(568, 384)
     Me._bitmapViewer.TabIndex = 3
     Me._bitmapViewer.Text = "bitmapViewer1"
-    Me._bitmapViewer.ZoomQuality = Dalrivex.GraphicsMill.WinControls.ZoomQuality.Normal
+    Me._bitmapViewer.ZoomQuality = Dalrivex.GraphicsMill.WinControls.ZoomQuality.HighQuality
     '
     'Form2
     '

@@ -7,9 +7,11 @@ Imports Dalrivex.GraphicsMill
 Imports Dalrivex.GraphicsMill.Transforms
 Imports Dalrivex.GraphicsMill.Codecs
 
-Public Class Form2
+Partial Public Class Form2
 
   Public Sub New()
+    MyBase.New()
+
     If Dalrivex.GraphicsMill.Licensing.GraphicsMillLicenseInformationProvider.BitmapLicenseInformation. _
       LicenseKeyIsExpired Then
       MessageBox.Show("Evaluation time period has expired. Please, purchase full version of the product at " & _
@@ -31,7 +33,7 @@ Public Class Form2
       ' Loading first means a bad file shows the error and the dialog never opens.
       Me._bitmapViewer.Bitmap.Load(imageFilename)
       Me.ShowDialog()
-    Catch e As Exception
+    Catch e As System.Exception
       System.Windows.Forms.MessageBox.Show(e.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Try
   End Sub

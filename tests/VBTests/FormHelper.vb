@@ -5,11 +5,15 @@ Friend Module FormHelper
 
     Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
-    ' A WithEvents field is a property over a hidden field.
+    ' A WithEvents field is a property over a hidden field; private fields of base classes count.
     Function GetField(ByVal target As Object, ByVal name As String) As Object
-        Dim field As FieldInfo = target.GetType().GetField(name, Flags)
-        If field Is Nothing Then Return target.GetType().GetProperty(name, Flags).GetValue(target, Nothing)
-        Return field.GetValue(target)
+        Dim type As Type = target.GetType()
+        Do Until type Is Nothing
+            Dim field As FieldInfo = type.GetField(name, Flags)
+            If field IsNot Nothing Then Return field.GetValue(target)
+            type = type.BaseType
+        Loop
+        Return target.GetType().GetProperty(name, Flags).GetValue(target, Nothing)
     End Function
 
     Function CallMethod(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
@@ -27,6 +31,20 @@ Friend Module FormHelper
         CallMethod(form, "InitializeComponent")
         Return form
     End Function
+
+    ' Answers the next ShowDialog of an open or save file dialog as a user would: once the dialog
+    ' runs, the file name is typed into it and its Open/Save button is clicked.
+    Sub AnswerFileDialog(ByVal dialog As FileDialog, ByVal fileName As String)
+        Dim timer As New Timer()
+        timer.Interval = 200
+        AddHandler timer.Tick, Sub(sender, e)
+                                   timer.Stop()
+                                   timer.Dispose()
+                                   CType(GetField(dialog, "fileNameComboBox"), ComboBox).Text = fileName
+                                   CType(GetField(dialog, "openSaveButton"), Button).PerformClick()
+                               End Sub
+        timer.Start()
+    End Sub
 
     ' Runs the message loop until the condition holds (or ten seconds pass).
     Sub PumpUntil(ByVal condition As Func(Of Boolean))

@@ -7,10 +7,8 @@ Public Class MultithreadingTests
     Private Shared Function OpenForm(ByVal fileName As String) As Multithreading.MainForm
         Dim form As New Multithreading.MainForm()
         form.Show()
-        ' What ButtonLoad_Click does once its dialog returns the file.
-        CType(GetField(form, "sourceBitmap"), Dalrivex.GraphicsMill.Bitmap).Load(fileName)
-        CType(GetField(form, "TrackBarValue"), TrackBar).Enabled = True
-        CallMethod(form, "UpdatePreview", True)
+        AnswerFileDialog(CType(GetField(form, "OpenFileDialog1"), FileDialog), fileName)
+        CType(GetField(form, "ButtonLoad"), Button).PerformClick()
         Return form
     End Function
 

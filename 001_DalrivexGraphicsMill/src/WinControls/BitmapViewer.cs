@@ -17,6 +17,8 @@ namespace Dalrivex.GraphicsMill.WinControls
 		private float m_fltMaxZoom = 32f;
 		private ZoomMode m_enuZoomMode = ZoomMode.None;
 		private Cursor m_pDefaultCursor = Cursors.Default;
+		private ZoomQuality m_enuZoomQuality = ZoomQuality.Normal;
+		private Navigator m_pNavigator;
 
 		public BitmapViewer()
 		{
@@ -90,6 +92,55 @@ namespace Dalrivex.GraphicsMill.WinControls
 			}
 		}
 
+		public ZoomQuality ZoomQuality
+		{
+			get
+			{
+				return m_enuZoomQuality;
+			}
+			set
+			{
+				m_enuZoomQuality = value;
+				Invalidate();
+			}
+		}
+
+		/// <summary>
+		/// Handles the mouse over the image (pan, zoom ...); null for none.
+		/// </summary>
+		public Navigator Navigator
+		{
+			get
+			{
+				return m_pNavigator;
+			}
+			set
+			{
+				m_pNavigator = value;
+			}
+		}
+
+		protected override void OnMouseDown(MouseEventArgs e)
+		{
+			base.OnMouseDown(e);
+			if (m_pNavigator != null)
+				m_pNavigator.OnMouseDown(this, e);
+		}
+
+		protected override void OnMouseMove(MouseEventArgs e)
+		{
+			base.OnMouseMove(e);
+			if (m_pNavigator != null)
+				m_pNavigator.OnMouseMove(this, e);
+		}
+
+		protected override void OnMouseUp(MouseEventArgs e)
+		{
+			base.OnMouseUp(e);
+			if (m_pNavigator != null)
+				m_pNavigator.OnMouseUp(this, e);
+		}
+
 		/// <summary>
 		/// The point of the zoomed image shown at the control's top left corner.
 		/// </summary>
@@ -134,7 +185,11 @@ namespace Dalrivex.GraphicsMill.WinControls
 			if (HasImage && m_enuZoomMode != ZoomMode.None)
 			{
 				float fit = Math.Min((float)ClientSize.Width / m_pBitmap.Width, (float)ClientSize.Height / m_pBitmap.Height);
-				if (m_enuZoomMode == ZoomMode.BestFit)
+				if (m_enuZoomMode == ZoomMode.FitToWidth)
+					fit = (float)ClientSize.Width / m_pBitmap.Width;
+				else if (m_enuZoomMode == ZoomMode.FitToHeight)
+					fit = (float)ClientSize.Height / m_pBitmap.Height;
+				else if (m_enuZoomMode == ZoomMode.BestFit)
 					fit = Math.Min(1f, fit);
 				if (fit > 0f)
 				{
@@ -147,7 +202,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 
 		private void UpdateLayout()
 		{
-			AutoScrollMinSize = HasImage && m_enuZoomMode == ZoomMode.None
+			AutoScrollMinSize = HasImage && m_enuZoomMode != ZoomMode.BestFit && m_enuZoomMode != ZoomMode.AspectRatioFit
 				? new Size((int)Math.Ceiling(m_pBitmap.Width * m_fltZoom), (int)Math.Ceiling(m_pBitmap.Height * m_fltZoom))
 				: Size.Empty;
 			Invalidate();
@@ -184,9 +239,9 @@ namespace Dalrivex.GraphicsMill.WinControls
 			m_pBitmap.Lock();
 			try
 			{
-				e.Graphics.InterpolationMode = m_fltZoom < 1f
-					? System.Drawing.Drawing2D.InterpolationMode.HighQualityBilinear
-					: System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
+				e.Graphics.InterpolationMode = m_enuZoomQuality == ZoomQuality.HighQuality
+					? System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
+					: m_fltZoom < 1f ? System.Drawing.Drawing2D.InterpolationMode.Bilinear : System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
 				e.Graphics.DrawImage(m_pBitmap._GdiBitmap, ImageRectangle);
 			}
 			finally

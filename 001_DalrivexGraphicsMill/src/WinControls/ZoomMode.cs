@@ -16,5 +16,15 @@ namespace Dalrivex.GraphicsMill.WinControls
 		/// The whole image fits the control, keeping its aspect ratio, enlarged or reduced.
 		/// </summary>
 		AspectRatioFit = 2,
+
+		/// <summary>
+		/// The image's width fills the control.
+		/// </summary>
+		FitToWidth = 3,
+
+		/// <summary>
+		/// The image's height fills the control.
+		/// </summary>
+		FitToHeight = 4,
 	}
 }

@@ -1,0 +1,11 @@
+namespace Dalrivex.GraphicsMill.WinControls
+{
+	/// <summary>
+	/// How a zoomed image is resampled for display.
+	/// </summary>
+	public enum ZoomQuality
+	{
+		Normal,
+		HighQuality,
+	}
+}
