@@ -16,6 +16,14 @@ Friend Module FormHelper
         Return target.GetType().GetProperty(name, Flags).GetValue(target, Nothing)
     End Function
 
+    Sub SetField(ByVal target As Object, ByVal name As String, ByVal value As Object)
+        Dim type As Type = target.GetType()
+        Do Until type.GetField(name, Flags) IsNot Nothing
+            type = type.BaseType
+        Loop
+        type.GetField(name, Flags).SetValue(target, value)
+    End Sub
+
     Function CallMethod(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
     End Function
