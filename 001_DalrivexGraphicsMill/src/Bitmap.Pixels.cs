@@ -98,7 +98,7 @@ namespace Dalrivex.GraphicsMill
 			}
 		}
 
-		private static bool IsGrayPalette(ColorPalette palette)
+		private static bool IsGrayPalette(System.Drawing.Imaging.ColorPalette palette)
 		{
 			if (palette.Entries.Length != 256)
 				return false;
@@ -113,7 +113,7 @@ namespace Dalrivex.GraphicsMill
 
 		internal static void SetGrayPalette(System.Drawing.Bitmap bitmap)
 		{
-			ColorPalette palette = bitmap.Palette;
+			System.Drawing.Imaging.ColorPalette palette = bitmap.Palette;
 			for (int i = 0; i < palette.Entries.Length; i++)
 				palette.Entries[i] = System.Drawing.Color.FromArgb(i, i, i);
 			bitmap.Palette = palette;

@@ -62,7 +62,7 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
-		/// Loads the first frame of an image file; the file is not kept open.
+		/// Loads the first frame of an image file, through the reader that FormatManager picks.
 		/// </summary>
 		public void Load(string fileName)
 		{
@@ -72,7 +72,7 @@ namespace Dalrivex.GraphicsMill
 			Lock();
 			try
 			{
-				_GdiBitmap = LoadGdiBitmap(new MemoryStream(File.ReadAllBytes(fileName)));
+				LoadFirstFrame(fileName);
 			}
 			finally
 			{
@@ -119,7 +119,7 @@ namespace Dalrivex.GraphicsMill
 		internal static System.Drawing.Bitmap CloneGdiBitmap(System.Drawing.Bitmap source)
 		{
 			System.Drawing.Rectangle bounds = new System.Drawing.Rectangle(0, 0, source.Width, source.Height);
-			System.Drawing.Bitmap result = source.Clone(bounds, source.PixelFormat);
+			System.Drawing.Bitmap result = System.Drawing.Image.GetPixelFormatSize(source.PixelFormat) < 8 ? CopyBits(source) : source.Clone(bounds, source.PixelFormat);
 			if (source.HorizontalResolution > 0 && source.VerticalResolution > 0)
 				result.SetResolution(source.HorizontalResolution, source.VerticalResolution);
 			return result;

@@ -9,12 +9,12 @@ namespace Dalrivex.GraphicsMill
 	{
 		private readonly object m_pSyncRoot = new object();
 
-		internal void Lock()
+		protected internal void Lock()
 		{
 			Monitor.Enter(m_pSyncRoot);
 		}
 
-		internal void Unlock()
+		protected internal void Unlock()
 		{
 			Monitor.Exit(m_pSyncRoot);
 		}

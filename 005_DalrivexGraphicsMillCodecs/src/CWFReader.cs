@@ -162,7 +162,7 @@ namespace Dalrivex.GraphicsMill.Codecs
             base.SetFrameCount(1);
 
             // Opens stream.
-            _stream = File.Open(fileName, FileMode.Open);
+            _stream = new MemoryStream(File.ReadAllBytes(fileName));
 
             // Actually, we do not need call this.InitializeReader because
             // loaders call LoadFrameParameters method immediately.

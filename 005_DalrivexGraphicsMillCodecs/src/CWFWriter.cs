@@ -205,7 +205,7 @@ namespace Dalrivex.GraphicsMill.Codecs
                     _stream.Write(arr, 0, wbits);
                     scan0 = (IntPtr)((long)scan0 + bd.Stride);
 
-                    this.UpdateEvents();
+                    this.UpdateEvents(1);
                 }
 
             }

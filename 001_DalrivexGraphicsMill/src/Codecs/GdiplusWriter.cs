@@ -1,0 +1,72 @@
+using System;
+using System.Drawing.Imaging;
+using System.IO;
+
+namespace Dalrivex.GraphicsMill.Codecs
+{
+	/// <summary>
+	/// Writes one image in a format that GDI+ encodes (BMP, JPEG, PNG, GIF, TIFF).
+	/// </summary>
+	internal sealed class GdiplusWriter : FormatWriter
+	{
+		private Stream m_pStream;
+
+		public GdiplusWriter(CodecInfo info)
+		{
+			_Info.MediaFormat = info.MediaFormat;
+			_Info.Name = info.Name;
+			_Info.Description = info.Description;
+			_Info.FilterString = info.FilterString;
+		}
+
+		public override object Clone()
+		{
+			return new GdiplusWriter(_Info);
+		}
+
+		public override IFrame GetEmptyFrame()
+		{
+			return new Frame();
+		}
+
+		internal override void _OpenWriter(Stream stream)
+		{
+			m_pStream = stream;
+		}
+
+		internal override void _CloseWriter()
+		{
+			m_pStream = null;
+		}
+
+		internal override void _SaveFrame(Frame frame, Bitmap bitmap)
+		{
+			if (_WrittenFrameCount > 0)
+				throw new Exception("This writer holds one frame.");
+
+			// Encoded in memory first: GDI+ seeks in what it writes, and not every stream can.
+			using (MemoryStream encoded = new MemoryStream())
+			{
+				bitmap._GdiBitmap.Save(encoded, ImageFormatOf(MediaFormat));
+				encoded.WriteTo(m_pStream);
+			}
+		}
+
+		private static ImageFormat ImageFormatOf(long mediaFormat)
+		{
+			switch (mediaFormat)
+			{
+				case Codecs.MediaFormat.Bmp:
+					return ImageFormat.Bmp;
+				case Codecs.MediaFormat.Jpeg:
+					return ImageFormat.Jpeg;
+				case Codecs.MediaFormat.Png:
+					return ImageFormat.Png;
+				case Codecs.MediaFormat.Gif:
+					return ImageFormat.Gif;
+				default:
+					return ImageFormat.Tiff;
+			}
+		}
+	}
+}
