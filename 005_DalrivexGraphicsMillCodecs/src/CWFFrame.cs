@@ -52,9 +52,8 @@ namespace Dalrivex.GraphicsMill.Codecs
 
         protected override void OnExportEncoderOptions(IEncoderOptions options)
         {
-            CWFEncoderOptions o = new CWFEncoderOptions();
+            CWFEncoderOptions o = (CWFEncoderOptions)options;
             o.EncodedBy = this.EncodedByTU;
-            options = o;
             base.OnExportEncoderOptions(options);
         }
 
