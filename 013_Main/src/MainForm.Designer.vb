@@ -138,7 +138,6 @@ Partial Public Class MainForm
         'SaveFileDialog1
         '
         Me.SaveFileDialog1.DefaultExt = "swf"
-        Me.SaveFileDialog1.Filter = "SWF Files (*.swf)|*.swf"
         '
         'MainForm
         '

@@ -2,7 +2,7 @@ Imports Dalrivex.GraphicsMill
 
 ''' <summary>
 ''' Opens an image, applies the effects of the Effects menu through their property pages, and
-''' saves the result as a Flash movie through the SWF page.
+''' saves the result, as a Flash movie through the SWF page or in another format.
 ''' </summary>
 Public Class MainForm
 
@@ -22,12 +22,18 @@ Public Class MainForm
     End Sub
 
     Private Sub MenuItemSaveAs_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MenuItemSaveAs.Click
+        SaveFileDialog1.Filter = Codecs.FormatManager.FilterStringForSave
         If SaveFileDialog1.ShowDialog(Me) = DialogResult.OK Then
             SaveAs(SaveFileDialog1.FileName)
         End If
     End Sub
 
+    ' SWF has a page of settings; the other formats are written as they are.
     Private Sub SaveAs(ByVal fileName As String)
+        If Not fileName.ToLower().EndsWith(".swf") Then
+            BitmapViewer1.Bitmap.Save(fileName)
+            Return
+        End If
         Dim page As New SwfPropertyPage
         page.Bitmap = BitmapViewer1.Bitmap
         page.EncoderOptions = New Codecs.SwfEncoderOptions

@@ -4,13 +4,14 @@ namespace Dalrivex.GraphicsMill.Codecs
 	/// How an image is written into a Flash (SWF) file: losslessly (Zip) or as JPEG at a quality
 	/// of 0 to 100.
 	/// </summary>
-	public class SwfEncoderOptions : IEncoderOptions
+	public class SwfEncoderOptions : EncoderOptions
 	{
 		private CompressionType m_enuCompression = CompressionType.Zip;
 		private int m_intQuality = 60;
 
 		public SwfEncoderOptions()
 		{
+			_MediaFormat = Codecs.MediaFormat.Swf;
 		}
 
 		public CompressionType Compression
@@ -35,6 +36,14 @@ namespace Dalrivex.GraphicsMill.Codecs
 			{
 				m_intQuality = value;
 			}
+		}
+
+		/// <summary>
+		/// A frame that carries these settings to the SWF writer.
+		/// </summary>
+		public override Frame ToFrame()
+		{
+			return new SwfFrame(this);
 		}
 	}
 }

@@ -8,15 +8,54 @@ namespace Dalrivex.GraphicsMill.Codecs
 	/// Writes an image as a Flash (SWF 8) movie of one frame: the picture (DefineBitsLossless or
 	/// DefineBitsJPEG2), a rectangle of its size filled with it (DefineShape), placed and shown.
 	/// </summary>
-	internal static class SwfWriter
+	internal sealed class SwfWriter : FormatWriter
 	{
 		private const int Twips = 20;
+		private Stream m_pStream;
+		private SwfEncoderOptions m_pOptions = new SwfEncoderOptions();
 
-		public static void Write(System.Drawing.Bitmap image, Stream stream, SwfEncoderOptions options)
+		public SwfWriter()
 		{
+			_Info.MediaFormat = Codecs.MediaFormat.Swf;
+			_Info.Name = "SWF";
+			_Info.Description = "SWF Files";
+			_Info.FilterString = "*.swf";
+		}
+
+		public override object Clone()
+		{
+			return new SwfWriter();
+		}
+
+		public override IFrame GetEmptyFrame()
+		{
+			return new SwfFrame(new SwfEncoderOptions());
+		}
+
+		internal override void _OpenWriter(Stream stream)
+		{
+			m_pStream = stream;
+		}
+
+		internal override void _CloseWriter()
+		{
+			m_pStream = null;
+		}
+
+		protected internal override void OnImportEncoderOptions(IEncoderOptions options)
+		{
+			m_pOptions = (SwfEncoderOptions)options;
+		}
+
+		internal override void _SaveFrame(Frame frame, Bitmap bitmap)
+		{
+			if (_WrittenFrameCount > 0)
+				throw new Exception("This writer holds one frame.");
+
+			System.Drawing.Bitmap image = bitmap._GdiBitmap;
 			MemoryStream tags = new MemoryStream();
-			if (options.Compression == CompressionType.Jpeg)
-				WriteTag(tags, 21, Concat(new byte[] { 1, 0 }, Jpeg(image, options.Quality)));
+			if (m_pOptions.Compression == CompressionType.Jpeg)
+				WriteTag(tags, 21, Concat(new byte[] { 1, 0 }, Jpeg(image, m_pOptions.Quality)));
 			else
 				WriteTag(tags, 20, Concat(new byte[] { 1, 0, 5, (byte)image.Width, (byte)(image.Width >> 8), (byte)image.Height, (byte)(image.Height >> 8) }, Zlib(image)));
 			WriteTag(tags, 2, Shape(image.Width * Twips, image.Height * Twips));
@@ -30,13 +69,13 @@ namespace Dalrivex.GraphicsMill.Codecs
 			header.Write(12, 8);
 			header.Write(1, 8);
 			header.Write(0, 8);
-			byte[] frame = header.ToArray();
+			byte[] frameHeader = header.ToArray();
 
-			BinaryWriter writer = new BinaryWriter(stream);
+			BinaryWriter writer = new BinaryWriter(m_pStream);
 			writer.Write(new byte[] { (byte)'F', (byte)'W', (byte)'S', 8 });
-			writer.Write((uint)(8 + frame.Length + tags.Length));
-			writer.Write(frame);
-			tags.WriteTo(stream);
+			writer.Write((uint)(8 + frameHeader.Length + tags.Length));
+			writer.Write(frameHeader);
+			tags.WriteTo(m_pStream);
 			writer.Flush();
 		}
 

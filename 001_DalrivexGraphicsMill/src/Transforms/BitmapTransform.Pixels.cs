@@ -1,5 +1,4 @@
 using System;
-using System.Drawing.Imaging;
 using System.Runtime.InteropServices;
 
 namespace Dalrivex.GraphicsMill.Transforms
@@ -17,7 +16,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 		internal static int[] GetPixels(System.Drawing.Bitmap bitmap)
 		{
 			int[] pixels = new int[bitmap.Width * bitmap.Height];
-			BitmapData data = bitmap.LockBits(new System.Drawing.Rectangle(0, 0, bitmap.Width, bitmap.Height), ImageLockMode.ReadOnly, PixelFormat.Format32bppArgb);
+			System.Drawing.Imaging.BitmapData data = bitmap.LockBits(new System.Drawing.Rectangle(0, 0, bitmap.Width, bitmap.Height), System.Drawing.Imaging.ImageLockMode.ReadOnly, System.Drawing.Imaging.PixelFormat.Format32bppArgb);
 			for (int y = 0; y < bitmap.Height; y++)
 				Marshal.Copy((IntPtr)((long)data.Scan0 + (long)y * data.Stride), pixels, y * bitmap.Width, bitmap.Width);
 			bitmap.UnlockBits(data);
@@ -26,8 +25,8 @@ namespace Dalrivex.GraphicsMill.Transforms
 
 		internal static System.Drawing.Bitmap ToBitmap(int[] pixels, int width, int height)
 		{
-			System.Drawing.Bitmap bitmap = new System.Drawing.Bitmap(width, height, PixelFormat.Format32bppArgb);
-			BitmapData data = bitmap.LockBits(new System.Drawing.Rectangle(0, 0, width, height), ImageLockMode.WriteOnly, PixelFormat.Format32bppArgb);
+			System.Drawing.Bitmap bitmap = new System.Drawing.Bitmap(width, height, System.Drawing.Imaging.PixelFormat.Format32bppArgb);
+			System.Drawing.Imaging.BitmapData data = bitmap.LockBits(new System.Drawing.Rectangle(0, 0, width, height), System.Drawing.Imaging.ImageLockMode.WriteOnly, System.Drawing.Imaging.PixelFormat.Format32bppArgb);
 			for (int y = 0; y < height; y++)
 				Marshal.Copy(pixels, y * width, (IntPtr)((long)data.Scan0 + (long)y * data.Stride), width);
 			bitmap.UnlockBits(data);
