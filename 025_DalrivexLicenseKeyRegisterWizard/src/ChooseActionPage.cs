@@ -142,7 +142,11 @@ namespace Dalrivex.LicenseKeyRegisterWizard
 
         private void _noteLinkLabel_LinkClicked(object sender, System.Windows.Forms.LinkLabelLinkClickedEventArgs e)
         {
-            System.Diagnostics.Process.Start("mailto:support@org.example");
+            // Mono's shell opens no URL: the desktop's opener gets it there.
+            if (Environment.OSVersion.Platform == PlatformID.Unix)
+                System.Diagnostics.Process.Start("xdg-open", "mailto:support@org.example");
+            else
+                System.Diagnostics.Process.Start("mailto:support@org.example");
         }
 
         public int SelectedActionIndex

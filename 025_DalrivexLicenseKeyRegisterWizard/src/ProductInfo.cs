@@ -26,6 +26,7 @@ namespace Dalrivex.LicenseKeyRegisterWizard
             _componentIds = componentIds;
             _registryKey = registryKey;
             _licFileName = licFileName;
+            ReadLicenseKey();
         }
 
         public string Name

@@ -12,9 +12,13 @@ namespace Dalrivex.LicenseKeyRegisterWizard.com.dalrivex.www
     [WebServiceBinding(Name = "LicenseRequestSoap", Namespace = "http://www.dalrivex.com/")]
     public class LicenseRequest : SoapHttpClientProtocol
     {
+        // Read before the first client is made: under Mono the web services' configuration then
+        // takes the place of the application's.
+        private static readonly string s_url = System.Configuration.ConfigurationManager.AppSettings["Dalrivex.LicenseKeyRegisterWizard.com.dalrivex.www.LicenseRequest"];
+
         public LicenseRequest()
         {
-            this.Url = System.Configuration.ConfigurationManager.AppSettings["Dalrivex.LicenseKeyRegisterWizard.com.dalrivex.www.LicenseRequest"];
+            this.Url = s_url;
         }
 
         [SoapDocumentMethod("http://www.dalrivex.com/RequestLicense", RequestNamespace = "http://www.dalrivex.com/",
