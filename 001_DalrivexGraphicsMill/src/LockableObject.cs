@@ -1,3 +1,4 @@
+using System;
 using System.Threading;
 
 namespace Dalrivex.GraphicsMill
@@ -17,6 +18,19 @@ namespace Dalrivex.GraphicsMill
 		protected internal void Unlock()
 		{
 			Monitor.Exit(m_pSyncRoot);
+		}
+
+		public void Dispose()
+		{
+			Dispose(true);
+			GC.SuppressFinalize(this);
+		}
+
+		/// <summary>
+		/// Releases what a derived object holds; the base holds nothing.
+		/// </summary>
+		protected internal virtual void Dispose(bool disposing)
+		{
 		}
 	}
 }

@@ -150,7 +150,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 			GC.SuppressFinalize(this);
 		}
 
-		protected internal virtual void Dispose(bool disposing)
+		protected internal override void Dispose(bool disposing)
 		{
 			if (disposing)
 				Close();

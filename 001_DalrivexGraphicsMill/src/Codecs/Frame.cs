@@ -136,7 +136,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 		/// <summary>
 		/// Lets go of the reader and the bitmap; neither is disposed.
 		/// </summary>
-		protected internal virtual void Dispose(bool disposing)
+		protected internal override void Dispose(bool disposing)
 		{
 			m_pReader = null;
 			m_pBitmap = null;
