@@ -12,6 +12,14 @@ namespace Dalrivex.GraphicsMill
 			m_aEntries = entries;
 		}
 
+		public int Count
+		{
+			get
+			{
+				return m_aEntries.Length;
+			}
+		}
+
 		public System.Drawing.Color this[int index]
 		{
 			get
