@@ -30,7 +30,7 @@ namespace Dalrivex.GraphicsMill
 			{
 				if (m_pGdiBitmap == null)
 					throw new Exception("The bitmap is empty.");
-				return FromGdiPixelFormat(m_pGdiBitmap);
+				return m_blnCmyk ? PixelFormat.Format32bppCmyk : FromGdiPixelFormat(m_pGdiBitmap);
 			}
 		}
 

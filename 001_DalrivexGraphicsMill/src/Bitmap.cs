@@ -72,7 +72,7 @@ namespace Dalrivex.GraphicsMill
 			Lock();
 			try
 			{
-				_GdiBitmap = LoadGdiBitmap(new MemoryStream(File.ReadAllBytes(fileName)));
+				LoadPixels(File.ReadAllBytes(fileName));
 			}
 			finally
 			{
@@ -103,7 +103,7 @@ namespace Dalrivex.GraphicsMill
 			{
 				if (m_pGdiBitmap == null)
 					return new Bitmap();
-				return new Bitmap(CloneGdiBitmap(m_pGdiBitmap));
+				return new Bitmap(CloneGdiBitmap(m_pGdiBitmap)) { m_blnCmyk = m_blnCmyk, m_pColorProfile = m_pColorProfile };
 			}
 			finally
 			{
@@ -135,7 +135,7 @@ namespace Dalrivex.GraphicsMill
 			{
 				if (m_pGdiBitmap == null)
 					throw new Exception("The bitmap is empty.");
-				return CloneGdiBitmap(m_pGdiBitmap);
+				return m_blnCmyk ? ToRgbGdiBitmap(true) : CloneGdiBitmap(m_pGdiBitmap);
 			}
 			finally
 			{

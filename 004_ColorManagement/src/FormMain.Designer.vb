@@ -403,6 +403,7 @@ Partial Class FormMain
         'SaveToolStripMenuItem
         '
         Me.SaveToolStripMenuItem.Image = CType(resources.GetObject("SaveToolStripMenuItem.Image"), System.Drawing.Image)
+        Me.SaveToolStripMenuItem.Enabled = False
         Me.SaveToolStripMenuItem.Name = "SaveToolStripMenuItem"
         Me.SaveToolStripMenuItem.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.S), System.Windows.Forms.Keys)
         Me.SaveToolStripMenuItem.Size = New System.Drawing.Size(176, 22)
@@ -467,6 +468,7 @@ Partial Class FormMain
         '
         Me.saveToolStripButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         Me.saveToolStripButton.Image = CType(resources.GetObject("saveToolStripButton.Image"), System.Drawing.Image)
+        Me.saveToolStripButton.Enabled = False
         Me.saveToolStripButton.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.saveToolStripButton.Name = "saveToolStripButton"
         Me.saveToolStripButton.Size = New System.Drawing.Size(23, 22)

@@ -22,7 +22,7 @@ Partial Class FormMain
     ''' openings.
     ''' </summary>
     Private formOpenProfile As New FormOpenProfile
-    Private formAbout As New About
+    Private formAbout As New AboutForm
     Private transformationIntent As ColorTransformationIntent
     Private colorSpace As ColorSpace
     Private WithEvents _bitmap As Dalrivex.GraphicsMill.Bitmap

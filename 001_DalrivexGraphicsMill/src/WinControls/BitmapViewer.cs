@@ -24,6 +24,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 		{
 			SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
 			AutoScroll = true;
+			WatchBitmap(null, m_pBitmap);
 		}
 
 		[Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
@@ -35,6 +36,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 			}
 			set
 			{
+				WatchBitmap(m_pBitmap, value);
 				m_pBitmap = value;
 				UpdateZoom();
 			}
@@ -242,7 +244,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 				e.Graphics.InterpolationMode = m_enuZoomQuality == ZoomQuality.HighQuality
 					? System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
 					: m_fltZoom < 1f ? System.Drawing.Drawing2D.InterpolationMode.Bilinear : System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
-				e.Graphics.DrawImage(m_pBitmap._GdiBitmap, ImageRectangle);
+				e.Graphics.DrawImage(DisplayBitmap, ImageRectangle);
 			}
 			finally
 			{

@@ -26,5 +26,10 @@ namespace Dalrivex.GraphicsMill.WinControls
 		/// The image's height fills the control.
 		/// </summary>
 		FitToHeight = 4,
+
+		/// <summary>
+		/// Another name of BestFit.
+		/// </summary>
+		ThumbnailView = BestFit,
 	}
 }

@@ -1,0 +1,185 @@
+using System;
+using System.Drawing.Imaging;
+using System.IO;
+using System.Runtime.InteropServices;
+
+namespace Dalrivex.GraphicsMill
+{
+	/// <summary>
+	/// Colour spaces and profiles. A CMYK bitmap holds its pixels in a 32-bit GDI+ bitmap whose
+	/// four bytes are C, M, Y and K (GDI+ has no CMYK format); ImageMagick reads and converts them.
+	/// </summary>
+	public partial class Bitmap
+	{
+		private bool m_blnCmyk;
+		private ColorProfile m_pColorProfile;
+		private BitmapColorManagement m_pColorManagement;
+
+		public event BitmapChangedEventHandler Changed;
+
+		public event ProgressEventHandler Progress;
+
+		/// <summary>
+		/// The profile of the pixels' colours (the one embedded in the loaded file, or set here);
+		/// null when unknown. Setting it doesn't change the pixels.
+		/// </summary>
+		public ColorProfile ColorProfile
+		{
+			get
+			{
+				return m_pColorProfile;
+			}
+			set
+			{
+				m_pColorProfile = value;
+			}
+		}
+
+		public BitmapColorManagement ColorManagement
+		{
+			get
+			{
+				if (m_pColorManagement == null)
+					m_pColorManagement = new BitmapColorManagement(this);
+				return m_pColorManagement;
+			}
+		}
+
+		internal ColorSpace ColorSpace
+		{
+			get
+			{
+				return m_blnCmyk ? ColorSpace.Cmyk : PixelFormat == PixelFormat.Format8bppGrayScale ? ColorSpace.GrayScale : ColorSpace.Rgb;
+			}
+		}
+
+		internal bool IsCmyk
+		{
+			get
+			{
+				return m_blnCmyk;
+			}
+		}
+
+		internal void OnChanged(BitmapChangedEventArgs e)
+		{
+			BitmapChangedEventHandler handler = Changed;
+			if (handler != null)
+				handler(this, e);
+		}
+
+		internal void OnProgress(ProgressEventArgs e)
+		{
+			ProgressEventHandler handler = Progress;
+			if (handler != null)
+				handler(this, e);
+		}
+
+		/// <summary>
+		/// Takes the pixels and the embedded profile of an image file: CMYK files through
+		/// ImageMagick, the others through GDI+.
+		/// </summary>
+		internal void LoadPixels(byte[] data)
+		{
+			ImageMagickLibrary.Load();
+			ColorProfile profile = null;
+			bool cmyk = false;
+			try
+			{
+				using (ImageMagick.MagickImage header = new ImageMagick.MagickImage())
+				{
+					header.Ping(data);
+					ImageMagick.IColorProfile embedded = header.GetColorProfile();
+					if (embedded != null)
+						profile = new ColorProfile(embedded.ToByteArray());
+					cmyk = header.ColorSpace == ImageMagick.ColorSpace.CMYK;
+				}
+			}
+			catch (ImageMagick.MagickException)
+			{
+				// Not a format that ImageMagick knows: GDI+ alone reads it.
+			}
+			if (cmyk)
+				using (ImageMagick.MagickImage image = new ImageMagick.MagickImage(data))
+					SetPixels(image, ColorSpace.Cmyk, false);
+			else
+			{
+				_GdiBitmap = LoadGdiBitmap(new MemoryStream(data));
+				m_blnCmyk = false;
+			}
+			m_pColorProfile = profile;
+			OnChanged(new BitmapChangedEventArgs());
+		}
+
+		/// <summary>
+		/// A copy of the pixels for ImageMagick, in the bitmap's colour space.
+		/// </summary>
+		internal ImageMagick.MagickImage ToMagickImage()
+		{
+			ImageMagickLibrary.Load();
+			ColorSpace colorSpace = ColorSpace;
+			bool alpha = System.Drawing.Image.IsAlphaPixelFormat(m_pGdiBitmap.PixelFormat);
+			System.Drawing.Imaging.PixelFormat format = colorSpace == ColorSpace.Cmyk || alpha ? System.Drawing.Imaging.PixelFormat.Format32bppArgb
+				: colorSpace == ColorSpace.GrayScale ? System.Drawing.Imaging.PixelFormat.Format8bppIndexed : System.Drawing.Imaging.PixelFormat.Format24bppRgb;
+			string mapping = colorSpace == ColorSpace.Cmyk ? "CMYK" : colorSpace == ColorSpace.GrayScale ? "I" : alpha ? "BGRA" : "BGR";
+			byte[] pixels = new byte[Width * Height * mapping.Length];
+			CopyRows(format, pixels, mapping.Length, false);
+			ImageMagick.MagickImage image = new ImageMagick.MagickImage();
+			image.ReadPixels(pixels, new ImageMagick.PixelReadSettings((uint)Width, (uint)Height, ImageMagick.StorageType.Char, mapping));
+			return image;
+		}
+
+		/// <summary>
+		/// Replaces the pixels with an ImageMagick image's, in the colour space given; RGB keeps
+		/// the image's alpha channel when alpha is true.
+		/// </summary>
+		internal void SetPixels(ImageMagick.MagickImage image, ColorSpace colorSpace, bool alpha)
+		{
+			alpha = alpha && image.HasAlpha && colorSpace == ColorSpace.Rgb;
+			string mapping = colorSpace == ColorSpace.Cmyk ? "CMYK" : colorSpace == ColorSpace.GrayScale ? "I" : alpha ? "BGRA" : "BGR";
+			System.Drawing.Imaging.PixelFormat format = mapping.Length == 4 ? System.Drawing.Imaging.PixelFormat.Format32bppArgb
+				: mapping.Length == 3 ? System.Drawing.Imaging.PixelFormat.Format24bppRgb : System.Drawing.Imaging.PixelFormat.Format8bppIndexed;
+			byte[] pixels = image.GetPixels().ToByteArray(mapping);
+			_GdiBitmap = new System.Drawing.Bitmap((int)image.Width, (int)image.Height, format);
+			if (colorSpace == ColorSpace.GrayScale)
+				SetGrayPalette(m_pGdiBitmap);
+			m_blnCmyk = colorSpace == ColorSpace.Cmyk;
+			CopyRows(format, pixels, mapping.Length, true);
+		}
+
+		private void CopyRows(System.Drawing.Imaging.PixelFormat format, byte[] pixels, int bytesPerPixel, bool toBitmap)
+		{
+			System.Drawing.Rectangle bounds = new System.Drawing.Rectangle(0, 0, Width, Height);
+			System.Drawing.Imaging.BitmapData data = m_pGdiBitmap.LockBits(bounds, toBitmap ? ImageLockMode.WriteOnly : ImageLockMode.ReadOnly, format);
+			try
+			{
+				int row = Width * bytesPerPixel;
+				for (int y = 0; y < Height; y++)
+				{
+					IntPtr line = new IntPtr(data.Scan0.ToInt64() + (long)y * data.Stride);
+					if (toBitmap)
+						Marshal.Copy(pixels, y * row, line, row);
+					else
+						Marshal.Copy(line, pixels, y * row, row);
+				}
+			}
+			finally
+			{
+				m_pGdiBitmap.UnlockBits(data);
+			}
+		}
+
+		/// <summary>
+		/// An RGB GDI+ copy of a CMYK bitmap, converted through the profiles when colorManaged.
+		/// </summary>
+		internal System.Drawing.Bitmap ToRgbGdiBitmap(bool colorManaged)
+		{
+			Bitmap copy = Clone();
+			copy.ColorManagement.ColorManagementEnabled = colorManaged;
+			copy.ColorManagement.ConvertToContinuous(ColorSpace.Rgb, true, false);
+			System.Drawing.Bitmap result = copy.m_pGdiBitmap;
+			copy.m_pGdiBitmap = null;
+			return result;
+		}
+	}
+}
