@@ -1,6 +1,5 @@
 using System;
 using System.Drawing.Imaging;
-using System.IO;
 using System.Runtime.InteropServices;
 
 namespace Dalrivex.GraphicsMill
@@ -13,7 +12,7 @@ namespace Dalrivex.GraphicsMill
 	{
 		private bool m_blnCmyk;
 		private ColorProfile m_pColorProfile;
-		private BitmapColorManagement m_pColorManagement;
+		private ColorManagementProvider m_pColorManagement;
 
 		public event BitmapChangedEventHandler Changed;
 
@@ -32,16 +31,6 @@ namespace Dalrivex.GraphicsMill
 			set
 			{
 				m_pColorProfile = value;
-			}
-		}
-
-		public BitmapColorManagement ColorManagement
-		{
-			get
-			{
-				if (m_pColorManagement == null)
-					m_pColorManagement = new BitmapColorManagement(this);
-				return m_pColorManagement;
 			}
 		}
 
@@ -76,12 +65,11 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
-		/// Takes the pixels and the embedded profile of an image file: CMYK files through
-		/// ImageMagick, the others through GDI+.
+		/// Takes the embedded profile of a loaded image file, and the pixels of a CMYK file, which
+		/// GDI+ reads as RGB, through ImageMagick.
 		/// </summary>
-		internal void LoadPixels(byte[] data)
+		internal void LoadColorSpace(byte[] data)
 		{
-			ImageMagickLibrary.Load();
 			ColorProfile profile = null;
 			bool cmyk = false;
 			try
@@ -99,24 +87,20 @@ namespace Dalrivex.GraphicsMill
 			{
 				// Not a format that ImageMagick knows: GDI+ alone reads it.
 			}
+			m_blnCmyk = false;
 			if (cmyk)
 				using (ImageMagick.MagickImage image = new ImageMagick.MagickImage(data))
 					SetPixels(image, ColorSpace.Cmyk, false);
-			else
-			{
-				_GdiBitmap = LoadGdiBitmap(new MemoryStream(data));
-				m_blnCmyk = false;
-			}
 			m_pColorProfile = profile;
 			OnChanged(new BitmapChangedEventArgs());
 		}
 
 		/// <summary>
-		/// A copy of the pixels for ImageMagick, in the bitmap's colour space.
+		/// A copy of the pixels for ImageMagick, in the bitmap's colour space; with the colour
+		/// profile if withProfile (GDI+ writes neither CMYK nor profiles).
 		/// </summary>
-		internal ImageMagick.MagickImage ToMagickImage()
+		internal ImageMagick.MagickImage ToMagickImage(bool withProfile)
 		{
-			ImageMagickLibrary.Load();
 			ColorSpace colorSpace = ColorSpace;
 			bool alpha = System.Drawing.Image.IsAlphaPixelFormat(m_pGdiBitmap.PixelFormat);
 			System.Drawing.Imaging.PixelFormat format = colorSpace == ColorSpace.Cmyk || alpha ? System.Drawing.Imaging.PixelFormat.Format32bppArgb
@@ -126,6 +110,8 @@ namespace Dalrivex.GraphicsMill
 			CopyRows(format, pixels, mapping.Length, false);
 			ImageMagick.MagickImage image = new ImageMagick.MagickImage();
 			image.ReadPixels(pixels, new ImageMagick.PixelReadSettings((uint)Width, (uint)Height, ImageMagick.StorageType.Char, mapping));
+			if (withProfile && m_pColorProfile != null)
+				image.SetProfile(m_pColorProfile.MagickProfile);
 			return image;
 		}
 

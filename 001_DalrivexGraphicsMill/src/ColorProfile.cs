@@ -17,7 +17,7 @@ namespace Dalrivex.GraphicsMill
 
 		static ColorProfile()
 		{
-			ImageMagickLibrary.Load();
+			MagickNative.EnsureLoaded();
 			Srgb = new ColorProfile(ImageMagick.ColorProfiles.SRGB.ToByteArray());
 			Swop = new ColorProfile(ImageMagick.ColorProfiles.USWebCoatedSWOP.ToByteArray());
 		}

@@ -13,7 +13,7 @@ Public Class ColorManagementTests
     Private Shared Function NewForm() As FormMain
         Dim form As FormMain = CreateBehindLicenceCheck(Of FormMain)(Sub(f)
                                                                          SetField(f, "formOpenProfile", New FormOpenProfile())
-                                                                         SetField(f, "formAbout", New AboutForm())
+                                                                         SetField(f, "formAbout", New MultiFrameTiff.AboutForm())
                                                                      End Sub)
         form.Show()
         CallMethod(form, "formMain_Load", form, EventArgs.Empty)
@@ -160,7 +160,7 @@ Public Class ColorManagementTests
     <Fact>
     Public Sub AboutShowsTheAboutBox()
         Using form As FormMain = NewForm()
-            Dim about As AboutForm = CType(GetField(form, "formAbout"), AboutForm)
+            Dim about As MultiFrameTiff.AboutForm = CType(GetField(form, "formAbout"), MultiFrameTiff.AboutForm)
             Dim shown As Boolean = False
             Dim timer As New Timer() With {.Interval = 200}
             AddHandler timer.Tick, Sub(sender, e)

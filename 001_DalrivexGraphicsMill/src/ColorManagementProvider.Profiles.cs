@@ -3,24 +3,18 @@ using System;
 namespace Dalrivex.GraphicsMill
 {
 	/// <summary>
-	/// The colour conversions of one bitmap (Bitmap.ColorManagement). With colour management on,
+	/// Colour spaces through profiles. With colour management on,
 	/// pixels go from the bitmap's profile (or the working profile of its colour space) to the
 	/// working profile of the target colour space through ImageMagick's Little CMS; with it off, or
 	/// without a profile for either side, ImageMagick converts the colour space by formula.
 	/// </summary>
-	public partial class BitmapColorManagement
+	public sealed partial class ColorManagementProvider
 	{
-		private readonly Bitmap m_pBitmap;
 		private bool m_blnColorManagementEnabled;
 		private ColorProfile m_pRgbColorProfile;
 		private ColorProfile m_pCmykColorProfile;
 		private ColorProfile m_pGrayScaleColorProfile;
 		private ColorTransformationIntent m_enuTransformationIntent = ColorTransformationIntent.Perceptual;
-
-		internal BitmapColorManagement(Bitmap bitmap)
-		{
-			m_pBitmap = bitmap;
-		}
 
 		public bool ColorManagementEnabled
 		{
@@ -122,7 +116,7 @@ namespace Dalrivex.GraphicsMill
 				ColorProfile source = m_pBitmap.ColorProfile != null && m_pBitmap.ColorProfile.ColorSpace == sourceSpace ? m_pBitmap.ColorProfile : WorkingProfile(sourceSpace);
 				ColorProfile target = WorkingProfile(colorSpace);
 				bool managed = m_blnColorManagementEnabled && source != null && target != null;
-				using (ImageMagick.MagickImage image = m_pBitmap.ToMagickImage())
+				using (ImageMagick.MagickImage image = m_pBitmap.ToMagickImage(false))
 				{
 					image.Progress += delegate(object sender, ImageMagick.ProgressEventArgs e)
 					{
