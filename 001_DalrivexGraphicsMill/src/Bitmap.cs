@@ -73,6 +73,7 @@ namespace Dalrivex.GraphicsMill
 			try
 			{
 				LoadFirstFrame(fileName);
+				LoadColorSpace(File.ReadAllBytes(fileName));
 			}
 			finally
 			{
@@ -103,7 +104,7 @@ namespace Dalrivex.GraphicsMill
 			{
 				if (m_pGdiBitmap == null)
 					return new Bitmap();
-				return new Bitmap(CloneGdiBitmap(m_pGdiBitmap));
+				return new Bitmap(CloneGdiBitmap(m_pGdiBitmap)) { m_blnCmyk = m_blnCmyk, m_pColorProfile = m_pColorProfile };
 			}
 			finally
 			{
@@ -135,7 +136,7 @@ namespace Dalrivex.GraphicsMill
 			{
 				if (m_pGdiBitmap == null)
 					throw new Exception("The bitmap is empty.");
-				return CloneGdiBitmap(m_pGdiBitmap);
+				return m_blnCmyk ? ToRgbGdiBitmap(true) : CloneGdiBitmap(m_pGdiBitmap);
 			}
 			finally
 			{

@@ -69,12 +69,15 @@ namespace Dalrivex.GraphicsMill.Codecs
 			TiffFrame tiffFrame = frame as TiffFrame;
 			CompressionType compression = tiffFrame == null ? CompressionType.Lzw : tiffFrame.Compression;
 			MagickImage page;
-			using (MemoryStream encoded = new MemoryStream())
-			{
-				bitmap._GdiBitmap.Save(encoded, System.Drawing.Imaging.ImageFormat.Png);
-				encoded.Position = 0;
-				page = new MagickImage(encoded, MagickFormat.Png);
-			}
+			if (bitmap.IsCmyk)
+				page = bitmap.ToMagickImage(true);
+			else
+				using (MemoryStream encoded = new MemoryStream())
+				{
+					bitmap._GdiBitmap.Save(encoded, System.Drawing.Imaging.ImageFormat.Png);
+					encoded.Position = 0;
+					page = new MagickImage(encoded, MagickFormat.Png);
+				}
 			if (bitmap.PixelFormat == PixelFormat.Format1bppIndexed)
 				page.ColorType = ColorType.Bilevel;
 			else if (bitmap.PixelFormat == PixelFormat.Format8bppGrayScale)
