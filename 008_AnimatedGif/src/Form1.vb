@@ -190,7 +190,7 @@ Public Class Form1
             ' The target may not exist yet, and then SetAttributes throws; that error is ignored.
             Try
                 IO.File.SetAttributes(fileName, FileAttributes.Normal)
-            Catch ex As Exception
+            Catch ex As System.Exception
             End Try
 
             ' The temp file holds unsaved changes, so it is copied in preference to the original.

@@ -40,21 +40,33 @@ Friend Module FormHelper
         Return form
     End Function
 
-    ' Answers the next ShowDialog of an open or save file dialog as a user would: once the dialog
-    ' runs, the file name is typed into it and its Open/Save button is clicked.
+    ' Answers the next ShowDialog of an open or save file dialog as a user would: once the dialog's
+    ' window is up, the file name is typed into it and its Open/Save button is clicked. A watcher
+    ' thread waits for the window and hands the clicks to its message loop.
     Sub AnswerFileDialog(ByVal dialog As FileDialog, ByVal fileName As String)
-        Dim timer As New Timer()
-        timer.Interval = 100
-        AddHandler timer.Tick, Sub(sender, e)
-                                   ' Waits until the dialog's window is up.
-                                   Dim window As Form = CType(GetField(dialog, "form"), Form)
-                                   If window Is Nothing OrElse Not window.Visible Then Return
-                                   timer.Stop()
-                                   timer.Dispose()
-                                   CType(GetField(dialog, "fileNameComboBox"), ComboBox).Text = fileName
-                                   CType(GetField(dialog, "openSaveButton"), Button).PerformClick()
-                               End Sub
-        timer.Start()
+        WhenShown(Function() CType(GetField(dialog, "form"), Form),
+                  Sub()
+                      CType(GetField(dialog, "fileNameComboBox"), ComboBox).Text = fileName
+                      CType(GetField(dialog, "openSaveButton"), Button).PerformClick()
+                  End Sub)
+    End Sub
+
+    ' Runs answer on the window's own thread once the window (as window() finds it) is shown.
+    Sub WhenShown(ByVal window As Func(Of Form), ByVal answer As Action)
+        Dim watcher As New Threading.Thread(
+            Sub()
+                Dim deadline As DateTime = DateTime.Now.AddSeconds(30)
+                Do Until DateTime.Now > deadline
+                    Threading.Thread.Sleep(100)
+                    Dim shown As Form = window()
+                    If shown IsNot Nothing AndAlso shown.IsHandleCreated AndAlso shown.Visible Then
+                        shown.BeginInvoke(answer)
+                        Return
+                    End If
+                Loop
+            End Sub)
+        watcher.IsBackground = True
+        watcher.Start()
     End Sub
 
     ' Runs the message loop until the condition holds (or ten seconds pass).

@@ -194,7 +194,11 @@ namespace Dalrivex.GraphicsMill.Codecs
 							next.ColorKeyIndex = data[block + 4];
 					}
 					else if (label == 0xFF && data[block] == 11 && data[block + 12] == 3 && data[block + 13] == 1)
-						m_intPlaybackCount = data[block + 14] | data[block + 15] << 8;
+					{
+						// The loop count says how often the animation repeats after it has played once.
+						int loops = data[block + 14] | data[block + 15] << 8;
+						m_intPlaybackCount = loops == 0 ? 0 : loops + 1;
+					}
 					position = SkipSubBlocks(data, block);
 				}
 				else if (data[position] == 0x2C)

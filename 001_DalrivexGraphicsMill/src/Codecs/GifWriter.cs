@@ -1,4 +1,3 @@
-using System.Collections.Generic;
 using System.IO;
 using ImageMagick;
 
@@ -7,8 +6,8 @@ namespace Dalrivex.GraphicsMill.Codecs
 	/// <summary>
 	/// Writes an animated GIF: every frame added keeps its offset, delay and disposal (GifFrame),
 	/// on a logical screen of Width x Height. ImageMagick encodes the file when the writer closes;
-	/// Optimized stores only what changes from frame to frame, and a GlobalPalette maps every frame
-	/// to its colours.
+	/// Optimized stores only what changes from frame to frame; the GlobalPalette's entry at
+	/// BackgroundEntryIndex is the background colour.
 	/// </summary>
 	public sealed class GifWriter : FormatWriter
 	{
@@ -165,21 +164,17 @@ namespace Dalrivex.GraphicsMill.Codecs
 			{
 				if (m_pFrames.Count == 0)
 					return;
+				if (m_pGlobalPalette != null && m_intBackgroundEntryIndex < m_pGlobalPalette.Count)
+				{
+					System.Drawing.Color background = m_pGlobalPalette[m_intBackgroundEntryIndex];
+					foreach (IMagickImage<byte> image in m_pFrames)
+						image.BackgroundColor = MagickColor.FromRgb(background.R, background.G, background.B);
+				}
 				if (m_bOptimized)
 				{
 					m_pFrames.Coalesce();
 					m_pFrames.Optimize();
 					m_pFrames.OptimizeTransparency();
-				}
-				if (m_pGlobalPalette != null && m_pGlobalPalette.Count > 0)
-				{
-					List<IMagickColor<byte>> colors = new List<IMagickColor<byte>>();
-					for (int i = 0; i < m_pGlobalPalette.Count; i++)
-						colors.Add(MagickColor.FromRgb(m_pGlobalPalette[i].R, m_pGlobalPalette[i].G, m_pGlobalPalette[i].B));
-					foreach (IMagickImage<byte> image in m_pFrames)
-						image.Remap(colors);
-					System.Drawing.Color background = m_pGlobalPalette[m_intBackgroundEntryIndex < m_pGlobalPalette.Count ? m_intBackgroundEntryIndex : 0];
-					m_pFrames[0].BackgroundColor = MagickColor.FromRgb(background.R, background.G, background.B);
 				}
 				m_pFrames[0].AnimationIterations = (uint)m_intPlaybackCount;
 				m_pFrames.Write(m_pStream, MagickFormat.Gif);

@@ -12,5 +12,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 		NearestNeighbor = Low,
 		Bilinear = Medium,
 		Bicubic = High,
+		HighSpeed = Low,
+		HighQuality = High,
 	}
 }

@@ -1,0 +1,42 @@
+using System;
+
+namespace Dalrivex.GraphicsMill
+{
+	public partial class Bitmap
+	{
+		/// <summary>
+		/// A bitmap of the size and format filled with the colour.
+		/// </summary>
+		public Bitmap(RgbColor color, int width, int height, PixelFormat pixelFormat) : this(width, height, pixelFormat)
+		{
+			using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(m_pGdiBitmap))
+				g.Clear(color.ToGdiplusColor());
+		}
+
+		/// <summary>
+		/// Draws on the bitmap's pixels; the bitmap must be in an RGB format.
+		/// </summary>
+		public Drawing.GdiGraphics GetGdiGraphics()
+		{
+			if (m_pGdiBitmap == null)
+				throw new Exception("The bitmap is empty.");
+			return new Drawing.GdiGraphics(System.Drawing.Graphics.FromImage(m_pGdiBitmap));
+		}
+
+		/// <summary>
+		/// Draws this bitmap onto the destination, scaled into the rectangle.
+		/// </summary>
+		public void Draw(Bitmap destination, int x, int y, int width, int height)
+		{
+			if (destination == null)
+				throw new ArgumentNullException("destination");
+			if (m_pGdiBitmap == null || destination.m_pGdiBitmap == null)
+				throw new Exception("The bitmap is empty.");
+			using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(destination.m_pGdiBitmap))
+			{
+				g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic;
+				g.DrawImage(m_pGdiBitmap, new System.Drawing.Rectangle(x, y, width, height));
+			}
+		}
+	}
+}
