@@ -92,7 +92,7 @@ Partial Class TextSettingsForm
         Me._verticalAlignmentLabel.Name = "_verticalAlignmentLabel"
         Me._verticalAlignmentLabel.Size = New System.Drawing.Size(112, 16)
         Me._verticalAlignmentLabel.TabIndex = 6
-        Me._verticalAlignmentLabel.Text = "Horizontal Alignment:"
+        Me._verticalAlignmentLabel.Text = "Vertical Alignment:"
         '
         '_horizontalAlignmentLabel
         '
@@ -101,7 +101,7 @@ Partial Class TextSettingsForm
         Me._horizontalAlignmentLabel.Name = "_horizontalAlignmentLabel"
         Me._horizontalAlignmentLabel.Size = New System.Drawing.Size(99, 16)
         Me._horizontalAlignmentLabel.TabIndex = 7
-        Me._horizontalAlignmentLabel.Text = "Vertical Alignment:"
+        Me._horizontalAlignmentLabel.Text = "Horizontal Alignment:"
         '
         '_colorButton
         '

@@ -33,11 +33,12 @@ Friend Module FormHelper
     End Function
 
     ' Answers the next ShowDialog of an open or save file dialog as a user would: once the dialog
-    ' runs, the file name is typed into it and its Open/Save button is clicked.
+    ' shows, the file name is typed into it and its Open/Save button is clicked.
     Sub AnswerFileDialog(ByVal dialog As FileDialog, ByVal fileName As String)
         Dim timer As New Timer()
         timer.Interval = 200
         AddHandler timer.Tick, Sub(sender, e)
+                                   If Not CType(GetField(dialog, "form"), Form).Visible Then Return
                                    timer.Stop()
                                    timer.Dispose()
                                    CType(GetField(dialog, "fileNameComboBox"), ComboBox).Text = fileName

@@ -6,5 +6,9 @@ Namespace My
     
     Partial Friend Class MyApplication
         
+        <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.MultiLayerImageEditor.MainForm
+        End Sub
     End Class
 End Namespace
