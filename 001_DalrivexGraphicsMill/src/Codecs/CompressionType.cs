@@ -1,7 +1,7 @@
 namespace Dalrivex.GraphicsMill.Codecs
 {
 	/// <summary>
-	/// How the pixels of a TIFF page are compressed.
+	/// How the pixels of a TIFF page, or of the picture of an SWF file (Zip or Jpeg), are compressed.
 	/// </summary>
 	public enum CompressionType
 	{
@@ -9,5 +9,10 @@ namespace Dalrivex.GraphicsMill.Codecs
 		Lzw,
 		Jpeg,
 		CcittFax4,
+
+		/// <summary>
+		/// Lossless: deflate, as ZIP files use it.
+		/// </summary>
+		Zip,
 	}
 }

@@ -17,5 +17,6 @@ namespace Dalrivex.GraphicsMill.Codecs
 		public const long Psd = 5L;
 		public const long Gif = 7L;
 		public const long Avi = 8L;
+		public const long Swf = 9L;
 	}
 }

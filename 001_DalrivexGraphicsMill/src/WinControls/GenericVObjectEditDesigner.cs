@@ -67,7 +67,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 				if (handles.Length > 0)
 					workspaceToControl.TransformPoints(handles);
 			}
-			using (Pen pen = new Pen(Color.Black))
+			using (Pen pen = new Pen(System.Drawing.Color.Black))
 			{
 				pen.DashStyle = DashStyle.Dash;
 				g.DrawPolygon(pen, frame);

@@ -143,7 +143,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 			image.SetResolution(ScreenResolution, ScreenResolution);
 			using (Graphics g = Graphics.FromImage(image))
 			{
-				g.Clear(Color.White);
+				g.Clear(System.Drawing.Color.White);
 				DrawLayers(g, new Rectangle(Point.Empty, image.Size), new ScaleMapper(scale));
 			}
 			image.SetResolution(resolution, resolution);

@@ -63,7 +63,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 		public override bool HitTest(PointF point, float precisionDelta)
 		{
 			using (GraphicsPath path = CreatePath())
-			using (Pen pen = new Pen(Color.Black, (m_pPen == null ? 0f : m_pPen.Width) + 2f * precisionDelta))
+			using (Pen pen = new Pen(System.Drawing.Color.Black, (m_pPen == null ? 0f : m_pPen.Width) + 2f * precisionDelta))
 			{
 				path.Transform(Transform);
 				return (m_pBrush != null && path.IsVisible(point)) || path.IsOutlineVisible(point, pen);
