@@ -45,7 +45,7 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
-		/// The pixels; setting it disposes the ones held before.
+		/// The pixels; setting it disposes the ones held before, or keeps them for undo.
 		/// </summary>
 		internal System.Drawing.Bitmap _GdiBitmap
 		{
@@ -56,8 +56,9 @@ namespace Dalrivex.GraphicsMill
 			set
 			{
 				if (m_pGdiBitmap != null && !ReferenceEquals(m_pGdiBitmap, value))
-					m_pGdiBitmap.Dispose();
+					RetireGdiBitmap(value != null);
 				m_pGdiBitmap = value;
+				OnChanged();
 			}
 		}
 

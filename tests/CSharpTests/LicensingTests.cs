@@ -59,6 +59,7 @@ namespace CSharpTests
 			Assert.True(AviProcessorLicenseInformationProvider.AviReaderLicenseInformation.LicenseKeyIsExpired);
 			Assert.True(AviProcessorLicenseInformationProvider.AviWriterLicenseInformation.LicenseKeyIsExpired);
 			Assert.True(MediaProcessorLicenseInformationProvider.QTReaderLicenseInformation.LicenseKeyIsExpired);
+			Assert.True(RedEyeRemovalLicenseInformationProvider.RedEyeRemovalLicenseInformation.LicenseKeyIsExpired);
 		}
 
 		[Fact]

@@ -22,6 +22,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 		{
 			SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
 			AutoScroll = true;
+			WatchBitmap(m_pBitmap);
 		}
 
 		[Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
@@ -33,7 +34,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 			}
 			set
 			{
-				m_pBitmap = value;
+				WatchBitmap(value);
 				UpdateZoom();
 			}
 		}
@@ -188,6 +189,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 					? System.Drawing.Drawing2D.InterpolationMode.HighQualityBilinear
 					: System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
 				e.Graphics.DrawImage(m_pBitmap._GdiBitmap, ImageRectangle);
+				PaintRubberband(e.Graphics);
 			}
 			finally
 			{

@@ -16,5 +16,10 @@ namespace Dalrivex.GraphicsMill.WinControls
 		/// The whole image fits the control, keeping its aspect ratio, enlarged or reduced.
 		/// </summary>
 		AspectRatioFit = 2,
+
+		/// <summary>
+		/// Another name of AspectRatioFit: the image is sized to the control.
+		/// </summary>
+		Autosize = AspectRatioFit,
 	}
 }

@@ -63,6 +63,14 @@ namespace Dalrivex.GraphicsMill.Transforms
 		{
 		}
 
+		internal RedEyeMask(float[,] mask, RedEyeBlob[] blobs)
+		{
+			m_intWidth = mask.GetLength(0);
+			m_intHeight = mask.GetLength(1);
+			m_pMask = mask;
+			m_pBlobs = blobs;
+		}
+
 		public float[,] Mask
 		{
 			get
@@ -378,6 +386,11 @@ namespace Dalrivex.GraphicsMill.Transforms
 	public enum RedEyeRemovalMode
 	{	
 		Manual,
-		Semiautomatic
+		Semiautomatic,
+
+		/// <summary>
+		/// Another name of Semiautomatic.
+		/// </summary>
+		Auto = Semiautomatic
 	}
 }
