@@ -14,11 +14,6 @@ namespace Dalrivex.GraphicsMill
 		private readonly Stack<System.Drawing.Bitmap> m_pRedoSteps = new Stack<System.Drawing.Bitmap>();
 
 		/// <summary>
-		/// Raised after the pixels have been replaced, on the thread that replaced them.
-		/// </summary>
-		internal event EventHandler Changed;
-
-		/// <summary>
 		/// Turning it off clears the history.
 		/// </summary>
 		public bool UndoRedoEnabled
@@ -93,7 +88,7 @@ namespace Dalrivex.GraphicsMill
 			{
 				Unlock();
 			}
-			OnChanged();
+			OnChanged(new BitmapChangedEventArgs());
 		}
 
 		/// <summary>
@@ -111,13 +106,6 @@ namespace Dalrivex.GraphicsMill
 			foreach (System.Drawing.Bitmap step in m_pRedoSteps)
 				step.Dispose();
 			m_pRedoSteps.Clear();
-		}
-
-		private void OnChanged()
-		{
-			EventHandler handler = Changed;
-			if (handler != null)
-				handler(this, EventArgs.Empty);
 		}
 	}
 }

@@ -1,36 +1,25 @@
 ''' <summary>
-''' A slider under a caption that shows the control's Text, the value and its unit, for example
-''' "Sensitivity: 12".
+''' A slider under a caption that shows its text, value and unit, such as "Spread: 10 pixels".
 ''' </summary>
 Public Class TrackBarText
     Inherits System.Windows.Forms.UserControl
 
-    Private WithEvents _trackBar As New System.Windows.Forms.TrackBar
-    Private _label As New System.Windows.Forms.Label
+    Private WithEvents _trackBar As New TrackBar
+    Private _label As New Label
     Private _unit As String = ""
 
     Public Event ValueChanged As EventHandler
 
     Public Sub New()
-        _label.Dock = System.Windows.Forms.DockStyle.Top
+        MyBase.New()
+        _label.Dock = DockStyle.Top
         _label.Height = 16
-        _trackBar.Dock = System.Windows.Forms.DockStyle.Fill
+        _trackBar.Dock = DockStyle.Fill
         Controls.Add(_trackBar)
         Controls.Add(_label)
-        Size = New System.Drawing.Size(170, 56)
+        Size = New Size(260, 64)
         UpdateCaption()
     End Sub
-
-    <System.ComponentModel.Browsable(True)> _
-    Public Overrides Property Text() As String
-        Get
-            Return MyBase.Text
-        End Get
-        Set(ByVal Value As String)
-            MyBase.Text = Value
-            UpdateCaption()
-        End Set
-    End Property
 
     Public Property Minimum() As Integer
         Get
@@ -41,9 +30,6 @@ Public Class TrackBarText
         End Set
     End Property
 
-    ''' <summary>
-    ''' A maximum below the value brings the value down to it.
-    ''' </summary>
     Public Property Maximum() As Integer
         Get
             Return _trackBar.Maximum
@@ -82,7 +68,20 @@ Public Class TrackBarText
     End Property
 
     ''' <summary>
-    ''' True while the slider inside has the focus.
+    ''' The caption, before the value.
+    ''' </summary>
+    Public Overrides Property Text() As String
+        Get
+            Return MyBase.Text
+        End Get
+        Set(ByVal Value As String)
+            MyBase.Text = Value
+            UpdateCaption()
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' True while the user is on the slider.
     ''' </summary>
     Public Shadows ReadOnly Property Focused() As Boolean
         Get
@@ -90,13 +89,13 @@ Public Class TrackBarText
         End Get
     End Property
 
-    Private Sub UpdateCaption()
-        _label.Text = (Text & " " & _trackBar.Value & " " & _unit).Trim()
-    End Sub
-
     Private Sub _trackBar_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles _trackBar.ValueChanged
         UpdateCaption()
         RaiseEvent ValueChanged(Me, e)
+    End Sub
+
+    Private Sub UpdateCaption()
+        _label.Text = (Text & " " & Value & " " & _unit).Trim()
     End Sub
 
 End Class

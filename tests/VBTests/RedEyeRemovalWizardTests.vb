@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Dalrivex.GraphicsMill.WinControls
 Imports RedEyeRemovalWizard
 
@@ -29,7 +28,7 @@ Public Class RedEyeRemovalWizardTests
 
     ' The form as its constructor leaves it once the licence check has passed.
     Private Shared Function OpenWizard() As WizardForm
-        Dim form As WizardForm = CreateBehindLicenceCheck(Of WizardForm)(Sub(f) GetType(WizardForm).GetField("_stepForms", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, New UserControl(2) {}))
+        Dim form As WizardForm = CreateBehindLicenceCheck(Of WizardForm)(Sub(f) SetField(f, "_stepForms", New UserControl(2) {}))
         CallMethod(form, "InitializeSample")
         form.Show()
         Return form
@@ -53,29 +52,20 @@ Public Class RedEyeRemovalWizardTests
         Return button
     End Function
 
-    ' Clicks the button and answers the dialogs it opens: the step's file dialog gets the file
-    ' name and is accepted; a message box is read and closed. Returns the messages. Each dialog is
-    ' left a second first, for a file dialog that is accepted while it still lists its folder
-    ' never closes.
+    ' Clicks the button, whose handler shows the step's file dialog: the dialog opens in the
+    ' pictures' folder and gets the file name. Returns the texts of the message boxes shown
+    ' meanwhile, each closed.
     Private Shared Function Answering(ByVal fileName As String, ByVal owner As Control, ByVal buttonName As String, ByVal dialogName As String) As List(Of String)
-        CType(GetField(owner, dialogName), FileDialog).InitialDirectory = Folder
+        Dim dialog As FileDialog = CType(GetField(owner, dialogName), FileDialog)
+        dialog.InitialDirectory = Folder
+        AnswerFileDialog(dialog, fileName)
         Dim messages As New List(Of String)
-        Dim ticks As Integer = 0
         Using timer As New Timer()
-            timer.Interval = 250
+            timer.Interval = 100
             AddHandler timer.Tick, Sub()
-                                       ticks += 1
-                                       If ticks < 4 Then Return
-                                       ticks = 0
-                                       For Each dialog As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                           Dim controls As Control() = dialog.Controls.Cast(Of Control)().ToArray()
-                                           If dialog.GetType().Name = "MessageBoxForm" Then
-                                               messages.Add(CStr(GetField(dialog, "msgbox_text")))
-                                               dialog.Close()
-                                           ElseIf dialog.GetType().Name = "DialogForm" Then
-                                               controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
-                                               controls.OfType(Of Button)().First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
-                                           End If
+                                       For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
+                                           messages.Add(CStr(GetField(box, "msgbox_text")))
+                                           box.Close()
                                        Next
                                    End Sub
             timer.Start()

@@ -1,22 +1,15 @@
-using System;
-
 namespace Dalrivex.GraphicsMill.Transforms
 {
-	public abstract partial class BitmapTransform : IDisposable
+	public abstract partial class BitmapTransform
 	{
-		public void Dispose()
-		{
-			Dispose(true);
-			GC.SuppressFinalize(this);
-		}
-
 		/// <summary>
 		/// Aborts a run that is still going.
 		/// </summary>
-		protected internal virtual void Dispose(bool disposing)
+		protected internal override void Dispose(bool disposing)
 		{
 			if (disposing)
 				Abort();
+			base.Dispose(disposing);
 		}
 	}
 }

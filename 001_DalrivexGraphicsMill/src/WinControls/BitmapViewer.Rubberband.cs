@@ -6,8 +6,7 @@ using System.Windows.Forms;
 namespace Dalrivex.GraphicsMill.WinControls
 {
 	/// <summary>
-	/// The viewer's rubberband, its mouse events in bitmap pixels, and its repaint when the shown
-	/// Bitmap's pixels change.
+	/// The viewer's rubberband, and its mouse events in bitmap pixels.
 	/// </summary>
 	public partial class BitmapViewer
 	{
@@ -57,34 +56,17 @@ namespace Dalrivex.GraphicsMill.WinControls
 			}
 		}
 
-		private void WatchBitmap(Bitmap bitmap)
-		{
-			if (m_pBitmap != null)
-				m_pBitmap.Changed -= OnBitmapChanged;
-			m_pBitmap = bitmap;
-			if (bitmap != null)
-				bitmap.Changed += OnBitmapChanged;
-		}
-
-		private void OnBitmapChanged(object sender, EventArgs e)
-		{
-			if (!IsHandleCreated)
-				return;
-			if (InvokeRequired)
-				BeginInvoke(new MethodInvoker(UpdateZoom));
-			else
-				UpdateZoom();
-		}
-
 		private void PaintRubberband(Graphics graphics)
 		{
 			if (m_pRubberband != null)
 				m_pRubberband.Paint(graphics);
 		}
 
-		protected override void OnMouseDown(System.Windows.Forms.MouseEventArgs e)
+		/// <summary>
+		/// Raises WorkspaceMouseDown, and hands a left press to the rubberband.
+		/// </summary>
+		private void OnWorkspaceMouseDown(System.Windows.Forms.MouseEventArgs e)
 		{
-			base.OnMouseDown(e);
 			if (!HasImage)
 				return;
 			PointF point = ControlToWorkspace(e.Location);
@@ -93,20 +75,6 @@ namespace Dalrivex.GraphicsMill.WinControls
 				handler(this, new MouseEventArgs(e.Button, point.X, point.Y));
 			if (m_pRubberband != null && e.Button == MouseButtons.Left)
 				m_pRubberband.MouseDown(e.Location);
-		}
-
-		protected override void OnMouseMove(System.Windows.Forms.MouseEventArgs e)
-		{
-			base.OnMouseMove(e);
-			if (m_pRubberband != null)
-				m_pRubberband.MouseMove(e.Location);
-		}
-
-		protected override void OnMouseUp(System.Windows.Forms.MouseEventArgs e)
-		{
-			base.OnMouseUp(e);
-			if (m_pRubberband != null)
-				m_pRubberband.MouseUp();
 		}
 	}
 }

@@ -17,12 +17,14 @@ namespace Dalrivex.GraphicsMill.WinControls
 		private float m_fltMaxZoom = 32f;
 		private ZoomMode m_enuZoomMode = ZoomMode.None;
 		private Cursor m_pDefaultCursor = Cursors.Default;
+		private ZoomQuality m_enuZoomQuality = ZoomQuality.Normal;
+		private Navigator m_pNavigator;
 
 		public BitmapViewer()
 		{
 			SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
 			AutoScroll = true;
-			WatchBitmap(m_pBitmap);
+			WatchBitmap(null, m_pBitmap);
 		}
 
 		[Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
@@ -34,7 +36,8 @@ namespace Dalrivex.GraphicsMill.WinControls
 			}
 			set
 			{
-				WatchBitmap(value);
+				WatchBitmap(m_pBitmap, value);
+				m_pBitmap = value;
 				UpdateZoom();
 			}
 		}
@@ -91,6 +94,60 @@ namespace Dalrivex.GraphicsMill.WinControls
 			}
 		}
 
+		public ZoomQuality ZoomQuality
+		{
+			get
+			{
+				return m_enuZoomQuality;
+			}
+			set
+			{
+				m_enuZoomQuality = value;
+				Invalidate();
+			}
+		}
+
+		/// <summary>
+		/// Handles the mouse over the image (pan, zoom ...); null for none.
+		/// </summary>
+		public Navigator Navigator
+		{
+			get
+			{
+				return m_pNavigator;
+			}
+			set
+			{
+				m_pNavigator = value;
+			}
+		}
+
+		protected override void OnMouseDown(System.Windows.Forms.MouseEventArgs e)
+		{
+			base.OnMouseDown(e);
+			OnWorkspaceMouseDown(e);
+			if (m_pNavigator != null)
+				m_pNavigator.OnMouseDown(this, e);
+		}
+
+		protected override void OnMouseMove(System.Windows.Forms.MouseEventArgs e)
+		{
+			base.OnMouseMove(e);
+			if (m_pRubberband != null)
+				m_pRubberband.MouseMove(e.Location);
+			if (m_pNavigator != null)
+				m_pNavigator.OnMouseMove(this, e);
+		}
+
+		protected override void OnMouseUp(System.Windows.Forms.MouseEventArgs e)
+		{
+			base.OnMouseUp(e);
+			if (m_pRubberband != null)
+				m_pRubberband.MouseUp();
+			if (m_pNavigator != null)
+				m_pNavigator.OnMouseUp(this, e);
+		}
+
 		/// <summary>
 		/// The point of the zoomed image shown at the control's top left corner.
 		/// </summary>
@@ -135,7 +192,11 @@ namespace Dalrivex.GraphicsMill.WinControls
 			if (HasImage && m_enuZoomMode != ZoomMode.None)
 			{
 				float fit = Math.Min((float)ClientSize.Width / m_pBitmap.Width, (float)ClientSize.Height / m_pBitmap.Height);
-				if (m_enuZoomMode == ZoomMode.BestFit)
+				if (m_enuZoomMode == ZoomMode.FitToWidth)
+					fit = (float)ClientSize.Width / m_pBitmap.Width;
+				else if (m_enuZoomMode == ZoomMode.FitToHeight)
+					fit = (float)ClientSize.Height / m_pBitmap.Height;
+				else if (m_enuZoomMode == ZoomMode.BestFit)
 					fit = Math.Min(1f, fit);
 				if (fit > 0f)
 				{
@@ -148,7 +209,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 
 		private void UpdateLayout()
 		{
-			AutoScrollMinSize = HasImage && m_enuZoomMode == ZoomMode.None
+			AutoScrollMinSize = HasImage && m_enuZoomMode != ZoomMode.BestFit && m_enuZoomMode != ZoomMode.AspectRatioFit
 				? new Size((int)Math.Ceiling(m_pBitmap.Width * m_fltZoom), (int)Math.Ceiling(m_pBitmap.Height * m_fltZoom))
 				: Size.Empty;
 			Invalidate();
@@ -185,10 +246,10 @@ namespace Dalrivex.GraphicsMill.WinControls
 			m_pBitmap.Lock();
 			try
 			{
-				e.Graphics.InterpolationMode = m_fltZoom < 1f
-					? System.Drawing.Drawing2D.InterpolationMode.HighQualityBilinear
-					: System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
-				e.Graphics.DrawImage(m_pBitmap._GdiBitmap, ImageRectangle);
+				e.Graphics.InterpolationMode = m_enuZoomQuality == ZoomQuality.HighQuality
+					? System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
+					: m_fltZoom < 1f ? System.Drawing.Drawing2D.InterpolationMode.Bilinear : System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
+				e.Graphics.DrawImage(DisplayBitmap, ImageRectangle);
 				PaintRubberband(e.Graphics);
 			}
 			finally

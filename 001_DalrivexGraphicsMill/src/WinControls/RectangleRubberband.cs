@@ -19,7 +19,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 		private bool m_blnMovable = true;
 		private bool m_blnErasable = true;
 		private ResizeMode m_enuResizeMode = ResizeMode.None;
-		private Color m_objMaskColor = Color.Transparent;
+		private System.Drawing.Color m_objMaskColor = System.Drawing.Color.Transparent;
 		internal BitmapViewer m_pViewer;
 
 		private bool m_blnMoving;
@@ -78,7 +78,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 			}
 		}
 
-		public Color MaskColor
+		public System.Drawing.Color MaskColor
 		{
 			get
 			{
@@ -116,7 +116,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 			}
 			if (m_objRectangle.IsEmpty)
 				return;
-			using (Pen dashes = new Pen(Color.White))
+			using (Pen dashes = new Pen(System.Drawing.Color.White))
 			{
 				dashes.DashStyle = DashStyle.Dash;
 				graphics.DrawRectangle(Pens.Black, outline);

@@ -18,6 +18,21 @@ namespace Dalrivex.GraphicsMill.WinControls
 		AspectRatioFit = 2,
 
 		/// <summary>
+		/// The image's width fills the control.
+		/// </summary>
+		FitToWidth = 3,
+
+		/// <summary>
+		/// The image's height fills the control.
+		/// </summary>
+		FitToHeight = 4,
+
+		/// <summary>
+		/// Another name of BestFit.
+		/// </summary>
+		ThumbnailView = BestFit,
+
+		/// <summary>
 		/// Another name of AspectRatioFit: the image is sized to the control.
 		/// </summary>
 		Autosize = AspectRatioFit,
