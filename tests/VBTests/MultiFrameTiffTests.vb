@@ -163,9 +163,9 @@ Public Class MultiFrameTiffTests
                                     zoom.SelectedIndex = 1
                                     Assert.Equal(2.0F, viewer.Zoom)
                                     ' Dragging the picture with the pan navigator scrolls it.
-                                    CallMethod(viewer, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 300, 300, 0))
-                                    CallMethod(viewer, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 200, 250, 0))
-                                    CallMethod(viewer, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 200, 250, 0))
+                                    CallMethod(viewer, "OnMouseDown", New System.Windows.Forms.MouseEventArgs(MouseButtons.Left, 1, 300, 300, 0))
+                                    CallMethod(viewer, "OnMouseMove", New System.Windows.Forms.MouseEventArgs(MouseButtons.Left, 0, 200, 250, 0))
+                                    CallMethod(viewer, "OnMouseUp", New System.Windows.Forms.MouseEventArgs(MouseButtons.Left, 1, 200, 250, 0))
                                     Assert.Equal(New Point(100, 50), viewer.ScrollingPosition)
                                     zoom.SelectedIndex = 9
                                     Assert.True(viewer.Zoom < 1.0F)

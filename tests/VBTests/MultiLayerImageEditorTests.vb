@@ -37,9 +37,9 @@ Public Class MultiLayerImageEditorTests
     End Sub
 
     Private Shared Sub Drag(ByVal form As MainForm, ByVal fromX As Integer, ByVal fromY As Integer, ByVal toX As Integer, ByVal toY As Integer)
-        CallMethod(Viewer(form), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, fromX, fromY, 0))
-        CallMethod(Viewer(form), "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, toX, toY, 0))
-        CallMethod(Viewer(form), "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, toX, toY, 0))
+        CallMethod(Viewer(form), "OnMouseDown", New System.Windows.Forms.MouseEventArgs(MouseButtons.Left, 1, fromX, fromY, 0))
+        CallMethod(Viewer(form), "OnMouseMove", New System.Windows.Forms.MouseEventArgs(MouseButtons.Left, 0, toX, toY, 0))
+        CallMethod(Viewer(form), "OnMouseUp", New System.Windows.Forms.MouseEventArgs(MouseButtons.Left, 1, toX, toY, 0))
     End Sub
 
     Private Shared Function Pixel(ByVal form As MainForm, ByVal x As Integer, ByVal y As Integer) As Integer

@@ -122,23 +122,28 @@ namespace Dalrivex.GraphicsMill.WinControls
 			}
 		}
 
-		protected override void OnMouseDown(MouseEventArgs e)
+		protected override void OnMouseDown(System.Windows.Forms.MouseEventArgs e)
 		{
 			base.OnMouseDown(e);
+			OnWorkspaceMouseDown(e);
 			if (m_pNavigator != null)
 				m_pNavigator.OnMouseDown(this, e);
 		}
 
-		protected override void OnMouseMove(MouseEventArgs e)
+		protected override void OnMouseMove(System.Windows.Forms.MouseEventArgs e)
 		{
 			base.OnMouseMove(e);
+			if (m_pRubberband != null)
+				m_pRubberband.MouseMove(e.Location);
 			if (m_pNavigator != null)
 				m_pNavigator.OnMouseMove(this, e);
 		}
 
-		protected override void OnMouseUp(MouseEventArgs e)
+		protected override void OnMouseUp(System.Windows.Forms.MouseEventArgs e)
 		{
 			base.OnMouseUp(e);
+			if (m_pRubberband != null)
+				m_pRubberband.MouseUp();
 			if (m_pNavigator != null)
 				m_pNavigator.OnMouseUp(this, e);
 		}
@@ -245,6 +250,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 					? System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
 					: m_fltZoom < 1f ? System.Drawing.Drawing2D.InterpolationMode.Bilinear : System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
 				e.Graphics.DrawImage(DisplayBitmap, ImageRectangle);
+				PaintRubberband(e.Graphics);
 			}
 			finally
 			{

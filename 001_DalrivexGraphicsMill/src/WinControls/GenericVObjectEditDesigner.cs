@@ -80,7 +80,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 			}
 		}
 
-		public bool NotifyMouseDown(MouseEventArgs e)
+		public bool NotifyMouseDown(System.Windows.Forms.MouseEventArgs e)
 		{
 			if (e.Button != MouseButtons.Left)
 				return false;
@@ -105,7 +105,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 			return true;
 		}
 
-		public bool NotifyMouseMove(MouseEventArgs e)
+		public bool NotifyMouseMove(System.Windows.Forms.MouseEventArgs e)
 		{
 			if (!m_bDragging)
 				return false;
@@ -117,7 +117,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 			return true;
 		}
 
-		public bool NotifyMouseUp(MouseEventArgs e)
+		public bool NotifyMouseUp(System.Windows.Forms.MouseEventArgs e)
 		{
 			bool wasDragging = m_bDragging;
 			m_bDragging = false;

@@ -39,11 +39,11 @@ namespace Dalrivex.GraphicsMill.WinControls
 
 		bool NotifyMouseDoubleClick(EventArgs e);
 
-		bool NotifyMouseDown(MouseEventArgs e);
+		bool NotifyMouseDown(System.Windows.Forms.MouseEventArgs e);
 
-		bool NotifyMouseMove(MouseEventArgs e);
+		bool NotifyMouseMove(System.Windows.Forms.MouseEventArgs e);
 
-		bool NotifyMouseUp(MouseEventArgs e);
+		bool NotifyMouseUp(System.Windows.Forms.MouseEventArgs e);
 
 		/// <summary>
 		/// Reads the host's settings again.

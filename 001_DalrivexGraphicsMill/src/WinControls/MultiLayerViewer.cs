@@ -168,7 +168,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 			m_pCurrentDesigner.Draw(e.Graphics);
 		}
 
-		protected override void OnMouseDown(MouseEventArgs e)
+		protected override void OnMouseDown(System.Windows.Forms.MouseEventArgs e)
 		{
 			Focus();
 			if (m_pCurrentDesigner.NotifyMouseDown(e))
@@ -176,14 +176,14 @@ namespace Dalrivex.GraphicsMill.WinControls
 			base.OnMouseDown(e);
 		}
 
-		protected override void OnMouseMove(MouseEventArgs e)
+		protected override void OnMouseMove(System.Windows.Forms.MouseEventArgs e)
 		{
 			if (m_pCurrentDesigner.NotifyMouseMove(e))
 				Invalidate();
 			base.OnMouseMove(e);
 		}
 
-		protected override void OnMouseUp(MouseEventArgs e)
+		protected override void OnMouseUp(System.Windows.Forms.MouseEventArgs e)
 		{
 			if (m_pCurrentDesigner.NotifyMouseUp(e))
 				Invalidate();

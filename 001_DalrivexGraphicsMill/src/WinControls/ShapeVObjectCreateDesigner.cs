@@ -50,7 +50,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 		{
 		}
 
-		public bool NotifyMouseDown(MouseEventArgs e)
+		public bool NotifyMouseDown(System.Windows.Forms.MouseEventArgs e)
 		{
 			if (e.Button != MouseButtons.Left || m_bDragging)
 				return false;
@@ -61,7 +61,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 			return true;
 		}
 
-		public bool NotifyMouseMove(MouseEventArgs e)
+		public bool NotifyMouseMove(System.Windows.Forms.MouseEventArgs e)
 		{
 			if (!m_bDragging)
 				return false;
@@ -69,7 +69,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 			return true;
 		}
 
-		public bool NotifyMouseUp(MouseEventArgs e)
+		public bool NotifyMouseUp(System.Windows.Forms.MouseEventArgs e)
 		{
 			if (!m_bDragging)
 				return false;

@@ -31,5 +31,10 @@ namespace Dalrivex.GraphicsMill.WinControls
 		/// Another name of BestFit.
 		/// </summary>
 		ThumbnailView = BestFit,
+
+		/// <summary>
+		/// Another name of AspectRatioFit: the image is sized to the control.
+		/// </summary>
+		Autosize = AspectRatioFit,
 	}
 }
