@@ -78,6 +78,7 @@ namespace Dalrivex.GraphicsMill
 			{
 				Unlock();
 			}
+			OnChanged(BitmapChange.Pixels);
 		}
 
 		internal static System.Drawing.Bitmap LoadGdiBitmap(Stream stream)

@@ -5,7 +5,7 @@ namespace Dalrivex.GraphicsMill
 	/// <summary>
 	/// The locked pixels of a Bitmap: Scan0 points at the first row, rows are Stride bytes apart.
 	/// </summary>
-	public class BitmapData
+	public partial class BitmapData
 	{
 		internal readonly System.Drawing.Imaging.BitmapData m_pGdiData;
 		private readonly PixelFormat m_enuPixelFormat;

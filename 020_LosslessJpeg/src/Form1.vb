@@ -497,6 +497,30 @@ Partial Public Class Form1
         Return rect
     End Function
     ''' <summary>
+    ''' Snaps the selection to the JPEG blocks while it is drawn or moved. A drawn selection grows
+    ''' to the blocks it touches. The rubberband moves its rectangle by the distance dragged since
+    ''' the last change, so a change that keeps the size is a move: the selection keeps its size and
+    ''' goes to the block under the place where the move began plus the whole distance dragged, so
+    ''' that drags shorter than a block add up.
+    ''' </summary>
+    Private Sub rubberband_Changing(ByVal sender As Object, ByVal e As RectangleEventArgs)
+        _moveSelection = _movePreviousSelection.Width > 0 AndAlso e.Rectangle.Size = _movePreviousSelection.Size
+        If _moveSelection Then
+            _moveXOffset += e.Rectangle.X - _movePreviousSelection.X
+            _moveYOffset += e.Rectangle.Y - _movePreviousSelection.Y
+            ' The block under the moved top left corner, kept inside the image
+            Dim corner As New Rectangle(Math.Min(Math.Max(_moveFirstSelection.X + _moveXOffset, 0), _bitmapViewer.Bitmap.Width - 1), _
+                Math.Min(Math.Max(_moveFirstSelection.Y + _moveYOffset, 0), _bitmapViewer.Bitmap.Height - 1), 1, 1)
+            e.Rectangle = New Rectangle(ToJpegSampleSize(corner).Location, _moveFirstSelection.Size)
+        Else
+            _moveFirstSelection = ToJpegSampleSize(e.Rectangle)
+            _moveXOffset = 0
+            _moveYOffset = 0
+            e.Rectangle = _moveFirstSelection
+        End If
+        _movePreviousSelection = e.Rectangle
+    End Sub
+    ''' <summary>
     ''' Rebuilds the file from the unmodified JPEG data. Each applied step's area is cropped from
     ''' the current bitmap and patched in, so only those blocks are re-encoded. Each pass writes a
     ''' new stream that feeds the next pass.
@@ -573,6 +597,12 @@ Partial Public Class Form1
 
         ' Destroy bitmap
         _bitmapViewer.Bitmap = New Dalrivex.GraphicsMill.Bitmap()
+        ' The new bitmap keeps the history and the handlers that the old one had
+        _bitmapViewer.Bitmap.UndoRedoEnabled = True
+        _bitmapViewer.Bitmap.MaxUndoStepCount = 5
+        AddHandler _bitmapViewer.Bitmap.Changed, AddressOf bitmap_Changed
+        AddHandler _bitmapViewer.Bitmap.Redone, AddressOf bitmap_Redo
+        AddHandler _bitmapViewer.Bitmap.Undone, AddressOf bitmap_Undo
 
         If Not IsNothing(bitmap) Then
             bitmap.Dispose()

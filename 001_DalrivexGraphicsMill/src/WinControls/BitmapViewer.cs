@@ -24,6 +24,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 		{
 			SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
 			AutoScroll = true;
+			m_pBitmap.Changed += OnBitmapChanged;
 		}
 
 		[Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
@@ -35,7 +36,11 @@ namespace Dalrivex.GraphicsMill.WinControls
 			}
 			set
 			{
+				if (m_pBitmap != null)
+					m_pBitmap.Changed -= OnBitmapChanged;
 				m_pBitmap = value;
+				if (m_pBitmap != null)
+					m_pBitmap.Changed += OnBitmapChanged;
 				UpdateZoom();
 			}
 		}
@@ -52,6 +57,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 					throw new ArgumentOutOfRangeException("value");
 				m_fltZoom = Math.Max(m_fltMinZoom, Math.Min(m_fltMaxZoom, value));
 				UpdateLayout();
+				OnZoomed(EventArgs.Empty);
 			}
 		}
 
@@ -125,6 +131,8 @@ namespace Dalrivex.GraphicsMill.WinControls
 			base.OnMouseDown(e);
 			if (m_pNavigator != null)
 				m_pNavigator.OnMouseDown(this, e);
+			if (m_pRubberband != null)
+				m_pRubberband.OnMouseDown(this, e);
 		}
 
 		protected override void OnMouseMove(MouseEventArgs e)
@@ -132,6 +140,8 @@ namespace Dalrivex.GraphicsMill.WinControls
 			base.OnMouseMove(e);
 			if (m_pNavigator != null)
 				m_pNavigator.OnMouseMove(this, e);
+			if (m_pRubberband != null)
+				m_pRubberband.OnMouseMove(this, e);
 		}
 
 		protected override void OnMouseUp(MouseEventArgs e)
@@ -139,6 +149,8 @@ namespace Dalrivex.GraphicsMill.WinControls
 			base.OnMouseUp(e);
 			if (m_pNavigator != null)
 				m_pNavigator.OnMouseUp(this, e);
+			if (m_pRubberband != null)
+				m_pRubberband.OnMouseUp(this, e);
 		}
 
 		/// <summary>
@@ -248,6 +260,8 @@ namespace Dalrivex.GraphicsMill.WinControls
 			{
 				m_pBitmap.Unlock();
 			}
+			if (m_pRubberband != null)
+				m_pRubberband.Paint(this, e.Graphics);
 		}
 	}
 }
