@@ -41,11 +41,23 @@ Friend Module FormHelper
     End Function
 
     ' Answers the next ShowDialog of an open or save file dialog as a user would: once the dialog
-    ' runs, the file name is typed into it and its Open/Save button is clicked.
+    ' shows, the file name is typed into it and its Open/Save button is clicked. Mono's dialog lists
+    ' its folder and makes thumbnails of the pictures on threads that wait on the dialog, and a click
+    ' meanwhile deadlocks: the click waits until the listing is done and the thumbnails are stopped.
     Sub AnswerFileDialog(ByVal dialog As FileDialog, ByVal fileName As String)
         Dim timer As New Timer()
+        Dim stopped As Object = Nothing
         timer.Interval = 200
         AddHandler timer.Tick, Sub(sender, e)
+                                   Dim view As Object = GetField(dialog, "mwfFileView")
+                                   Dim listing As Threading.Thread = CType(GetField(GetField(view, "vfs"), "worker"), Threading.Thread)
+                                   Dim thumbnails As Object = GetField(view, "thumbCreator")
+                                   If Not CType(GetField(dialog, "form"), Form).Visible OrElse (listing IsNot Nothing AndAlso listing.IsAlive) Then Return
+                                   If thumbnails IsNot Nothing AndAlso thumbnails IsNot stopped Then
+                                       SetField(thumbnails, "stopped", True)
+                                       stopped = thumbnails
+                                       Return
+                                   End If
                                    timer.Stop()
                                    timer.Dispose()
                                    CType(GetField(dialog, "fileNameComboBox"), ComboBox).Text = fileName

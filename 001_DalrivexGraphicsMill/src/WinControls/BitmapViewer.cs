@@ -22,7 +22,9 @@ namespace Dalrivex.GraphicsMill.WinControls
 
 		public BitmapViewer()
 		{
-			SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
+			// Not double-buffered: under Mono a double-buffered scrolling control shows nothing once
+			// its painting reaches under the scroll bars.
+			SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
 			AutoScroll = true;
 			m_pBitmap.Changed += OnBitmapChanged;
 		}
