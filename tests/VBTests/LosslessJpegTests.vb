@@ -7,7 +7,7 @@ Public Class LosslessJpegTests
     ' A 640x480 JPEG whose colours change from pixel to pixel, as GDI+ writes it (16-pixel blocks).
     ' It is larger than the viewer, so the viewer's points are the image's pixels.
     Private Shared Function PatternJpeg() As String
-        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".jpg")
+        Dim path As String = NewFile(".jpg")
         Using picture As New System.Drawing.Bitmap(640, 480, Imaging.PixelFormat.Format24bppRgb)
             Dim data As Imaging.BitmapData = picture.LockBits(New Rectangle(0, 0, 640, 480), Imaging.ImageLockMode.WriteOnly, picture.PixelFormat)
             Dim bytes(data.Stride * 480 - 1) As Byte
@@ -21,8 +21,14 @@ Public Class LosslessJpegTests
         Return path
     End Function
 
+    ' A new name in a folder of these tests' own, which the file dialogs list quickly.
+    Private Shared Function NewFile(ByVal extension As String) As String
+        Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "LosslessJpegTests")).FullName
+        Return IO.Path.Combine(folder, Guid.NewGuid().ToString("N") & extension)
+    End Function
+
     ' Form1 behind its licence check (its field initialisers, and what its constructor does after
-    ' InitializeComponent), with the file opened through the Open button.
+    ' InitializeComponent), with the file, if any, opened as the Open button does after its dialog.
     Private Shared Function OpenForm(ByVal fileName As String) As Form1
         Dim form As Form1 = CreateBehindLicenceCheck(Of Form1)(
             Sub(f)
@@ -36,10 +42,15 @@ Public Class LosslessJpegTests
         CallMethod(form, "InitializeForm")
         AddHandler Rubberband(form).RectangleChanging, CType([Delegate].CreateDelegate(GetType(RectangleEventHandler), form, "rubberband_Changing"), RectangleEventHandler)
         form.Show()
-        AnswerFileDialog(CType(GetField(form, "_openFileDialog"), FileDialog), fileName)
-        Click(form, "_openToolStripButton")
+        If fileName IsNot Nothing Then CallMethod(form, "OpenFile", fileName)
         Return form
     End Function
+
+    ' The Open button, its file dialog answered with the file.
+    Private Shared Sub OpenThroughDialog(ByVal form As Form1, ByVal fileName As String)
+        AnswerFileDialog(CType(GetField(form, "_openFileDialog"), FileDialog), fileName)
+        Click(form, "_openToolStripButton")
+    End Sub
 
     ' Answers the next window of that type (a dialog, or a MessageBoxForm) once it shows, and again
     ' until it has gone.
@@ -88,7 +99,8 @@ Public Class LosslessJpegTests
     <Fact>
     Public Sub OpenShowsTheJpeg()
         Dim file As String = PatternJpeg()
-        Using form As Form1 = OpenForm(file), original As New System.Drawing.Bitmap(file)
+        Using form As Form1 = OpenForm(Nothing), original As New System.Drawing.Bitmap(file)
+            OpenThroughDialog(form, file)
             Assert.Equal(original.GetPixel(50, 40), PixelOf(Viewer(form).Bitmap, 50, 40))
             Assert.True(CType(GetField(form, "_saveToolStripButton"), ToolStripItem).Enabled)
         End Using
@@ -175,7 +187,7 @@ Public Class LosslessJpegTests
             Dim message As String = Nothing
             AnswerWindow("MessageBoxForm", Sub(window)
                                                message = CStr(GetField(window, "msgbox_text"))
-                                               window.Close()
+                                               CType(GetField(window, "buttons"), Button())(0).PerformClick()
                                            End Sub)
             box.Text = "5000%"
             CallMethod(form, "comboBoxZoom_KeyPress", box, New KeyPressEventArgs(ChrW(13)))
@@ -188,7 +200,7 @@ Public Class LosslessJpegTests
     <Fact>
     Public Sub SaveWritesTheMosaicAndKeepsTheOtherBlocks()
         Dim file As String = PatternJpeg()
-        Dim saved As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".jpg")
+        Dim saved As String = NewFile(".jpg")
         Using form As Form1 = OpenForm(file)
             MosaicAt(form)
             Using mosaic As System.Drawing.Bitmap = Viewer(form).Bitmap.ToGdiplusBitmap()
@@ -228,7 +240,7 @@ Public Class LosslessJpegTests
             Dim shown As String = Nothing
             AnswerWindow("About", Sub(window)
                                       shown = window.GetType().FullName
-                                      window.Close()
+                                      CType(GetField(window, "buttonOK"), Button).PerformClick()
                                   End Sub)
             Click(form, "_aboutAboutMenuItem")
             Assert.Equal("LosslessJpeg.About", shown)
@@ -244,9 +256,12 @@ Public Class LosslessJpegTests
         Dim message As String = Nothing
         AnswerWindow("MessageBoxForm", Sub(window)
                                            message = CStr(GetField(window, "msgbox_text"))
-                                           window.Close()
+                                           CType(GetField(window, "buttons"), Button())(0).PerformClick()
                                        End Sub)
-        Using form As Form1 = OpenForm(SolidImageFile(40, 30, Color.Red, ".png"))
+        Dim png As String = NewFile(".png")
+        IO.File.Move(SolidImageFile(40, 30, Color.Red, ".png"), png)
+        Using form As Form1 = OpenForm(Nothing)
+            OpenThroughDialog(form, png)
             Assert.Contains("not supported", message)
             Assert.True(Viewer(form).Bitmap.IsEmpty)
             Assert.False(CType(GetField(form, "_saveToolStripButton"), ToolStripItem).Enabled)
