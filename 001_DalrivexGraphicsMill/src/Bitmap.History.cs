@@ -15,7 +15,6 @@ namespace Dalrivex.GraphicsMill
 		private readonly List<System.Drawing.Bitmap> m_pUndoSteps = new List<System.Drawing.Bitmap>();
 		private readonly List<System.Drawing.Bitmap> m_pRedoSteps = new List<System.Drawing.Bitmap>();
 
-		public event BitmapChangedEventHandler Changed;
 		public event EventHandler Undone;
 		public event EventHandler Redone;
 
@@ -94,7 +93,7 @@ namespace Dalrivex.GraphicsMill
 				while (m_pRedoSteps.Count > 0)
 					RemoveStep(m_pRedoSteps, 0);
 			}
-			OnChanged(BitmapChange.Pixels);
+			OnChanged(new BitmapChangedEventArgs(BitmapChange.Pixels));
 		}
 
 		public void Undo()
@@ -102,7 +101,7 @@ namespace Dalrivex.GraphicsMill
 			Step(m_pUndoSteps, m_pRedoSteps);
 			if (Undone != null)
 				Undone(this, EventArgs.Empty);
-			OnChanged(BitmapChange.Undo);
+			OnChanged(new BitmapChangedEventArgs(BitmapChange.Undo));
 		}
 
 		public void Redo()
@@ -110,7 +109,7 @@ namespace Dalrivex.GraphicsMill
 			Step(m_pRedoSteps, m_pUndoSteps);
 			if (Redone != null)
 				Redone(this, EventArgs.Empty);
-			OnChanged(BitmapChange.Redo);
+			OnChanged(new BitmapChangedEventArgs(BitmapChange.Redo));
 		}
 
 		public void ClearHistory()
@@ -145,12 +144,6 @@ namespace Dalrivex.GraphicsMill
 		{
 			steps[index].Dispose();
 			steps.RemoveAt(index);
-		}
-
-		protected virtual void OnChanged(BitmapChange change)
-		{
-			if (Changed != null)
-				Changed(this, new BitmapChangedEventArgs(change));
 		}
 	}
 }

@@ -29,7 +29,9 @@ namespace Dalrivex.GraphicsMill
 		{
 			get
 			{
-				return new ColorManagementProvider(this);
+				if (m_pColorManagement == null)
+					m_pColorManagement = new ColorManagementProvider(this);
+				return m_pColorManagement;
 			}
 		}
 	}

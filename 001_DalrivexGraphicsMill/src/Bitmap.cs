@@ -73,12 +73,12 @@ namespace Dalrivex.GraphicsMill
 			try
 			{
 				LoadFirstFrame(fileName);
+				LoadColorSpace(File.ReadAllBytes(fileName));
 			}
 			finally
 			{
 				Unlock();
 			}
-			OnChanged(BitmapChange.Pixels);
 		}
 
 		internal static System.Drawing.Bitmap LoadGdiBitmap(Stream stream)
@@ -104,7 +104,7 @@ namespace Dalrivex.GraphicsMill
 			{
 				if (m_pGdiBitmap == null)
 					return new Bitmap();
-				return new Bitmap(CloneGdiBitmap(m_pGdiBitmap));
+				return new Bitmap(CloneGdiBitmap(m_pGdiBitmap)) { m_blnCmyk = m_blnCmyk, m_pColorProfile = m_pColorProfile };
 			}
 			finally
 			{
@@ -136,7 +136,7 @@ namespace Dalrivex.GraphicsMill
 			{
 				if (m_pGdiBitmap == null)
 					throw new Exception("The bitmap is empty.");
-				return CloneGdiBitmap(m_pGdiBitmap);
+				return m_blnCmyk ? ToRgbGdiBitmap(true) : CloneGdiBitmap(m_pGdiBitmap);
 			}
 			finally
 			{

@@ -8,7 +8,7 @@ namespace Dalrivex.GraphicsMill
 	public enum BitmapChange
 	{
 		/// <summary>
-		/// The pixels were loaded or written.
+		/// The pixels were replaced or written (loaded, converted, emptied, locked and changed).
 		/// </summary>
 		Pixels = 0,
 
@@ -23,9 +23,16 @@ namespace Dalrivex.GraphicsMill
 		Redo = 48,
 	}
 
+	/// <summary>
+	/// Raised when a bitmap's pixels have been changed.
+	/// </summary>
 	public class BitmapChangedEventArgs : System.EventArgs
 	{
 		private readonly BitmapChange m_enuChange;
+
+		public BitmapChangedEventArgs() : this(BitmapChange.Pixels)
+		{
+		}
 
 		public BitmapChangedEventArgs(BitmapChange change)
 		{

@@ -179,7 +179,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub _aboutAboutMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _aboutAboutMenuItem.Click
-        Dim dlg As New About
+        Dim dlg As New AboutForm
         dlg.ShowDialog()
     End Sub
 

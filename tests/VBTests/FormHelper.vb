@@ -47,12 +47,15 @@ Friend Module FormHelper
     Sub AnswerFileDialog(ByVal dialog As FileDialog, ByVal fileName As String)
         Dim timer As New Timer()
         Dim stopped As Object = Nothing
-        timer.Interval = 200
+        timer.Interval = 100
         AddHandler timer.Tick, Sub(sender, e)
+                                   ' Waits until the dialog's window is up.
+                                   Dim window As Form = CType(GetField(dialog, "form"), Form)
+                                   If window Is Nothing OrElse Not window.Visible Then Return
                                    Dim view As Object = GetField(dialog, "mwfFileView")
                                    Dim listing As Threading.Thread = CType(GetField(GetField(view, "vfs"), "worker"), Threading.Thread)
                                    Dim thumbnails As Object = GetField(view, "thumbCreator")
-                                   If Not CType(GetField(dialog, "form"), Form).Visible OrElse (listing IsNot Nothing AndAlso listing.IsAlive) Then Return
+                                   If listing IsNot Nothing AndAlso listing.IsAlive Then Return
                                    If thumbnails IsNot Nothing AndAlso thumbnails IsNot stopped Then
                                        SetField(thumbnails, "stopped", True)
                                        stopped = thumbnails

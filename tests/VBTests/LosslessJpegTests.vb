@@ -238,12 +238,12 @@ Public Class LosslessJpegTests
     Public Sub AboutShowsTheAboutBoxAndExitCloses()
         Using form As Form1 = OpenForm(PatternJpeg())
             Dim shown As String = Nothing
-            AnswerWindow("About", Sub(window)
+            AnswerWindow("AboutForm", Sub(window)
                                       shown = window.GetType().FullName
                                       CType(GetField(window, "buttonOK"), Button).PerformClick()
                                   End Sub)
             Click(form, "_aboutAboutMenuItem")
-            Assert.Equal("LosslessJpeg.About", shown)
+            Assert.Equal("MultiFrameTiff.AboutForm", shown)
             Click(form, "_exitMenuItem")
             Assert.True(form.IsDisposed)
         End Using

@@ -44,10 +44,15 @@ namespace Dalrivex.GraphicsMill.Codecs
 			if (_WrittenFrameCount > 0)
 				throw new Exception("This writer holds one frame.");
 
-			// Encoded in memory first: GDI+ seeks in what it writes, and not every stream can.
+			// Encoded in memory first: GDI+ seeks in what it writes, and not every stream can. GDI+
+			// holds no CMYK: ImageMagick writes those pixels, with their profile.
 			using (MemoryStream encoded = new MemoryStream())
 			{
-				bitmap._GdiBitmap.Save(encoded, ImageFormatOf(MediaFormat));
+				if (bitmap.IsCmyk)
+					using (ImageMagick.MagickImage image = bitmap.ToMagickImage(true))
+						image.Write(encoded, (ImageMagick.MagickFormat)Enum.Parse(typeof(ImageMagick.MagickFormat), _Info.Name, true));
+				else
+					bitmap._GdiBitmap.Save(encoded, ImageFormatOf(MediaFormat));
 				encoded.WriteTo(m_pStream);
 			}
 		}

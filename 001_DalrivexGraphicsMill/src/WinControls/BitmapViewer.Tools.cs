@@ -37,11 +37,6 @@ namespace Dalrivex.GraphicsMill.WinControls
 				Zoomed(this, e);
 		}
 
-		private void OnBitmapChanged(object sender, BitmapChangedEventArgs e)
-		{
-			UpdateZoom();
-		}
-
 		/// <summary>
 		/// The image pixel under a point of the control.
 		/// </summary>

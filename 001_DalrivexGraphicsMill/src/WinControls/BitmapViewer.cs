@@ -26,7 +26,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 			// its painting reaches under the scroll bars.
 			SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
 			AutoScroll = true;
-			m_pBitmap.Changed += OnBitmapChanged;
+			WatchBitmap(null, m_pBitmap);
 		}
 
 		[Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
@@ -38,11 +38,8 @@ namespace Dalrivex.GraphicsMill.WinControls
 			}
 			set
 			{
-				if (m_pBitmap != null)
-					m_pBitmap.Changed -= OnBitmapChanged;
+				WatchBitmap(m_pBitmap, value);
 				m_pBitmap = value;
-				if (m_pBitmap != null)
-					m_pBitmap.Changed += OnBitmapChanged;
 				UpdateZoom();
 			}
 		}
@@ -256,7 +253,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 				e.Graphics.InterpolationMode = m_enuZoomQuality == ZoomQuality.HighQuality
 					? System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
 					: m_fltZoom < 1f ? System.Drawing.Drawing2D.InterpolationMode.Bilinear : System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
-				e.Graphics.DrawImage(m_pBitmap._GdiBitmap, ImageRectangle);
+				e.Graphics.DrawImage(DisplayBitmap, ImageRectangle);
 			}
 			finally
 			{

@@ -5,6 +5,8 @@ using System.Windows.Forms;
 
 namespace Dalrivex.GraphicsMill.WinControls
 {
+	using Color = System.Drawing.Color;
+
 	/// <summary>
 	/// A rectangle of image pixels over a BitmapViewer. Dragging the left button from outside it
 	/// draws a new one, from inside it moves it; RectangleChanging tells each change first. The
