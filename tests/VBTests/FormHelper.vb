@@ -42,12 +42,23 @@ Friend Module FormHelper
 
     ' Answers the next ShowDialog of an open or save file dialog as a user would: once the dialog's
     ' window is up, the file name is typed into it and its Open/Save button is clicked. A watcher
-    ' thread waits for the window and hands the clicks to its message loop.
+    ' thread waits for the window and hands the clicks to its message loop. Mono's dialog lists its
+    ' folder and makes thumbnails of the pictures on threads that wait on the dialog, and a click
+    ' meanwhile deadlocks: the click waits until the listing is done and the thumbnails are stopped.
     Sub AnswerFileDialog(ByVal dialog As FileDialog, ByVal fileName As String)
-        WhenShown(Function() CType(GetField(dialog, "form"), Form),
+        WhenShown(Function()
+                      Dim window As Form = CType(GetField(dialog, "form"), Form)
+                      Dim listing As Threading.Thread = CType(GetField(GetField(GetField(dialog, "mwfFileView"), "vfs"), "worker"), Threading.Thread)
+                      Return If(listing IsNot Nothing AndAlso listing.IsAlive, Nothing, window)
+                  End Function,
                   Sub()
-                      CType(GetField(dialog, "fileNameComboBox"), ComboBox).Text = fileName
-                      CType(GetField(dialog, "openSaveButton"), Button).PerformClick()
+                      Dim thumbnails As Object = GetField(GetField(dialog, "mwfFileView"), "thumbCreator")
+                      If thumbnails IsNot Nothing Then SetField(thumbnails, "stopped", True)
+                      CType(GetField(dialog, "form"), Form).BeginInvoke(
+                          Sub()
+                              CType(GetField(dialog, "fileNameComboBox"), ComboBox).Text = fileName
+                              CType(GetField(dialog, "openSaveButton"), Button).PerformClick()
+                          End Sub)
                   End Sub)
     End Sub
 

@@ -56,14 +56,8 @@ namespace Dalrivex.GraphicsMill.WinControls
 			}
 		}
 
-		private void PaintRubberband(Graphics graphics)
-		{
-			if (m_pRubberband != null)
-				m_pRubberband.Paint(graphics);
-		}
-
 		/// <summary>
-		/// Raises WorkspaceMouseDown, and hands a left press to the rubberband.
+		/// Raises WorkspaceMouseDown.
 		/// </summary>
 		private void OnWorkspaceMouseDown(System.Windows.Forms.MouseEventArgs e)
 		{
@@ -73,8 +67,6 @@ namespace Dalrivex.GraphicsMill.WinControls
 			MouseEventHandler handler = WorkspaceMouseDown;
 			if (handler != null)
 				handler(this, new MouseEventArgs(e.Button, point.X, point.Y));
-			if (m_pRubberband != null && e.Button == MouseButtons.Left)
-				m_pRubberband.MouseDown(e.Location);
 		}
 	}
 }

@@ -22,7 +22,9 @@ namespace Dalrivex.GraphicsMill.WinControls
 
 		public BitmapViewer()
 		{
-			SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
+			// Not double-buffered: under Mono a double-buffered scrolling control shows nothing once
+			// its painting reaches under the scroll bars.
+			SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
 			AutoScroll = true;
 			WatchBitmap(null, m_pBitmap);
 		}
@@ -54,6 +56,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 					throw new ArgumentOutOfRangeException("value");
 				m_fltZoom = Math.Max(m_fltMinZoom, Math.Min(m_fltMaxZoom, value));
 				UpdateLayout();
+				OnZoomed(EventArgs.Empty);
 			}
 		}
 
@@ -128,24 +131,26 @@ namespace Dalrivex.GraphicsMill.WinControls
 			OnWorkspaceMouseDown(e);
 			if (m_pNavigator != null)
 				m_pNavigator.OnMouseDown(this, e);
+			if (m_pRubberband != null)
+				m_pRubberband.OnMouseDown(this, e);
 		}
 
 		protected override void OnMouseMove(System.Windows.Forms.MouseEventArgs e)
 		{
 			base.OnMouseMove(e);
-			if (m_pRubberband != null)
-				m_pRubberband.MouseMove(e.Location);
 			if (m_pNavigator != null)
 				m_pNavigator.OnMouseMove(this, e);
+			if (m_pRubberband != null)
+				m_pRubberband.OnMouseMove(this, e);
 		}
 
 		protected override void OnMouseUp(System.Windows.Forms.MouseEventArgs e)
 		{
 			base.OnMouseUp(e);
-			if (m_pRubberband != null)
-				m_pRubberband.MouseUp();
 			if (m_pNavigator != null)
 				m_pNavigator.OnMouseUp(this, e);
+			if (m_pRubberband != null)
+				m_pRubberband.OnMouseUp(this, e);
 		}
 
 		/// <summary>
@@ -250,12 +255,13 @@ namespace Dalrivex.GraphicsMill.WinControls
 					? System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
 					: m_fltZoom < 1f ? System.Drawing.Drawing2D.InterpolationMode.Bilinear : System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
 				e.Graphics.DrawImage(DisplayBitmap, ImageRectangle);
-				PaintRubberband(e.Graphics);
 			}
 			finally
 			{
 				m_pBitmap.Unlock();
 			}
+			if (m_pRubberband != null)
+				m_pRubberband.Paint(this, e.Graphics);
 		}
 	}
 }

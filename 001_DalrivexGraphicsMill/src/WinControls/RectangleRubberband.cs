@@ -1,32 +1,43 @@
 using System;
 using System.Drawing;
 using System.Drawing.Drawing2D;
+using System.Windows.Forms;
 using Dalrivex.GraphicsMill.Transforms;
 
 namespace Dalrivex.GraphicsMill.WinControls
 {
+	using Color = System.Drawing.Color;
+
 	/// <summary>
-	/// A rectangle over a BitmapViewer's image, in the bitmap's pixels; the image outside it is
-	/// covered with MaskColor. Dragging its inside moves it when Movable; dragging a corner resizes
-	/// it unless ResizeMode is None (Proportional keeps its proportions); a press outside it erases
-	/// it when Erasable.
+	/// A rectangle of image pixels over a BitmapViewer. Dragging the left button from outside it
+	/// draws a new one (when it is Erasable), from inside it moves it (when it is Movable), from a
+	/// corner grip resizes it (unless ResizeMode is None; Proportional keeps its proportion);
+	/// RectangleChanging tells each change first. The image outside it is masked, its outline
+	/// dashes in two colours and grips mark its corners.
 	/// </summary>
-	public class RectangleRubberband
+	public class RectangleRubberband : Navigator
 	{
-		private const int GripSize = 6;
+		private const int GripSize = 5;
 
-		private Rectangle m_objRectangle;
-		private bool m_blnMovable = true;
-		private bool m_blnErasable = true;
-		private ResizeMode m_enuResizeMode = ResizeMode.None;
-		private System.Drawing.Color m_objMaskColor = System.Drawing.Color.Transparent;
 		internal BitmapViewer m_pViewer;
-
-		private bool m_blnMoving;
-		private bool m_blnResizing;
-		private PointF m_objDragStart;
+		private Rectangle m_objRectangle;
+		private Color m_objGripColor = Color.Black;
+		private Color m_objMaskColor = Color.FromArgb(128, Color.Gray);
+		private int m_intMaskOpacity = 255;
+		private bool m_bMovable = true;
+		private bool m_bErasable = true;
+		private ResizeMode m_enuResizeMode = ResizeMode.None;
+		private bool m_bResizing;
 		private Rectangle m_objDragRectangle;
 		private Point m_objAnchor;
+		private MaskStyle m_enuMaskStyle = MaskStyle.MaskOutsideRubberbandArea;
+		private Color m_objOutlineColor1 = Color.Black;
+		private Color m_objOutlineColor2 = Color.White;
+		private bool m_bDragging;
+		private bool m_bMoving;
+		private Point m_objStart;
+
+		public event RectangleEventHandler RectangleChanging;
 
 		public Rectangle Rectangle
 		{
@@ -37,7 +48,8 @@ namespace Dalrivex.GraphicsMill.WinControls
 			set
 			{
 				m_objRectangle = value;
-				Invalidate();
+				if (m_pViewer != null)
+					m_pViewer.Invalidate();
 			}
 		}
 
@@ -45,11 +57,11 @@ namespace Dalrivex.GraphicsMill.WinControls
 		{
 			get
 			{
-				return m_blnMovable;
+				return m_bMovable;
 			}
 			set
 			{
-				m_blnMovable = value;
+				m_bMovable = value;
 			}
 		}
 
@@ -57,11 +69,11 @@ namespace Dalrivex.GraphicsMill.WinControls
 		{
 			get
 			{
-				return m_blnErasable;
+				return m_bErasable;
 			}
 			set
 			{
-				m_blnErasable = value;
+				m_bErasable = value;
 			}
 		}
 
@@ -74,11 +86,24 @@ namespace Dalrivex.GraphicsMill.WinControls
 			set
 			{
 				m_enuResizeMode = value;
-				Invalidate();
+				if (m_pViewer != null)
+					m_pViewer.Invalidate();
 			}
 		}
 
-		public System.Drawing.Color MaskColor
+		public Color GripColor
+		{
+			get
+			{
+				return m_objGripColor;
+			}
+			set
+			{
+				m_objGripColor = value;
+			}
+		}
+
+		public Color MaskColor
 		{
 			get
 			{
@@ -87,14 +112,82 @@ namespace Dalrivex.GraphicsMill.WinControls
 			set
 			{
 				m_objMaskColor = value;
-				Invalidate();
 			}
 		}
 
-		private void Invalidate()
+		/// <summary>
+		/// From 0 (the mask is not seen) to 255 (the mask shows as opaque as MaskColor is).
+		/// </summary>
+		public int MaskOpacity
 		{
-			if (m_pViewer != null)
-				m_pViewer.Invalidate();
+			get
+			{
+				return m_intMaskOpacity;
+			}
+			set
+			{
+				m_intMaskOpacity = value;
+			}
+		}
+
+		public MaskStyle MaskStyle
+		{
+			get
+			{
+				return m_enuMaskStyle;
+			}
+			set
+			{
+				m_enuMaskStyle = value;
+			}
+		}
+
+		public Color OutlineColor1
+		{
+			get
+			{
+				return m_objOutlineColor1;
+			}
+			set
+			{
+				m_objOutlineColor1 = value;
+			}
+		}
+
+		public Color OutlineColor2
+		{
+			get
+			{
+				return m_objOutlineColor2;
+			}
+			set
+			{
+				m_objOutlineColor2 = value;
+			}
+		}
+
+		protected internal override void OnMouseDown(BitmapViewer viewer, System.Windows.Forms.MouseEventArgs e)
+		{
+			if (e.Button != MouseButtons.Left || viewer.Bitmap == null || viewer.Bitmap.IsEmpty)
+				return;
+			m_objStart = Clip(viewer, viewer.ControlToImage(e.Location));
+			m_objDragRectangle = m_objRectangle;
+			Rectangle frame = viewer.ImageToControl(m_objRectangle);
+			Point[] grips = Corners(frame);
+			for (int i = 0; i < 4 && m_enuResizeMode != ResizeMode.None && !m_objRectangle.IsEmpty; i++)
+			{
+				if (Math.Abs(e.X - grips[i].X) <= GripSize && Math.Abs(e.Y - grips[i].Y) <= GripSize)
+				{
+					m_bDragging = m_bResizing = true;
+					m_objAnchor = Corners(m_objRectangle)[(i + 2) % 4];
+					return;
+				}
+			}
+			m_bResizing = false;
+			m_bMoving = m_objRectangle.Contains(m_objStart);
+			m_bDragging = m_bMoving ? m_bMovable : m_bErasable;
+			if (m_bDragging && !m_bMoving)
+				Change(new Rectangle(m_objStart, Size.Empty));
 		}
 
 		private static Point[] Corners(Rectangle r)
@@ -102,72 +195,19 @@ namespace Dalrivex.GraphicsMill.WinControls
 			return new Point[] { new Point(r.Left, r.Top), new Point(r.Right, r.Top), new Point(r.Right, r.Bottom), new Point(r.Left, r.Bottom) };
 		}
 
-		internal void Paint(Graphics graphics)
-		{
-			Rectangle outline = m_pViewer.WorkspaceToControl(m_objRectangle);
-			if (m_objMaskColor.A > 0)
-			{
-				using (Region outside = new Region(m_pViewer.ImageBounds))
-				using (Brush brush = new SolidBrush(m_objMaskColor))
-				{
-					outside.Exclude(outline);
-					graphics.FillRegion(brush, outside);
-				}
-			}
-			if (m_objRectangle.IsEmpty)
-				return;
-			using (Pen dashes = new Pen(System.Drawing.Color.White))
-			{
-				dashes.DashStyle = DashStyle.Dash;
-				graphics.DrawRectangle(Pens.Black, outline);
-				graphics.DrawRectangle(dashes, outline);
-			}
-			if (m_enuResizeMode != ResizeMode.None)
-				foreach (Point corner in Corners(outline))
-					graphics.FillRectangle(Brushes.Black, corner.X - GripSize / 2, corner.Y - GripSize / 2, GripSize, GripSize);
-		}
-
 		/// <summary>
-		/// A left press at a point of the viewer.
+		/// A move goes from the rectangle as it is by the distance since the last move; a new
+		/// rectangle spans from where the drag began to the pointer.
 		/// </summary>
-		internal void MouseDown(Point point)
+		protected internal override void OnMouseMove(BitmapViewer viewer, System.Windows.Forms.MouseEventArgs e)
 		{
-			Rectangle outline = m_pViewer.WorkspaceToControl(m_objRectangle);
-			Point[] corners = Corners(m_objRectangle);
-			Point[] grips = Corners(outline);
-			m_objDragStart = m_pViewer.ControlToWorkspace(point);
-			m_objDragRectangle = m_objRectangle;
-			for (int i = 0; i < 4 && m_enuResizeMode != ResizeMode.None && !m_objRectangle.IsEmpty; i++)
+			if (!m_bDragging)
+				return;
+			Point point = Clip(viewer, viewer.ControlToImage(e.Location));
+			if (m_bResizing)
 			{
-				if (Math.Abs(point.X - grips[i].X) <= GripSize && Math.Abs(point.Y - grips[i].Y) <= GripSize)
-				{
-					m_blnResizing = true;
-					m_objAnchor = corners[(i + 2) % 4];
-					return;
-				}
-			}
-			if (outline.Contains(point))
-				m_blnMoving = m_blnMovable;
-			else if (m_blnErasable)
-				Rectangle = Rectangle.Empty;
-		}
-
-		internal void MouseMove(Point point)
-		{
-			PointF p = m_pViewer.ControlToWorkspace(point);
-			if (m_blnMoving)
-			{
-				Size bitmap = new Size(m_pViewer.Bitmap.Width, m_pViewer.Bitmap.Height);
-				int x = m_objDragRectangle.X + (int)Math.Round(p.X - m_objDragStart.X);
-				int y = m_objDragRectangle.Y + (int)Math.Round(p.Y - m_objDragStart.Y);
-				x = Math.Max(0, Math.Min(bitmap.Width - m_objDragRectangle.Width, x));
-				y = Math.Max(0, Math.Min(bitmap.Height - m_objDragRectangle.Height, y));
-				Rectangle = new Rectangle(new Point(x, y), m_objDragRectangle.Size);
-			}
-			else if (m_blnResizing)
-			{
-				float width = Math.Max(1f, Math.Abs(p.X - m_objAnchor.X));
-				float height = Math.Max(1f, Math.Abs(p.Y - m_objAnchor.Y));
+				float width = Math.Max(1f, Math.Abs(point.X - m_objAnchor.X));
+				float height = Math.Max(1f, Math.Abs(point.Y - m_objAnchor.Y));
 				if (m_enuResizeMode == ResizeMode.Proportional)
 				{
 					float ratio = (float)m_objDragRectangle.Height / m_objDragRectangle.Width;
@@ -175,15 +215,64 @@ namespace Dalrivex.GraphicsMill.WinControls
 					height = width * ratio;
 				}
 				int w = (int)Math.Round(width), h = (int)Math.Round(height);
-				Rectangle = new Rectangle(p.X < m_objAnchor.X ? m_objAnchor.X - w : m_objAnchor.X,
-					p.Y < m_objAnchor.Y ? m_objAnchor.Y - h : m_objAnchor.Y, w, h);
+				Change(new Rectangle(point.X < m_objAnchor.X ? m_objAnchor.X - w : m_objAnchor.X, point.Y < m_objAnchor.Y ? m_objAnchor.Y - h : m_objAnchor.Y, w, h));
+			}
+			else if (m_bMoving)
+			{
+				Rectangle moved = m_objRectangle;
+				moved.Offset(point.X - m_objStart.X, point.Y - m_objStart.Y);
+				m_objStart = point;
+				Change(moved);
+			}
+			else
+			{
+				Change(Rectangle.FromLTRB(Math.Min(m_objStart.X, point.X), Math.Min(m_objStart.Y, point.Y), Math.Max(m_objStart.X, point.X), Math.Max(m_objStart.Y, point.Y)));
 			}
 		}
 
-		internal void MouseUp()
+		protected internal override void OnMouseUp(BitmapViewer viewer, System.Windows.Forms.MouseEventArgs e)
 		{
-			m_blnMoving = false;
-			m_blnResizing = false;
+			m_bDragging = false;
+			m_bResizing = false;
+		}
+
+		private static Point Clip(BitmapViewer viewer, Point point)
+		{
+			return new Point(Math.Max(0, Math.Min(viewer.Bitmap.Width, point.X)), Math.Max(0, Math.Min(viewer.Bitmap.Height, point.Y)));
+		}
+
+		private void Change(Rectangle rectangle)
+		{
+			RectangleEventArgs e = new RectangleEventArgs(rectangle);
+			if (RectangleChanging != null)
+				RectangleChanging(this, e);
+			Rectangle = e.Rectangle;
+		}
+
+		internal void Paint(BitmapViewer viewer, Graphics graphics)
+		{
+			if (m_objRectangle.Width <= 0 || m_objRectangle.Height <= 0)
+				return;
+			Rectangle frame = viewer.ImageToControl(m_objRectangle);
+			using (Region mask = new Region(viewer.ImageToControl(new Rectangle(0, 0, viewer.Bitmap.Width, viewer.Bitmap.Height))))
+			using (Brush brush = new SolidBrush(Color.FromArgb(m_objMaskColor.A * m_intMaskOpacity / 255, m_objMaskColor)))
+			{
+				mask.Exclude(frame);
+				if (m_enuMaskStyle == MaskStyle.MaskOutsideRubberbandArea)
+					graphics.FillRegion(brush, mask);
+			}
+			frame.Width--;
+			frame.Height--;
+			using (Pen solid = new Pen(m_objOutlineColor2))
+			using (Pen dashed = new Pen(m_objOutlineColor1))
+			using (Brush grip = new SolidBrush(m_objGripColor))
+			{
+				dashed.DashStyle = DashStyle.Dash;
+				graphics.DrawRectangle(solid, frame);
+				graphics.DrawRectangle(dashed, frame);
+				foreach (Point corner in new Point[] { frame.Location, new Point(frame.Right, frame.Top), new Point(frame.Left, frame.Bottom), new Point(frame.Right, frame.Bottom) })
+					graphics.FillRectangle(grip, corner.X - GripSize / 2, corner.Y - GripSize / 2, GripSize, GripSize);
+			}
 		}
 	}
 }
