@@ -298,7 +298,7 @@ Public Class Form1
 
     Private Sub menuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
 
-        Dim AboutBox As New About
+        Dim AboutBox As New AboutForm
 
         AboutBox.ShowDialog()
 

@@ -7,7 +7,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 	/// <summary>
 	/// The items of a ThumbnailListView, in display order.
 	/// </summary>
-	public class ListItemCollection : IEnumerable
+	public partial class ListItemCollection : IEnumerable
 	{
 		private readonly ThumbnailListView m_pOwner;
 
@@ -64,6 +64,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 			finally
 			{
 				m_pOwner.EndUpdate();
+				Sync();
 			}
 		}
 
@@ -73,6 +74,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 				throw new ArgumentNullException("items");
 			foreach (IListItem item in items)
 				BaseItems.Remove((ListViewItem)item);
+			Sync();
 		}
 
 		public int IndexOf(IListItem item)
@@ -99,11 +101,13 @@ namespace Dalrivex.GraphicsMill.WinControls
 			BaseItems.Insert(high, lowItem);
 			lowItem.Selected = lowSelected;
 			highItem.Selected = highSelected;
+			Sync();
 		}
 
 		public void Clear()
 		{
 			BaseItems.Clear();
+			Sync();
 		}
 
 		public IEnumerator GetEnumerator()

@@ -51,7 +51,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 		/// <summary>
 		/// The text that a ListColumn with this text id shows.
 		/// </summary>
-		internal string GetText(int textInfoId)
+		public string GetText(int textInfoId)
 		{
 			string path = m_pPidl.Path;
 			switch (textInfoId)

@@ -9,7 +9,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 	/// A list of files that shows thumbnails of the pictures among them, or their icons, names
 	/// and details.
 	/// </summary>
-	public class ThumbnailListView : ListView
+	public partial class ThumbnailListView : ListView
 	{
 		private const int IconSize = 48;
 
