@@ -62,7 +62,7 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
-		/// Loads the first frame of an image file; the file is not kept open.
+		/// Loads the first frame of an image file, through the reader that FormatManager picks.
 		/// </summary>
 		public void Load(string fileName)
 		{
@@ -72,7 +72,8 @@ namespace Dalrivex.GraphicsMill
 			Lock();
 			try
 			{
-				_GdiBitmap = LoadGdiBitmap(new MemoryStream(File.ReadAllBytes(fileName)));
+				LoadFirstFrame(fileName);
+				LoadColorSpace(File.ReadAllBytes(fileName));
 			}
 			finally
 			{
@@ -103,7 +104,7 @@ namespace Dalrivex.GraphicsMill
 			{
 				if (m_pGdiBitmap == null)
 					return new Bitmap();
-				return new Bitmap(CloneGdiBitmap(m_pGdiBitmap));
+				return new Bitmap(CloneGdiBitmap(m_pGdiBitmap)) { m_blnCmyk = m_blnCmyk, m_pColorProfile = m_pColorProfile };
 			}
 			finally
 			{
@@ -119,7 +120,7 @@ namespace Dalrivex.GraphicsMill
 		internal static System.Drawing.Bitmap CloneGdiBitmap(System.Drawing.Bitmap source)
 		{
 			System.Drawing.Rectangle bounds = new System.Drawing.Rectangle(0, 0, source.Width, source.Height);
-			System.Drawing.Bitmap result = source.Clone(bounds, source.PixelFormat);
+			System.Drawing.Bitmap result = System.Drawing.Image.GetPixelFormatSize(source.PixelFormat) < 8 ? CopyBits(source) : source.Clone(bounds, source.PixelFormat);
 			if (source.HorizontalResolution > 0 && source.VerticalResolution > 0)
 				result.SetResolution(source.HorizontalResolution, source.VerticalResolution);
 			return result;
@@ -135,7 +136,7 @@ namespace Dalrivex.GraphicsMill
 			{
 				if (m_pGdiBitmap == null)
 					throw new Exception("The bitmap is empty.");
-				return CloneGdiBitmap(m_pGdiBitmap);
+				return m_blnCmyk ? ToRgbGdiBitmap(true) : CloneGdiBitmap(m_pGdiBitmap);
 			}
 			finally
 			{

@@ -1,3 +1,4 @@
+using System;
 using System.Threading;
 
 namespace Dalrivex.GraphicsMill
@@ -9,14 +10,27 @@ namespace Dalrivex.GraphicsMill
 	{
 		private readonly object m_pSyncRoot = new object();
 
-		internal void Lock()
+		protected internal void Lock()
 		{
 			Monitor.Enter(m_pSyncRoot);
 		}
 
-		internal void Unlock()
+		protected internal void Unlock()
 		{
 			Monitor.Exit(m_pSyncRoot);
+		}
+
+		public void Dispose()
+		{
+			Dispose(true);
+			GC.SuppressFinalize(this);
+		}
+
+		/// <summary>
+		/// Releases what a derived object holds; the base holds nothing.
+		/// </summary>
+		protected internal virtual void Dispose(bool disposing)
+		{
 		}
 	}
 }

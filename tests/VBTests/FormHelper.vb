@@ -16,6 +16,14 @@ Friend Module FormHelper
         Return target.GetType().GetProperty(name, Flags).GetValue(target, Nothing)
     End Function
 
+    Sub SetField(ByVal target As Object, ByVal name As String, ByVal value As Object)
+        Dim type As Type = target.GetType()
+        Do Until type.GetField(name, Flags) IsNot Nothing
+            type = type.BaseType
+        Loop
+        type.GetField(name, Flags).SetValue(target, value)
+    End Sub
+
     Function CallMethod(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
     End Function
@@ -36,8 +44,11 @@ Friend Module FormHelper
     ' runs, the file name is typed into it and its Open/Save button is clicked.
     Sub AnswerFileDialog(ByVal dialog As FileDialog, ByVal fileName As String)
         Dim timer As New Timer()
-        timer.Interval = 200
+        timer.Interval = 100
         AddHandler timer.Tick, Sub(sender, e)
+                                   ' Waits until the dialog's window is up.
+                                   Dim window As Form = CType(GetField(dialog, "form"), Form)
+                                   If window Is Nothing OrElse Not window.Visible Then Return
                                    timer.Stop()
                                    timer.Dispose()
                                    CType(GetField(dialog, "fileNameComboBox"), ComboBox).Text = fileName

@@ -194,11 +194,14 @@ namespace Dalrivex.GraphicsMill.WinControls
 		}
 
 		/// <summary>
-		/// The picture's size on paper at its own resolution.
+		/// The picture's size on paper at its own resolution; a picture that holds none is taken
+		/// at 96 dpi.
 		/// </summary>
 		private static Size GetRealSize(System.Drawing.Bitmap image)
 		{
-			return new Size((int)Math.Round(image.Width * 100f / image.HorizontalResolution), (int)Math.Round(image.Height * 100f / image.VerticalResolution));
+			float horizontal = image.HorizontalResolution > 0 ? image.HorizontalResolution : 96f;
+			float vertical = image.VerticalResolution > 0 ? image.VerticalResolution : 96f;
+			return new Size((int)Math.Round(image.Width * 100f / horizontal), (int)Math.Round(image.Height * 100f / vertical));
 		}
 
 		/// <summary>
