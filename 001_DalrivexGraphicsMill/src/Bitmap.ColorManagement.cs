@@ -34,7 +34,7 @@ namespace Dalrivex.GraphicsMill
 			}
 		}
 
-		internal ColorSpace ColorSpace
+		public ColorSpace ColorSpace
 		{
 			get
 			{

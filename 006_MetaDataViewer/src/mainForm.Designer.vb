@@ -253,7 +253,7 @@ Partial Class mainForm
         Me.metaListView.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.metaTagColumnHeader, Me.metaNameColumnHeader, Me.metaValueColumnHeader})
         Me.metaListView.FullRowSelect = True
         Me.metaListView.HeaderStyle = System.Windows.Forms.ColumnHeaderStyle.Nonclickable
-        Me.metaListView.LabelEdit = True
+        Me.metaListView.LabelEdit = False
         Me.metaListView.Location = New System.Drawing.Point(0, 32)
         Me.metaListView.Name = "metaListView"
         Me.metaListView.Size = New System.Drawing.Size(576, 411)

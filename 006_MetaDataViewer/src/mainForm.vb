@@ -163,6 +163,7 @@ Public Class mainForm
             Me.xmpMetadata.Dispose()
             Me.xmpMetadata = Nothing
         End If
+        Me.xmpString = Nothing
 
         ' Clearing image and thumbnail bitmaps
         Dim currentBitmap As Dalrivex.GraphicsMill.Bitmap
@@ -672,7 +673,7 @@ Public Class mainForm
         Dim lvi As ListViewItem = CType(txtValue.Tag, ListViewItem)
 
         Try
-            If (txtValue.Text <> txtValue.Tag.ToString()) Then
+            If (txtValue.Text <> GetRealItemMetaDataValue(lvi)) Then
                 ChangeMetaDataEntry(lvi.Tag, txtValue.Text)
                 UpdateListView(lvi)
             End If
@@ -1063,7 +1064,7 @@ Public Class mainForm
     End Sub
 
     Private Sub menuItemAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim dlg As New About
+        Dim dlg As New AboutForm
         dlg.ShowDialog()
         dlg.Close()
     End Sub
@@ -1153,7 +1154,7 @@ Public Class mainForm
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
-        Dim dlg As New About
+        Dim dlg As New AboutForm
         dlg.ShowDialog()
         dlg.Close()
     End Sub

@@ -18,5 +18,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 		}
 
 		IFrame LoadFrame(int index);
+
+		void Close();
 	}
 }

@@ -7,7 +7,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 	/// Writes a multi-page TIFF file: every frame added is a page, compressed as its TiffFrame says
 	/// (LZW for other frames). ImageMagick encodes the file when the writer closes.
 	/// </summary>
-	public sealed class TiffWriter : FormatWriter
+	public sealed partial class TiffWriter : FormatWriter
 	{
 		private Stream m_pStream;
 		private MagickImageCollection m_pPages;
@@ -54,7 +54,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 			try
 			{
 				if (m_pPages.Count > 0)
-					m_pPages.Write(m_pStream, MagickFormat.Tiff);
+					WritePages();
 			}
 			finally
 			{

@@ -193,6 +193,8 @@ namespace Dalrivex.GraphicsMill.WinControls
 					fit = (float)ClientSize.Height / m_pBitmap.Height;
 				else if (m_enuZoomMode == ZoomMode.BestFit)
 					fit = Math.Min(1f, fit);
+				else if (m_enuZoomMode == ZoomMode.ActualSize)
+					fit = 1f;
 				if (fit > 0f)
 				{
 					Zoom = fit;

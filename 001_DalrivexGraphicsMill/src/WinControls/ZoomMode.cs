@@ -28,6 +28,11 @@ namespace Dalrivex.GraphicsMill.WinControls
 		FitToHeight = 4,
 
 		/// <summary>
+		/// The image at its own size (zoom 1).
+		/// </summary>
+		ActualSize = 5,
+
+		/// <summary>
 		/// Another name of BestFit.
 		/// </summary>
 		ThumbnailView = BestFit,

@@ -1,0 +1,113 @@
+using System.IO;
+
+namespace Dalrivex.GraphicsMill.Codecs
+{
+	/// <summary>
+	/// Writes one image as a JPEG file, with the EXIF (and its thumbnail), IPTC and XMP metadata
+	/// set on the writer. ImageMagick encodes the file and embeds the metadata.
+	/// </summary>
+	public sealed class JpegWriter : FormatWriter
+	{
+		private Stream m_pStream;
+		private ExifDictionary m_pExif;
+		private IptcDictionary m_pIptc;
+		private string m_strXmp;
+
+		public JpegWriter()
+		{
+			_Info.MediaFormat = Codecs.MediaFormat.Jpeg;
+			_Info.Name = "JPEG";
+			_Info.Description = "JPEG Files";
+			_Info.FilterString = "*.jpg;*.jpeg;*.jpe";
+		}
+
+		public JpegWriter(string fileName) : this()
+		{
+			Open(fileName);
+		}
+
+		public override int CodecPriority
+		{
+			get
+			{
+				return 1;
+			}
+		}
+
+		public override object Clone()
+		{
+			return new JpegWriter();
+		}
+
+		public override IFrame GetEmptyFrame()
+		{
+			return new Frame();
+		}
+
+		/// <summary>
+		/// The EXIF metadata to write, or null for none.
+		/// </summary>
+		public ExifDictionary Exif
+		{
+			get
+			{
+				return m_pExif;
+			}
+			set
+			{
+				m_pExif = value;
+			}
+		}
+
+		/// <summary>
+		/// The IPTC metadata to write, or null for none.
+		/// </summary>
+		public IptcDictionary Iptc
+		{
+			get
+			{
+				return m_pIptc;
+			}
+			set
+			{
+				m_pIptc = value;
+			}
+		}
+
+		/// <summary>
+		/// The XMP packet to write, or null for none.
+		/// </summary>
+		public string Xmp
+		{
+			get
+			{
+				return m_strXmp;
+			}
+			set
+			{
+				m_strXmp = value;
+			}
+		}
+
+		internal override void _OpenWriter(Stream stream)
+		{
+			m_pStream = stream;
+		}
+
+		internal override void _CloseWriter()
+		{
+			m_pStream = null;
+		}
+
+		internal override void _SaveFrame(Frame frame, Bitmap bitmap)
+		{
+			if (_WrittenFrameCount > 0)
+				throw new Exception("This writer holds one frame.");
+			using (ImageMagick.MagickImage image = bitmap.ToMagickImage(true))
+			{
+				MetadataBlocks.SetProfiles(image, m_pExif, m_pIptc, m_strXmp);
+				image.Write(m_pStream, ImageMagick.MagickFormat.Jpeg);
+			}
+		}
+	}
+}
