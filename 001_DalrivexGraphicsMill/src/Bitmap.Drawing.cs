@@ -7,8 +7,10 @@ namespace Dalrivex.GraphicsMill
 		/// <summary>
 		/// A bitmap of the size and format filled with the colour.
 		/// </summary>
-		public Bitmap(RgbColor color, int width, int height, PixelFormat pixelFormat) : this(width, height, pixelFormat)
+		public Bitmap(Color color, int width, int height, PixelFormat pixelFormat) : this(width, height, pixelFormat)
 		{
+			if (color == null)
+				throw new ArgumentNullException("color");
 			using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(m_pGdiBitmap))
 				g.Clear(color.ToGdiplusColor());
 		}
@@ -21,6 +23,16 @@ namespace Dalrivex.GraphicsMill
 			if (m_pGdiBitmap == null)
 				throw new Exception("The bitmap is empty.");
 			return new Drawing.GdiGraphics(System.Drawing.Graphics.FromImage(m_pGdiBitmap));
+		}
+
+		/// <summary>
+		/// A GDI+ surface that draws on the bitmap's pixels; the caller disposes it.
+		/// </summary>
+		public System.Drawing.Graphics GetGdiplusGraphics()
+		{
+			if (m_pGdiBitmap == null)
+				throw new Exception("The bitmap is empty.");
+			return System.Drawing.Graphics.FromImage(m_pGdiBitmap);
 		}
 
 		/// <summary>

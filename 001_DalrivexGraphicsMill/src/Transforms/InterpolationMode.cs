@@ -14,5 +14,6 @@ namespace Dalrivex.GraphicsMill.Transforms
 		Bicubic = High,
 		HighSpeed = Low,
 		HighQuality = High,
+		Linear = Medium,
 	}
 }

@@ -7,15 +7,14 @@ namespace Dalrivex.GraphicsMill.Transforms
 	public sealed partial class TransformsProvider
 	{
 		/// <summary>
-		/// Resamples the bitmap to width x height with the interpolation asked for. An indexed
-		/// bitmap becomes 32-bit ARGB, so that its transparent pixels stay transparent.
+		/// Resamples the bitmap to width x height with the interpolation asked for; a side of 0
+		/// follows the other one, keeping the proportions. An indexed bitmap becomes 32-bit ARGB,
+		/// so that its transparent pixels stay transparent.
 		/// </summary>
 		public void Resize(int width, int height, InterpolationMode interpolationMode)
 		{
-			if (width <= 0)
-				throw new ArgumentOutOfRangeException("width");
-			if (height <= 0)
-				throw new ArgumentOutOfRangeException("height");
+			if (width < 0 || height < 0 || (width == 0 && height == 0))
+				throw new ArgumentOutOfRangeException(width <= 0 ? "width" : "height");
 
 			m_pBitmap.Lock();
 			try
@@ -23,6 +22,10 @@ namespace Dalrivex.GraphicsMill.Transforms
 				System.Drawing.Bitmap source = m_pBitmap._GdiBitmap;
 				if (source == null)
 					throw new Exception("The bitmap is empty.");
+				if (width == 0)
+					width = Math.Max(1, (int)Math.Round((double)source.Width * height / source.Height));
+				if (height == 0)
+					height = Math.Max(1, (int)Math.Round((double)source.Height * width / source.Width));
 				System.Drawing.Imaging.PixelFormat format = source.PixelFormat;
 				if ((format & System.Drawing.Imaging.PixelFormat.Indexed) != 0)
 					format = System.Drawing.Imaging.PixelFormat.Format32bppArgb;
