@@ -30,7 +30,8 @@ namespace Dalrivex.GraphicsMill
 			s_bLoaded = true;
 			dlopen("libgdiplus.so.0", RTLD_NOW | RTLD_GLOBAL);
 			string architecture = RuntimeInformation.OSArchitecture == Architecture.Arm64 ? "arm64" : "x64";
-			string path = Path.Combine(Path.GetDirectoryName(typeof(ImageMagick.MagickImage).Assembly.Location), "libMagick.Native-Q8-" + architecture + ".dll.so");
+			// CodeBase: the folder the assembly came from, also when ASP.NET runs a shadow copy of it.
+			string path = Path.Combine(Path.GetDirectoryName(new Uri(typeof(ImageMagick.MagickImage).Assembly.CodeBase).LocalPath), "libMagick.Native-Q8-" + architecture + ".dll.so");
 			if (File.Exists(path))
 				dlopen(path, RTLD_NOW | RTLD_DEEPBIND);
 		}

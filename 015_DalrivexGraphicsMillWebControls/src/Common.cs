@@ -69,7 +69,7 @@ namespace Dalrivex.GraphicsMill.WebControls
                 }
                 else
                     script = "<script type=\"text/javascript\">\r\n<!--\r\nvar __gmResources=new Object();\r\n__gmResources.getUrl=function(name){\r\n   return \"" + _config.ClientScriptsLocation + "\" + name;\r\n}\r\n//-->\r\n</script>\r\n";
-                pPage.RegisterClientScriptBlock("GraphicsMill_ClientScriptsLocation", script);
+                pPage.RegisterClientScriptBlock("GraphicsMill_Resources", script);
             }
         }
 

@@ -106,6 +106,13 @@ namespace Dalrivex.GraphicsMill.Codecs
 			using (ImageMagick.MagickImage image = bitmap.ToMagickImage(true))
 			{
 				MetadataBlocks.SetProfiles(image, m_pExif, m_pIptc, m_strXmp);
+				JpegFrame options = frame as JpegFrame;
+				if (options != null)
+				{
+					image.Quality = (uint)options._Quality;
+					if (options._Progressive)
+						image.Settings.Interlace = ImageMagick.Interlace.Plane;
+				}
 				image.Write(m_pStream, ImageMagick.MagickFormat.Jpeg);
 			}
 		}

@@ -1,0 +1,37 @@
+namespace Dalrivex.GraphicsMill.Transforms
+{
+	public sealed partial class TransformsProvider
+	{
+		/// <summary>
+		/// Keeps the rectangle (x, y, width, height) of the bitmap; what of it lies outside the
+		/// bitmap is filled with background.
+		/// </summary>
+		public void Crop(int x, int y, int width, int height, RgbColor background)
+		{
+			if (width <= 0)
+				throw new System.ArgumentOutOfRangeException("width");
+			if (height <= 0)
+				throw new System.ArgumentOutOfRangeException("height");
+
+			m_pBitmap.Lock();
+			try
+			{
+				System.Drawing.Bitmap source = m_pBitmap._GdiBitmap;
+				if (source == null)
+					throw new Exception("The bitmap is empty.");
+				System.Drawing.Bitmap result = new System.Drawing.Bitmap(width, height, System.Drawing.Imaging.PixelFormat.Format24bppRgb);
+				result.SetResolution(source.HorizontalResolution, source.VerticalResolution);
+				using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(result))
+				{
+					g.Clear(background.ToGdiplusColor());
+					g.DrawImage(source, new System.Drawing.Rectangle(-x, -y, source.Width, source.Height));
+				}
+				m_pBitmap._GdiBitmap = result;
+			}
+			finally
+			{
+				m_pBitmap.Unlock();
+			}
+		}
+	}
+}
