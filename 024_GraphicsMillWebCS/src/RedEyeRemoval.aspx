@@ -8,7 +8,7 @@ function face() { return gmGetController('RectangleRubberband1').getRectangle();
 function viewer() { return gmGetViewer('BitmapViewer1'); }
 function semiautomatic() { var r = face(); viewer().invokeRemoteMethod('RemoveRedEyeSemiautomatically', [r.x, r.y, r.width, r.height]); }
 function manual() {
-	viewer().clickHandler = function (p) { var r = face(); viewer().invokeRemoteMethod('RemoveRedEyeManually', [r.x, r.y, r.width, r.height, Math.round(p.x), Math.round(p.y)]); };
+	viewer().clickHandler = function (p) { var r = face(); viewer().invokeRemoteMethod('RemoveRedEyeManually', [r.x, r.y, r.width, r.height, Math.round(p.x - r.x), Math.round(p.y - r.y)]); };
 }
 </script>
 <p>Put the square over the face, then

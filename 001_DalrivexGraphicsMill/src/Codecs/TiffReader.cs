@@ -38,6 +38,16 @@ namespace Dalrivex.GraphicsMill.Codecs
 		}
 
 		/// <summary>
+		/// The pages are TiffFrames.
+		/// </summary>
+		protected internal override IFrame OnFrameLoad(int index)
+		{
+			TiffFrame frame = new TiffFrame();
+			frame._Attach(this, index);
+			return frame;
+		}
+
+		/// <summary>
 		/// A new dictionary of the file's EXIF metadata, or null when it has none.
 		/// </summary>
 		public ExifDictionary Exif

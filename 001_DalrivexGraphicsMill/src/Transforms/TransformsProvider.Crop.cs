@@ -20,7 +20,6 @@ namespace Dalrivex.GraphicsMill.Transforms
 				if (source == null)
 					throw new Exception("The bitmap is empty.");
 				System.Drawing.Bitmap result = new System.Drawing.Bitmap(width, height, System.Drawing.Imaging.PixelFormat.Format24bppRgb);
-				result.SetResolution(source.HorizontalResolution, source.VerticalResolution);
 				using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(result))
 				{
 					g.Clear(background.ToGdiplusColor());
