@@ -18,7 +18,7 @@ namespace Dalrivex.GraphicsMill
 	{
 		private System.Drawing.Color m_pColor;
 
-		internal RgbColor(System.Drawing.Color color)
+		public RgbColor(System.Drawing.Color color)
 		{
 			m_pColor = color;
 		}

@@ -7,7 +7,7 @@ namespace Dalrivex.GraphicsMill
 	/// An ICC colour profile, read from an .icc/.icm file or from an image. ImageMagick (its
 	/// Little CMS) reads it and converts colours through it.
 	/// </summary>
-	public class ColorProfile
+	public partial class ColorProfile
 	{
 		private readonly ImageMagick.ColorProfile m_pProfile;
 		private readonly string m_strFileName;

@@ -8,5 +8,9 @@ namespace Dalrivex.GraphicsMill
 		Rgb,
 		Cmyk,
 		GrayScale,
+		Unknown,
+		Lab,
+
+		Grayscale = GrayScale,
 	}
 }

@@ -7,7 +7,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 	/// value: v' = (v - 127.5) * (1 + Amount) + 127.5. Amount 0 leaves the image as it is, -1
 	/// makes it flat grey.
 	/// </summary>
-	public class Contrast : BitmapTransform
+	public partial class Contrast : BitmapTransform
 	{
 		private float m_fltAmount;
 
@@ -36,6 +36,8 @@ namespace Dalrivex.GraphicsMill.Transforms
 
 		internal override System.Drawing.Bitmap Apply(System.Drawing.Bitmap source, Action<int, int> progress)
 		{
+			if (m_blnAuto)
+				return new Levels { Auto = true }.Apply(source, progress);
 			byte[] table = new byte[256];
 			for (int i = 0; i < 256; i++)
 			{

@@ -5,7 +5,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 	/// <summary>
 	/// Cuts out the part of the bitmap that Rectangle gives.
 	/// </summary>
-	public class Crop : BitmapTransform
+	public partial class Crop : BitmapTransform
 	{
 		private System.Drawing.Rectangle m_objRectangle;
 

@@ -21,5 +21,9 @@ namespace Dalrivex.GraphicsMill.Transforms
 		/// The size is given in pixels: the image takes exactly that width and height.
 		/// </summary>
 		ByImageSize = 2,
+
+		Exact = ByImageSize,
+
+		PreserveAll = Proportional,
 	}
 }
