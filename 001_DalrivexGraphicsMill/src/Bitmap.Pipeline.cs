@@ -14,6 +14,11 @@ namespace Dalrivex.GraphicsMill
 				g.Clear(color.ToGdiplusColor());
 		}
 
+		public void ApplyTransform(Dalrivex.GraphicsMill.Transforms.BitmapTransform transform)
+		{
+			transform.ApplyTransform(this);
+		}
+
 		public bool HasAlpha
 		{
 			get

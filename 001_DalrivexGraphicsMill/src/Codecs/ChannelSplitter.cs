@@ -19,7 +19,7 @@ namespace Dalrivex.GraphicsMill
 	/// The last step of a pipeline that writes channels of the image as grayscale images, each
 	/// to the writer set for it.
 	/// </summary>
-	public abstract class ChannelSplitter : PipelineElement
+	public abstract class ChannelSplitter : Codecs.PipelineElement
 	{
 		private readonly Dictionary<Channel, Codecs.ImageWriter> m_pWriters = new Dictionary<Channel, Codecs.ImageWriter>();
 

@@ -11,6 +11,9 @@ namespace Dalrivex.GraphicsMill.Codecs
 		AlternativeArray,
 		Struct,
 		LocalizedText,
+
+		Simple = SimpleValue,
+		Structure = Struct,
 	}
 
 	/// <summary>

@@ -1,6 +1,6 @@
 namespace Dalrivex.GraphicsMill.Transforms
 {
-	public abstract partial class BitmapTransform
+	public abstract partial class BitmapTransform : System.IDisposable
 	{
 		/// <summary>
 		/// The transform as a pipeline step: a new bitmap from the input, keeping its colour

@@ -139,7 +139,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 	/// </summary>
 	public class Combiner : BitmapTransform
 	{
-		private PipelineElement m_pTopImage;
+		private Codecs.PipelineElement m_pTopImage;
 		private CombineMode m_enuMode;
 		private int m_intX;
 		private int m_intY;
@@ -150,7 +150,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 		/// </summary>
 		public event EventHandler<CombinerOnInitEventArgs> OnInit;
 
-		public PipelineElement TopImage
+		public Codecs.PipelineElement TopImage
 		{
 			get
 			{

@@ -191,7 +191,7 @@ namespace GraphicsMillSamples.Tools
          return string.Format( "image/{0}", fileFormat.ToString().ToLower() );
       }
 
-      public static string ShrinkString( string str, int maxLength )
+      public static string ShrinkString( this string str, int maxLength )
       {
          // The result is exactly maxLength characters including the "..." suffix; maxLength below
          // 3 throws.

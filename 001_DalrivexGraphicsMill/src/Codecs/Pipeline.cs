@@ -1,6 +1,6 @@
 using System.Collections.Generic;
 
-namespace Dalrivex.GraphicsMill
+namespace Dalrivex.GraphicsMill.Codecs
 {
 	/// <summary>
 	/// A step of a pipeline: a reader that gives the image, a transform that changes it, or a
