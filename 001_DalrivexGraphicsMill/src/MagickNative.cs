@@ -31,6 +31,8 @@ namespace Dalrivex.GraphicsMill
 			dlopen("libgdiplus.so.0", RTLD_NOW | RTLD_GLOBAL);
 			string architecture = RuntimeInformation.OSArchitecture == Architecture.Arm64 ? "arm64" : "x64";
 			string path = Path.Combine(Path.GetDirectoryName(typeof(ImageMagick.MagickImage).Assembly.Location), "libMagick.Native-Q8-" + architecture + ".dll.so");
+			if (!File.Exists(path))
+				path = Path.Combine(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "bin"), Path.GetFileName(path));
 			if (File.Exists(path))
 				dlopen(path, RTLD_NOW | RTLD_DEEPBIND);
 		}
