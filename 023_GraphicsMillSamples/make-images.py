@@ -47,7 +47,7 @@ def with_segments(jpeg, segments):
 
 with tempfile.TemporaryDirectory() as tmp:
     photo, thumb = os.path.join(tmp, "photo.jpg"), os.path.join(tmp, "thumb.jpg")
-    scene = ["-size", "320x240", "gradient:#3060c0-#f0c080", "-fill", "#206020", "-draw", "polygon 0,240 90,150 170,200 250,120 320,190 320,240", "-fill", "#fff0a0", "-draw", "circle 240,60 240,85"]
+    scene = ["-size", "320x240", "gradient:#3060c0-#f0c080", "-fill", "#206020", "-draw", "polygon 0,240 90,150 170,200 250,120 320,190 320,240", "-fill", "#fff0a0", "-draw", "circle 240,60 240,85", "-resize", "1024x768"]
     convert(*scene, "-strip", "-quality", "85", photo)
     convert(photo, "-resize", "80x60", "-strip", thumb)
     with open(os.path.join(here, "Gallery", "Lake.jpg"), "wb") as f:

@@ -39,6 +39,8 @@ namespace Dalrivex.GraphicsMill
 		{
 			if (!destination.m_blnCmyk)
 			{
+				if ((destination.m_pGdiBitmap.PixelFormat & System.Drawing.Imaging.PixelFormat.Indexed) != 0)
+					destination.ColorManagement.Convert(PixelFormat.Format32bppArgb);
 				Draw(destination, x, y, width, height);
 				return;
 			}

@@ -22,6 +22,14 @@ namespace Dalrivex.GraphicsMill
 		/// </summary>
 		public void Convert(PixelFormat pixelFormat)
 		{
+			if (pixelFormat == PixelFormat.Format8bppGrayScale)
+			{
+				ConvertToContinuous(ColorSpace.GrayScale, false, false);
+				return;
+			}
+			// CMYK with alpha stays ARGB until it is drawn onto a CMYK image (Bitmap.Draw).
+			if (pixelFormat == PixelFormat.Format40bppAcmyk)
+				return;
 			m_pBitmap.Lock();
 			try
 			{

@@ -58,6 +58,7 @@ namespace GraphicsMillSamples.Handlers
                                 using (MemoryStream tempStream = new MemoryStream())
                                 {
                                     Watermark(filename, tempStream, writerSettings, text, textSettings);
+                                    tempStream.Position = 0;
                                     using (ImageReader tempReader = ImageReader.Create(tempStream))
                                     {
                                         using (ImageWriter outputWriter = ImageWriter.Create(outputStream, writerSettings))

@@ -50,7 +50,7 @@ namespace GraphicsMillSamples.Handlers
                 }
 
                 // Combine images
-                background.Draw(overlay, x, y, overlay.Width, overlay.Height, Dalrivex.GraphicsMill.Transforms.CombineMode.Alpha);
+                overlay.Draw(background, x, y, overlay.Width, overlay.Height, Dalrivex.GraphicsMill.Transforms.CombineMode.Alpha);
                 background.Save(output, writerSettings);
             }
         }

@@ -32,6 +32,7 @@ namespace GraphicsMillSamples.Handlers
                     using (MemoryStream tempStream = new MemoryStream())
                     {
                         Crop(filename, tempStream, tempWriterSettings, x, y, width, height);
+                        tempStream.Position = 0;
                         using (var reader = ImageReader.Create(tempStream))
                         {
                             CreatePreviewImage(reader, outputStream, tempWriterSettings,

@@ -36,6 +36,7 @@ namespace GraphicsMillSamples.Handlers
                         using (var memoryStream = new MemoryStream())
                         {
                             GetExifThumbnail(filename, memoryStream);
+                            memoryStream.Position = 0;
                             using (var imageReader = ImageReader.Create(memoryStream))
                             {
                                 CreatePreviewImage(imageReader, outputStream, Utils.MakeWriterSettings(fileFormat), Convert.ToInt32(_request["thumbWidth"]), Convert.ToInt32(_request["thumbHeight"]));

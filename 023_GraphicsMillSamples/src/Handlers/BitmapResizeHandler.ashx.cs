@@ -11,6 +11,7 @@ namespace GraphicsMillSamples.Handlers
     /// </summary>
     public class BitmapResizeHandler : BaseResizeHandler
     {
+        #region Code snippet
         /// <summary>
         /// Resizes passed image
         /// </summary>
@@ -22,5 +23,6 @@ namespace GraphicsMillSamples.Handlers
                 bitmap.Save(outputStream, writerSettings);
             }
         }
+        #endregion Code snippet
     }
 }

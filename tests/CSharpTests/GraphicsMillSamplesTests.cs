@@ -1,0 +1,222 @@
+using System;
+using System.Diagnostics;
+using System.IO;
+using System.IO.Compression;
+using System.Linq;
+using System.Net;
+using System.Net.Http;
+using System.Text.RegularExpressions;
+using Xunit;
+
+namespace CSharpTests
+{
+	/// <summary>
+	/// Starts the 023 site on the host of hosting/ (nginx and fastcgi-mono-server4) for the tests.
+	/// </summary>
+	public sealed class SamplesSite : IDisposable
+	{
+		internal const string Url = "http://127.0.0.1:8123/samples023/";
+		private readonly string m_strHosting;
+
+		public SamplesSite()
+		{
+			string root = AppDomain.CurrentDomain.BaseDirectory;
+			while (!File.Exists(Path.Combine(root, "GraphicsMill.sln")))
+				root = Path.GetDirectoryName(root);
+			m_strHosting = Path.Combine(root, "hosting");
+			Run("start.sh", "/samples023:023_GraphicsMillSamples/src");
+			for (int i = 0; i < 60; i++)
+			{
+				try
+				{
+					using (HttpClient client = new HttpClient())
+						if (client.GetAsync(Url + "Demos/Resize.aspx").Result.StatusCode == HttpStatusCode.OK)
+							return;
+				}
+				catch (AggregateException)
+				{
+				}
+				System.Threading.Thread.Sleep(500);
+			}
+		}
+
+		private void Run(string script, string arguments)
+		{
+			ProcessStartInfo start = new ProcessStartInfo("sh", Path.Combine(m_strHosting, script) + " " + arguments) { UseShellExecute = false };
+			start.EnvironmentVariables["PORT"] = "8123";
+			start.EnvironmentVariables["FASTCGI_PORT"] = "9123";
+			start.EnvironmentVariables["RUN_DIR"] = Path.Combine(m_strHosting, "run-tests");
+			using (Process process = Process.Start(start))
+				process.WaitForExit();
+		}
+
+		public void Dispose()
+		{
+			Run("stop.sh", "");
+		}
+	}
+
+	/// <summary>
+	/// The demos of the 023 site, each requested as a browser does, in one session.
+	/// </summary>
+	public class GraphicsMillSamplesTests : IClassFixture<SamplesSite>
+	{
+		private readonly HttpClient m_pClient = new HttpClient(new HttpClientHandler { CookieContainer = new CookieContainer() }) { BaseAddress = new Uri(SamplesSite.Url) };
+
+		private string Page(string path)
+		{
+			return m_pClient.GetStringAsync(path).Result;
+		}
+
+		private static string ImageId(string html, string name)
+		{
+			return Regex.Match(html, "value=\"(\\d+)\">" + Regex.Escape(name)).Groups[1].Value;
+		}
+
+		private byte[] Get(string path, string contentType)
+		{
+			HttpResponseMessage response = m_pClient.GetAsync(path).Result;
+			Assert.Equal(HttpStatusCode.OK, response.StatusCode);
+			Assert.Equal(contentType, response.Content.Headers.ContentType.MediaType);
+			return response.Content.ReadAsByteArrayAsync().Result;
+		}
+
+		private static System.Drawing.Bitmap Picture(byte[] data)
+		{
+			return new System.Drawing.Bitmap(new MemoryStream(data));
+		}
+
+		private static string[] ZipEntries(byte[] data)
+		{
+			using (ZipArchive zip = new ZipArchive(new MemoryStream(data)))
+				return zip.Entries.Select(e => e.Name).Where(n => !n.StartsWith("[")).ToArray();
+		}
+
+		[Fact]
+		public void GalleryHoldsTheSamplesAndRefusesAnUploadOfAnotherType()
+		{
+			string html = Page("Demos/Resize.aspx");
+			Assert.Contains(">Lake.jpg</option>", html);
+			Assert.Contains(">Shapes.png</option>", html);
+
+			MultipartFormDataContent form = new MultipartFormDataContent();
+			foreach (Match field in Regex.Matches(html, "<input type=\"hidden\" name=\"([^\"]+)\" id=\"[^\"]*\" value=\"([^\"]*)\""))
+				form.Add(new StringContent(WebUtility.HtmlDecode(field.Groups[2].Value)), field.Groups[1].Value);
+			form.Add(new StringContent(ImageId(html, "Lake.jpg")), "ctl00$ImageDropDownList");
+			form.Add(new ByteArrayContent(new byte[] { 1, 2, 3 }), "ctl00$FileInput", "notes.txt");
+			string answer = m_pClient.PostAsync("Demos/Resize.aspx", form).Result.Content.ReadAsStringAsync().Result;
+			Assert.Contains("The \".txt\" files are not allowed.", answer);
+		}
+
+		[Fact]
+		public void ResizeGivesThePreviewInsideItsBoxAndTheSizesAsZip()
+		{
+			string id = ImageId(Page("Demos/Resize.aspx?pipeline=true"), "Lake.jpg");
+			using (System.Drawing.Bitmap preview = Picture(Get("Handlers/BitmapResizeHandler.ashx?imageId=" + id + "&preview=True&width=259&height=259&quality=High", "image/jpeg")))
+				Assert.Equal(259, preview.Width);
+			string[] files = ZipEntries(Get("Handlers/PipelineResizeHandler.ashx?imageId=" + id + "&preview=False&width=100&height=80&width=50&height=40&quality=Low&downloadToken=1", "application/zip"));
+			Assert.Equal(new[] { "Lake.jpg", "Lake_100x80.png", "Lake_50x40.png" }, files);
+		}
+
+		[Fact]
+		public void CropCutsTheRubberbandRectangle()
+		{
+			string html = Page("Demos/Crop.aspx");
+			string[] rectangle = Regex.Match(html, "value=\"(\\d+,\\d+,\\d+,\\d+)\"").Groups[1].Value.Split(',');
+			Assert.Equal(new[] { "282", "211", "461", "346" }, rectangle);
+			string query = "imageId=" + ImageId(html, "Lake.jpg") + "&x=282&y=211&width=461&height=346";
+			using (System.Drawing.Bitmap cropped = Picture(Get("Handlers/BitmapCropImageHandler.ashx?" + query + "&preview=False&downloadToken=1", "application/octet-stream")))
+				Assert.Equal(new System.Drawing.Size(461, 346), cropped.Size);
+			using (System.Drawing.Bitmap preview = Picture(Get("Handlers/BitmapCropImageHandler.ashx?" + query + "&preview=True&thumbWidth=220&thumbHeight=220", "image/jpeg")))
+				Assert.Equal(220, preview.Width);
+		}
+
+		[Theory]
+		[InlineData("Watermarking.aspx", "BitmapWatermarkHandler.ashx", "Lake.jpg")]
+		[InlineData("Watermarking.aspx?pipeline=true", "PipelineWatermarkHandler.ashx", "Lake.jpg")]
+		[InlineData("Watermarking.aspx?pipeline=true&colorSpace=cmyk", "PipelineCmykWatermarkHandler.ashx", "CmykLake.jpg")]
+		public void WatermarkWritesTheTextInTheCorner(string page, string handler, string picture)
+		{
+			string query = "Handlers/" + handler + "?imageId=" + ImageId(Page("Demos/" + page), picture) + "&thumbWidth=400&thumbHeight=400&fontFamily=DejaVu%20Sans&fontSize=Big&isBold=true&isItalic=false&isUnderlined=false&fontColor=ff0000";
+			using (System.Drawing.Bitmap plain = Picture(Get(query + "&preview=True&watermarkText=%20", "image/jpeg")))
+			using (System.Drawing.Bitmap marked = Picture(Get(query + "&preview=True&watermarkText=Mill", "image/jpeg")))
+			{
+				int changed = 0;
+				for (int y = marked.Height * 3 / 4; y < marked.Height; y++)
+					for (int x = marked.Width / 2; x < marked.Width; x++)
+						if (Math.Abs(marked.GetPixel(x, y).R - plain.GetPixel(x, y).R) > 60)
+							changed++;
+				Assert.True(changed > 20, changed + " pixels changed");
+			}
+		}
+
+		[Fact]
+		public void AdjustColorsBrightens()
+		{
+			string query = "Handlers/BitmapAdjustColorsHandler.ashx?imageId=" + ImageId(Page("Demos/AdjustColors.aspx"), "Lake.jpg") + "&preview=True&thumbWidth=390&thumbHeight=390";
+			using (System.Drawing.Bitmap plain = Picture(Get(query, "image/jpeg")))
+			using (System.Drawing.Bitmap brighter = Picture(Get(query + "&brightness=0.3", "image/jpeg")))
+				Assert.True(brighter.GetPixel(10, 250).G > plain.GetPixel(10, 250).G + 50);
+		}
+
+		[Fact]
+		public void CmykToRgbNamesTheProfilesAndConvertsBothWays()
+		{
+			string html = Page("Demos/ConvertingCmykToRgb.aspx");
+			Assert.Contains("Artifex CMYK SWOP Profile", html);
+			string query = "Handlers/BitmapHighQualityCmykToRgbHandler.ashx?imageId=" + ImageId(html, "CmykLake.jpg");
+			using (System.Drawing.Bitmap managed = Picture(Get(query + "&preview=True&thumbWidth=290&thumbHeight=290&colorManagement=on", "image/jpeg")))
+				Assert.Equal(290, managed.Width);
+			Assert.Equal(3, ZipEntries(Get(query.Replace("Bitmap", "Pipeline") + "&preview=False&downloadToken=1", "application/zip")).Length);
+		}
+
+		[Fact]
+		public void MetadataShowsExifIptcXmpAndTheThumbnail()
+		{
+			string html = Page("Demos/Metadata.aspx");
+			Assert.Contains("Sample camera", html);
+			Assert.Contains("Springfield", html);
+			Assert.Contains("Lake at dusk", html);
+			using (System.Drawing.Bitmap thumbnail = Picture(Get("Handlers/BitmapMetadataThumbnailHandler.ashx?imageId=" + ImageId(html, "Lake.jpg") + "&preview=True&thumbWidth=160&thumbHeight=120", "image/bmp")))
+				Assert.Equal(new System.Drawing.Size(80, 60), thumbnail.Size);
+		}
+
+		[Fact]
+		public void ChannelSplitterGivesEachChannelAndTheZip()
+		{
+			string html = Page("Demos/ChannelSplitter.aspx");
+			string id = ImageId(html, "Lake.jpg");
+			Assert.Contains("channel=2&thumbWidth=120", html);
+			using (System.Drawing.Bitmap red = Picture(Get("Handlers/PipelineExtractChannelHandler.ashx?imageId=" + id + "&preview=True&channel=2&thumbWidth=120&thumbHeight=120", "image/jpeg")))
+			{
+				System.Drawing.Color sun = red.GetPixel(90, 20);
+				Assert.True(sun.R > 200 && Math.Abs(sun.R - sun.B) < 10, sun.ToString());
+			}
+			string[] files = ZipEntries(Get("Handlers/PipelineExtractChannelHandler.ashx?imageId=" + id + "&preview=False&channel=2&channel=0&downloadToken=1", "application/zip"));
+			Assert.Equal(new[] { "Lake.jpg", "Lake.ChannelRed.jpeg", "Lake.ChannelBlue.jpeg" }, files);
+		}
+
+		[Theory]
+		[InlineData("CombineImages.aspx", "BitmapCombineHandler.ashx")]
+		[InlineData("CombineImages.aspx?pipeline=true", "PipelineCombineHandler.ashx")]
+		public void CombineLaysThePictureWhereItIsPlaced(string page, string handler)
+		{
+			string html = Page("Demos/" + page);
+			Assert.Contains("data-name=\"ForegroundImage\"", html);
+			string query = "Handlers/" + handler + "?imageId=" + ImageId(html, "Lake.jpg") + "&preview=False&bgCenterX=275.5&bgCenterY=200&bgWidth=551&bgHeight=413&fgCenterX=100&fgCenterY=100&fgWidth=120&fgHeight=80&fgAngle=0&downloadToken=1";
+			using (System.Drawing.Bitmap combined = Picture(Get(query, "application/octet-stream")))
+			{
+				System.Drawing.Color overlay = combined.GetPixel(261, 152);
+				Assert.True(overlay.R > 200 && overlay.G > 150 && overlay.B < 80, overlay.ToString());
+			}
+		}
+
+		[Fact]
+		public void SourceTabListsTheFilesAndShowsTheirSnippet()
+		{
+			Page("Demos/Resize.aspx");
+			Assert.Contains("file=BitmapResizeHandler.ashx.cs", Page("Handlers/SourceCodeHandler.ashx?key=Resize"));
+			Assert.Contains("bitmap.Transforms.Resize(width, height, interpolationMode);", Page("Handlers/SourceCodeHandler.ashx?key=Resize&file=BitmapResizeHandler.ashx.cs"));
+		}
+	}
+}
