@@ -86,35 +86,39 @@ namespace Dalrivex.GraphicsMill.Codecs
 			frame._Initialize(m_intWidth, m_intHeight, PixelFormat.Format24bppRgb, 96f, 96f);
 		}
 
-		/// <summary>
-		/// ffmpeg seeks to the frame's time (decoding on from the key frame before it) and gives
-		/// the frame as a BMP image.
-		/// </summary>
 		internal override void _LoadFrameBitmap(Frame frame, Bitmap bitmap, int thumbnailWidth, int thumbnailHeight)
 		{
 			Lock();
 			try
 			{
 				CheckOpened();
-				string time = ((double)frame._Index * m_pFile.Scale / m_pFile.Rate).ToString("0.000000", CultureInfo.InvariantCulture);
-				ProcessStartInfo info = new ProcessStartInfo("ffmpeg", "-v error -ss " + time + " -i \"" + m_pFile.FileName + "\" -an -frames:v 1 -f image2pipe -c:v bmp -");
-				info.UseShellExecute = false;
-				info.RedirectStandardOutput = true;
-				MemoryStream image = new MemoryStream();
-				using (Process ffmpeg = Process.Start(info))
-				{
-					ffmpeg.StandardOutput.BaseStream.CopyTo(image);
-					ffmpeg.WaitForExit();
-				}
-				if (image.Length == 0)
-					throw new MediaCorruptedException();
-				image.Position = 0;
-				bitmap._GdiBitmap = Bitmap.LoadGdiBitmap(image);
+				bitmap._GdiBitmap = _DecodeFrame(m_pFile.FileName, (double)frame._Index * m_pFile.Scale / m_pFile.Rate);
 			}
 			finally
 			{
 				Unlock();
 			}
+		}
+
+		/// <summary>
+		/// The frame shown at the time (in seconds) of a media file, decoded by ffmpeg, which seeks
+		/// there (decoding on from the key frame before it) and gives the frame as a BMP image.
+		/// </summary>
+		internal static System.Drawing.Bitmap _DecodeFrame(string fileName, double time)
+		{
+			ProcessStartInfo info = new ProcessStartInfo("ffmpeg", "-v error -ss " + time.ToString("0.000000", CultureInfo.InvariantCulture) + " -i \"" + fileName + "\" -an -frames:v 1 -f image2pipe -c:v bmp -");
+			info.UseShellExecute = false;
+			info.RedirectStandardOutput = true;
+			MemoryStream image = new MemoryStream();
+			using (Process ffmpeg = Process.Start(info))
+			{
+				ffmpeg.StandardOutput.BaseStream.CopyTo(image);
+				ffmpeg.WaitForExit();
+			}
+			if (image.Length == 0)
+				throw new MediaCorruptedException();
+			image.Position = 0;
+			return Bitmap.LoadGdiBitmap(image);
 		}
 
 		private void LoadFrameCount()

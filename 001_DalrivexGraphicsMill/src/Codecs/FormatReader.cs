@@ -102,6 +102,18 @@ namespace Dalrivex.GraphicsMill.Codecs
 			return 0;
 		}
 
+		/// <summary>
+		/// Whether LoadFrame takes any index; a reader that can only step forward (IFrameEnumerator)
+		/// loads the frame it has moved to.
+		/// </summary>
+		public virtual bool IsFrameSeekable
+		{
+			get
+			{
+				return true;
+			}
+		}
+
 		public IFrame LoadFrame(int index)
 		{
 			Lock();

@@ -7,7 +7,20 @@ namespace Dalrivex.GraphicsMill.Codecs
 	/// QTReaderLicenseProvider.
 	/// </summary>
 	[LicenseProvider(typeof(Dalrivex.GraphicsMill.Licensing.QTReaderLicenseProvider))]
-	public sealed partial class QTReader
+	public sealed partial class QTReader : MediaProcessorReader
 	{
+		public QTReader() : base(new string[] { "mov" })
+		{
+		}
+
+		public QTReader(string fileName) : this()
+		{
+			Open(fileName);
+		}
+
+		public override object Clone()
+		{
+			return new QTReader();
+		}
 	}
 }
