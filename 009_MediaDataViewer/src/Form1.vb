@@ -376,7 +376,7 @@ Partial Public Class Form1
         ' On a resize (resizeControl True) the range and position are kept, so the frame being
         ' viewed does not jump back to 0.
         If Not resizeControl Then
-            _trackBar.SetRange(0, _reader.FrameCount - 1)
+            _trackBar.SetRange(0, Math.Max(0, _reader.FrameCount - 1))
             _trackBar.Value = 0
         End If
 
