@@ -7,7 +7,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 	/// Divides the image into cells, counted from its top left corner, and fills each cell with
 	/// its average colour.
 	/// </summary>
-	public class Mosaic : BitmapTransform
+	public partial class Mosaic : BitmapTransform
 	{
 		private readonly int m_intCellWidth;
 		private readonly int m_intCellHeight;

@@ -67,7 +67,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 			}
 		}
 
-		public bool IsPixelFormatSupported(PixelFormat pixelFormat)
+		public override bool IsPixelFormatSupported(PixelFormat pixelFormat)
 		{
 			return pixelFormat == PixelFormat.Format24bppRgb || pixelFormat == PixelFormat.Format32bppRgb
 				|| pixelFormat == PixelFormat.Format32bppArgb;

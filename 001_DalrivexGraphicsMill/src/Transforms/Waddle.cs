@@ -7,7 +7,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 	/// shifted along it by up to Radius pixels, the shift running round a circle of that radius as
 	/// the lines go by.
 	/// </summary>
-	public class Waddle : BitmapTransform
+	public partial class Waddle : BitmapTransform
 	{
 		private float m_fltRadius;
 		private Direction m_enuDirection;
