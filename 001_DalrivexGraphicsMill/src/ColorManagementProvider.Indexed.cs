@@ -13,6 +13,16 @@ namespace Dalrivex.GraphicsMill
 		/// The palette given to the conversion, as it is.
 		/// </summary>
 		Fixed,
+
+		/// <summary>
+		/// Made from the image's own colours, PaletteEntryCount of them at most.
+		/// </summary>
+		Optimized,
+
+		/// <summary>
+		/// Another name of Optimized.
+		/// </summary>
+		Optimal = Optimized,
 	}
 
 	public sealed partial class ColorManagementProvider
@@ -41,6 +51,8 @@ namespace Dalrivex.GraphicsMill
 		/// </summary>
 		public void ConvertToIndexed(int bitsPerPixel, ColorPaletteType paletteType, ColorPalette palette)
 		{
+			if (palette == null && paletteType != ColorPaletteType.Fixed)
+				palette = Quantize(bitsPerPixel);
 			if (palette == null || palette.Count == 0)
 				throw new ArgumentNullException("palette");
 			System.Drawing.Imaging.PixelFormat format = bitsPerPixel <= 1 ? System.Drawing.Imaging.PixelFormat.Format1bppIndexed

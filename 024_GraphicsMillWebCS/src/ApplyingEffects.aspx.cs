@@ -185,7 +185,7 @@ namespace GraphicsMillWebCS
                     // Graphics Mill's GdiGraphics with opaque colours.
                     if (BitmapViewer1.Bitmap.PixelFormat == PixelFormat.Format32bppArgb)
                     {
-                        using (Graphics graphics = BitmapViewer1.Bitmap.GetGdiplusGraphics())
+                        using (System.Drawing.Graphics graphics = BitmapViewer1.Bitmap.GetGdiplusGraphics())
                         {
                             graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias;
 

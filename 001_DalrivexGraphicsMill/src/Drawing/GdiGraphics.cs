@@ -32,6 +32,41 @@ namespace Dalrivex.GraphicsMill.Drawing
 			}
 		}
 
+		public void FillRectangle(SolidBrush brush, int x, int y, int width, int height)
+		{
+			using (System.Drawing.SolidBrush gdiBrush = new System.Drawing.SolidBrush(brush.Color.ToGdiplusColor()))
+				m_pGraphics.FillRectangle(gdiBrush, x, y, width, height);
+		}
+
+		public void FillEllipse(SolidBrush brush, int x, int y, int width, int height)
+		{
+			using (System.Drawing.SolidBrush gdiBrush = new System.Drawing.SolidBrush(brush.Color.ToGdiplusColor()))
+				m_pGraphics.FillEllipse(gdiBrush, x, y, width, height);
+		}
+
+		public void DrawPolygon(Pen pen, System.Drawing.Point[] points)
+		{
+			using (System.Drawing.Pen gdiPen = pen.ToGdiplusPen())
+				m_pGraphics.DrawPolygon(gdiPen, points);
+		}
+
+		/// <summary>
+		/// The text without antialiasing; x is its left edge, centre or right edge as the font's
+		/// HorizontalAlignment says, y its top.
+		/// </summary>
+		public void DrawString(string text, Font font, SolidBrush brush, int x, int y)
+		{
+			using (System.Drawing.Font gdiFont = font.ToGdiplusFont())
+			using (System.Drawing.SolidBrush gdiBrush = new System.Drawing.SolidBrush(brush.Color.ToGdiplusColor()))
+			using (System.Drawing.StringFormat format = new System.Drawing.StringFormat(System.Drawing.StringFormat.GenericTypographic))
+			{
+				format.Alignment = font.HorizontalAlignment == HorizontalAlignment.Center ? System.Drawing.StringAlignment.Center
+					: font.HorizontalAlignment == HorizontalAlignment.Right ? System.Drawing.StringAlignment.Far : System.Drawing.StringAlignment.Near;
+				m_pGraphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.SingleBitPerPixelGridFit;
+				m_pGraphics.DrawString(text, gdiFont, gdiBrush, x, y, format);
+			}
+		}
+
 		public void Dispose()
 		{
 			m_pGraphics.Dispose();

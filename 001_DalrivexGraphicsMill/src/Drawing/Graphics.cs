@@ -46,9 +46,14 @@ namespace Dalrivex.GraphicsMill.Drawing
 	{
 		private readonly string m_strFamily;
 		private readonly int m_intSize;
-		private readonly bool m_blnBold;
-		private readonly bool m_blnItalic;
+		private bool m_blnBold;
+		private bool m_blnItalic;
 		private bool m_blnUnderline;
+		private HorizontalAlignment m_enuHorizontalAlignment = HorizontalAlignment.Left;
+
+		public Font(string family, int size) : this(family, size, false, false)
+		{
+		}
 
 		public Font(string family, int size, bool bold, bool italic)
 		{
@@ -56,6 +61,46 @@ namespace Dalrivex.GraphicsMill.Drawing
 			m_intSize = Math.Max(1, size);
 			m_blnBold = bold;
 			m_blnItalic = italic;
+		}
+
+		public bool Bold
+		{
+			get
+			{
+				return m_blnBold;
+			}
+			set
+			{
+				m_blnBold = value;
+			}
+		}
+
+		public bool Italic
+		{
+			get
+			{
+				return m_blnItalic;
+			}
+			set
+			{
+				m_blnItalic = value;
+			}
+		}
+
+		/// <summary>
+		/// Where the text stands from the point it is drawn at: the point is its left edge, centre
+		/// or right edge.
+		/// </summary>
+		public HorizontalAlignment HorizontalAlignment
+		{
+			get
+			{
+				return m_enuHorizontalAlignment;
+			}
+			set
+			{
+				m_enuHorizontalAlignment = value;
+			}
 		}
 
 		public bool Underline
@@ -81,20 +126,31 @@ namespace Dalrivex.GraphicsMill.Drawing
 		}
 	}
 
+	public enum HorizontalAlignment
+	{
+		Left,
+		Center,
+		Right,
+	}
+
 	public class SolidBrush
 	{
-		private readonly RgbColor m_pColor;
+		private Color m_pColor;
 
-		public SolidBrush(RgbColor color)
+		public SolidBrush(Color color)
 		{
 			m_pColor = color;
 		}
 
-		public RgbColor Color
+		public Color Color
 		{
 			get
 			{
 				return m_pColor;
+			}
+			set
+			{
+				m_pColor = value;
 			}
 		}
 	}

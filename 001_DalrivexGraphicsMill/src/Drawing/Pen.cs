@@ -7,14 +7,51 @@ namespace Dalrivex.GraphicsMill.Drawing
 	/// </summary>
 	public class Pen
 	{
-		private readonly RgbColor m_pColor;
-		private readonly float m_fltWidth;
+		private RgbColor m_pColor;
+		private float m_fltWidth;
 		private PenAlignment m_enuAlignment = PenAlignment.Center;
+		private DashStyle m_enuDashStyle = DashStyle.Solid;
 
 		public Pen(RgbColor color, float width)
 		{
 			m_pColor = color;
 			m_fltWidth = width;
+		}
+
+		public RgbColor Color
+		{
+			get
+			{
+				return m_pColor;
+			}
+			set
+			{
+				m_pColor = value;
+			}
+		}
+
+		public float Width
+		{
+			get
+			{
+				return m_fltWidth;
+			}
+			set
+			{
+				m_fltWidth = value;
+			}
+		}
+
+		public DashStyle DashStyle
+		{
+			get
+			{
+				return m_enuDashStyle;
+			}
+			set
+			{
+				m_enuDashStyle = value;
+			}
 		}
 
 		public PenAlignment Alignment
@@ -33,6 +70,7 @@ namespace Dalrivex.GraphicsMill.Drawing
 		{
 			System.Drawing.Pen pen = new System.Drawing.Pen(m_pColor.ToGdiplusColor(), m_fltWidth);
 			pen.Alignment = m_enuAlignment;
+			pen.DashStyle = m_enuDashStyle;
 			return pen;
 		}
 	}

@@ -14,3 +14,5 @@ convert -size 200x260 xc:white -fill black -pointsize 28 -draw "text 30,60 'Page
   \( -size 200x260 xc:white -fill black -pointsize 28 -draw "text 30,60 'Page 2'" -draw 'circle 100,170 100,120' \) \
   \( -size 200x260 xc:white -fill black -pointsize 28 -draw "text 30,60 'Page 3'" -draw 'line 20,100 180,240' \) \
   -monochrome -compress Group4 Fax.tif
+# SimpleImage reads the same picture under a capital B (two files on Linux).
+cp building.jpg Building.jpg
