@@ -16,12 +16,25 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
-		/// Draws on the bitmap's pixels; the bitmap must be in an RGB format.
+		/// Draws on the bitmap's pixels. GDI+ draws into no indexed format, so an indexed or
+		/// grayscale bitmap is drawn on as an RGB copy, whose colours take the nearest of the
+		/// palette when the graphics is disposed.
 		/// </summary>
 		public Drawing.GdiGraphics GetGdiGraphics()
 		{
 			if (m_pGdiBitmap == null)
 				throw new Exception("The bitmap is empty.");
+			if ((m_pGdiBitmap.PixelFormat & System.Drawing.Imaging.PixelFormat.Indexed) != 0)
+			{
+				ColorPalette palette = new ColorPalette(m_pGdiBitmap.Palette.Entries);
+				int bitsPerPixel = System.Drawing.Image.GetPixelFormatSize(m_pGdiBitmap.PixelFormat);
+				System.Drawing.Bitmap copy = ColorManagementProvider.Redraw(m_pGdiBitmap, Width, Height, System.Drawing.Imaging.PixelFormat.Format32bppArgb);
+				return new Drawing.GdiGraphics(System.Drawing.Graphics.FromImage(copy), delegate
+				{
+					_GdiBitmap = copy;
+					ColorManagement.ConvertToIndexed(bitsPerPixel, ColorPaletteType.Fixed, palette);
+				});
+			}
 			return new Drawing.GdiGraphics(System.Drawing.Graphics.FromImage(m_pGdiBitmap));
 		}
 

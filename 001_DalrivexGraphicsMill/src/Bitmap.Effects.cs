@@ -14,7 +14,7 @@ namespace Dalrivex.GraphicsMill
 		{
 			get
 			{
-				return (ToGdiPixelFormat(PixelFormat) & System.Drawing.Imaging.PixelFormat.Indexed) != 0;
+				return PixelFormat == PixelFormat.Format1bppIndexed || PixelFormat == PixelFormat.Format4bppIndexed || PixelFormat == PixelFormat.Format8bppIndexed;
 			}
 		}
 	}

@@ -78,6 +78,69 @@ namespace CSharpTests
 		}
 
 		[Fact]
+		public void SimpleImageServesTheBuildingWithEachEffect()
+		{
+			string[] effects = { "Blur", "DrawingString", "DrawingShapes", "EdgeDetect", "Emboss", "MaximumFilter", "MedianFilter", "MinimumFilter",
+				"Mosaic", "Noise", "ReduceColors", "Shadow", "Sharpen", "Solarize", "Spray", "Waddle" };
+			using (WebClient client = new WebClient())
+			using (System.Drawing.Bitmap original = new System.Drawing.Bitmap(new System.IO.MemoryStream(client.DownloadData(Site + "SimpleImage.aspx"))))
+			{
+				foreach (string effect in effects)
+				{
+					using (System.Drawing.Bitmap image = new System.Drawing.Bitmap(new System.IO.MemoryStream(client.DownloadData(Site + "SimpleImage.aspx?transform=" + effect))))
+					{
+						Assert.Equal(effect == "ReduceColors" ? "image/gif" : "image/jpeg", client.ResponseHeaders["Content-Type"]);
+						if (effect == "Shadow")
+						{
+							// The light grey shadow lies 10 pixels right and down, beyond the picture.
+							Assert.Equal(new System.Drawing.Size(330, 250), image.Size);
+							Assert.InRange(image.GetPixel(325, 245).R, 200, 220);
+							continue;
+						}
+						Assert.Equal(original.Size, image.Size);
+						long difference = 0;
+						for (int y = 0; y < original.Height; y += 4)
+							for (int x = 0; x < original.Width; x += 4)
+								difference += Math.Abs(image.GetPixel(x, y).ToArgb() - original.GetPixel(x, y).ToArgb()) > 0x30 ? 1 : 0;
+						Assert.True(difference > 20, effect + " changed " + difference + " sampled pixels");
+					}
+				}
+			}
+		}
+
+		[Fact]
+		public void ApplyingEffectsAppliesTheChosenEffectAndOffersWhatTheFormatAllows()
+		{
+			string html = Get("ApplyingEffects.aspx");
+			// The placeholder, the two drawings and the 13 effects that take 24-bit RGB.
+			Assert.Equal(16, Regex.Matches(TransformList(html), "<option").Count);
+			System.Drawing.Color sky;
+			using (System.Drawing.Bitmap image = ImageOf(html))
+				sky = image.GetPixel(10, 10);
+			html = Post("ApplyingEffects.aspx", html, ListChoice("DropDownListTransform", "Solarize"));
+			using (System.Drawing.Bitmap image = ImageOf(html))
+				Assert.InRange(image.GetPixel(10, 10).B, 255 - sky.B - 3, 255 - sky.B + 3);
+			// Indexed, the filters no longer apply; only the drawing is offered.
+			html = Post("ApplyingEffects.aspx", html, ListChoice("DropDownListColorSpace", "Indexed"));
+			Assert.Equal(3, Regex.Matches(TransformList(html), "<option").Count);
+			Assert.Contains("<option value=\"DrawingShapes\">", TransformList(html));
+		}
+
+		/// <summary>
+		/// A list's auto postback, with what the zoom rectangle navigator's script puts in its fields.
+		/// </summary>
+		private static NameValueCollection ListChoice(string list, string value)
+		{
+			return new NameValueCollection { { "__EVENTTARGET", list }, { list, value },
+				{ "__ZoomRectangleNavigator1_OutlineColor", "Black" }, { "__ZoomRectangleNavigator1_OutlineStyle", "Dashed" }, { "__ZoomRectangleNavigator1_OutlineWidth", "1" } };
+		}
+
+		private static string TransformList(string html)
+		{
+			return Regex.Match(html, "<select name=\"DropDownListTransform\".*?</select>", RegexOptions.Singleline).Value;
+		}
+
+		[Fact]
 		public void PhotoCroppingCropsTheViewersBitmapToTheRectangle()
 		{
 			string html = Get("PhotoCropping.aspx");

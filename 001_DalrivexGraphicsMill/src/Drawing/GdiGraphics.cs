@@ -8,10 +8,20 @@ namespace Dalrivex.GraphicsMill.Drawing
 	public class GdiGraphics : IDisposable
 	{
 		private readonly System.Drawing.Graphics m_pGraphics;
+		private readonly Action m_pDone;
 
 		internal GdiGraphics(System.Drawing.Graphics graphics)
 		{
 			m_pGraphics = graphics;
+		}
+
+		/// <summary>
+		/// A graphics on a copy of the bitmap's pixels; done stores the copy when it is disposed.
+		/// </summary>
+		internal GdiGraphics(System.Drawing.Graphics graphics, Action done)
+		{
+			m_pGraphics = graphics;
+			m_pDone = done;
 		}
 
 		/// <summary>
@@ -70,6 +80,8 @@ namespace Dalrivex.GraphicsMill.Drawing
 		public void Dispose()
 		{
 			m_pGraphics.Dispose();
+			if (m_pDone != null)
+				m_pDone();
 		}
 	}
 }

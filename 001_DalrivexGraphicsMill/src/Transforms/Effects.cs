@@ -5,19 +5,38 @@ namespace Dalrivex.GraphicsMill.Transforms
 	public abstract partial class BitmapTransform
 	{
 		/// <summary>
-		/// The pixel loops of the effects read and write ARGB values, so any format that is not
-		/// indexed can be transformed.
+		/// The pixel loops of the effects read and write ARGB values: RGB and grayscale formats
+		/// can be transformed, indexed and CMYK ones not.
 		/// </summary>
 		public virtual bool IsPixelFormatSupported(PixelFormat pixelFormat)
 		{
-			return (Bitmap.ToGdiPixelFormat(pixelFormat) & System.Drawing.Imaging.PixelFormat.Indexed) == 0;
+			return pixelFormat >= PixelFormat.Format8bppGrayScale && pixelFormat <= PixelFormat.Format32bppPargb;
 		}
 
 		/// <summary>
-		/// The ARGB pixels as a bitmap; a 24-bit source gives a 24-bit result.
+		/// The ARGB pixels as a bitmap; a 24-bit source gives a 24-bit result, a grayscale one the
+		/// pixels' luminance in grayscale.
 		/// </summary>
 		internal static System.Drawing.Bitmap ToBitmapLike(System.Drawing.Bitmap source, int[] pixels, int width, int height)
 		{
+			if (Bitmap.FromGdiPixelFormat(source) == PixelFormat.Format8bppGrayScale)
+			{
+				System.Drawing.Bitmap gray = new System.Drawing.Bitmap(width, height, System.Drawing.Imaging.PixelFormat.Format8bppIndexed);
+				Bitmap.SetGrayPalette(gray);
+				System.Drawing.Imaging.BitmapData data = gray.LockBits(new System.Drawing.Rectangle(0, 0, width, height), System.Drawing.Imaging.ImageLockMode.WriteOnly, gray.PixelFormat);
+				byte[] row = new byte[width];
+				for (int y = 0; y < height; y++)
+				{
+					for (int x = 0; x < width; x++)
+					{
+						int c = pixels[y * width + x];
+						row[x] = (byte)((((c >> 16) & 0xFF) * 299 + ((c >> 8) & 0xFF) * 587 + (c & 0xFF) * 114) / 1000);
+					}
+					System.Runtime.InteropServices.Marshal.Copy(row, 0, (IntPtr)((long)data.Scan0 + (long)y * data.Stride), width);
+				}
+				gray.UnlockBits(data);
+				return gray;
+			}
 			System.Drawing.Bitmap result = ToBitmap(pixels, width, height);
 			if (source.PixelFormat != System.Drawing.Imaging.PixelFormat.Format24bppRgb)
 				return result;
