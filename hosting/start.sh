@@ -6,7 +6,7 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 PORT="${1:-${GRAPHICSMILL_PORT:-8024}}"
 RUN="$PWD/hosting/run"
-SITES="/GraphicsMillWebCS:$PWD/024_GraphicsMillWebCS/src,/samples023:$PWD/023_GraphicsMillSamples/src"
+SITES="/GraphicsMillWebCS:$PWD/024_GraphicsMillWebCS/src,/samples023:$PWD/023_GraphicsMillSamples/src,/GraphicsMillWebVB:$PWD/019_GraphicsMillWebVB/src"
 
 if [ -f "$RUN/nginx.pid" ]; then nginx -c "$RUN/nginx.conf" -s stop 2>/dev/null || true; fi
 if [ -f "$RUN/mono.pid" ]; then kill "$(cat "$RUN/mono.pid")" 2>/dev/null || true; fi
@@ -22,4 +22,4 @@ echo $! > "$RUN/mono.pid"
 for i in $(seq 50); do [ -S "$RUN/mono.sock" ] && break; sleep 0.2; done
 chmod 666 "$RUN/mono.sock"
 nginx -c "$RUN/nginx.conf"
-echo "Serving on http://127.0.0.1:$PORT/GraphicsMillWebCS/ and http://127.0.0.1:$PORT/samples023/"
+echo "Serving on http://127.0.0.1:$PORT/GraphicsMillWebCS/, http://127.0.0.1:$PORT/GraphicsMillWebVB/ and http://127.0.0.1:$PORT/samples023/"

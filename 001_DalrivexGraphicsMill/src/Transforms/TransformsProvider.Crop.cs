@@ -3,6 +3,14 @@ namespace Dalrivex.GraphicsMill.Transforms
 	public sealed partial class TransformsProvider
 	{
 		/// <summary>
+		/// Keeps the rectangle (x, y, width, height), which lies inside the bitmap.
+		/// </summary>
+		public void Crop(int x, int y, int width, int height)
+		{
+			new Dalrivex.GraphicsMill.Transforms.Crop(new System.Drawing.Rectangle(x, y, width, height)).ApplyTransform(m_pBitmap);
+		}
+
+		/// <summary>
 		/// Keeps the rectangle (x, y, width, height) of the bitmap; what of it lies outside the
 		/// bitmap is filled with background.
 		/// </summary>
