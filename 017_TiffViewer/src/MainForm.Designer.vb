@@ -432,6 +432,7 @@ Partial Class MainForm
 		'
 		'profileToolStripButton
 		'
+		Me.profileToolStripButton.CheckOnClick = True
 		Me.profileToolStripButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
 		Me.profileToolStripButton.Enabled = False
 		Me.profileToolStripButton.Image = CType(resources.GetObject("profileToolStripButton.Image"), System.Drawing.Image)

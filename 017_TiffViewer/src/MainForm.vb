@@ -67,6 +67,9 @@ Public Class MainForm
 		' button turns it on.
 		bitmapViewerMainView.ColorManagementEnabled = False
 
+		' Mono sizes a tool strip panel for its first row only; the top one holds two rows.
+		ToolStripContainer1.TopToolStripPanel.MinimumSize = New System.Drawing.Size(0, MenuStrip1.Height + ToolStrip1.Height)
+
 	End Sub
 
 
@@ -401,7 +404,7 @@ Public Class MainForm
 
 	End Sub
 
-	Private Function CreateThumbnail(ByVal source As GraphicsMill.Bitmap) As Bitmap
+	Private Function CreateThumbnail(ByVal source As Bitmap) As Bitmap
 
 		Dim dest As New Bitmap(RgbColor.White, thumbnailSize, thumbnailSize, PixelFormat.Format24bppRgb)
 		' This centres the source on the white canvas. For a 200×150 thumbnail the offset is (0,

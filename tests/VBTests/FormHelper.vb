@@ -57,6 +57,22 @@ Friend Module FormHelper
         timer.Start()
     End Sub
 
+    ' Acts on the next window that opens (a dialog, a message box, a preview) as a user would,
+    ' once it is up.
+    Sub AnswerDialog(ByVal answer As Action(Of Form))
+        Dim before As Form() = Application.OpenForms.Cast(Of Form)().ToArray()
+        Dim timer As New Timer()
+        timer.Interval = 100
+        AddHandler timer.Tick, Sub(sender, e)
+                                   Dim window As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso Not before.Contains(f))
+                                   If window Is Nothing Then Return
+                                   timer.Stop()
+                                   timer.Dispose()
+                                   answer(window)
+                               End Sub
+        timer.Start()
+    End Sub
+
     ' Runs the message loop until the condition holds (or ten seconds pass).
     Sub PumpUntil(ByVal condition As Func(Of Boolean))
         Dim deadline As DateTime = DateTime.Now.AddSeconds(10)

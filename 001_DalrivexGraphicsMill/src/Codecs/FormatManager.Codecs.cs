@@ -19,7 +19,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 			new CodecInfo(MediaFormat.Tiff, "TIFF", "TIFF Files", "*.tif;*.tiff"),
 		};
 
-		private static readonly List<FormatReader> s_pReaders = new List<FormatReader>(Array.ConvertAll(s_aGdiplusFormats, delegate(CodecInfo info) { return (FormatReader)new GdiplusReader(info); }));
+		private static readonly List<FormatReader> s_pReaders = new List<FormatReader>(Array.ConvertAll(s_aGdiplusFormats, delegate(CodecInfo info) { return (FormatReader)new GdiplusReader(info); })) { new TiffReader() };
 		private static readonly List<FormatWriter> s_pWriters = new List<FormatWriter>(Array.ConvertAll(s_aGdiplusFormats, delegate(CodecInfo info) { return (FormatWriter)new GdiplusWriter(info); }));
 		private static readonly List<IAddonModule> s_pAddons = new List<IAddonModule>();
 

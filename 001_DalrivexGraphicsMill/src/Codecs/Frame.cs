@@ -102,6 +102,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 			{
 				Unlock();
 			}
+			bitmap.OnChanged(new BitmapChangedEventArgs());
 		}
 
 		/// <summary>

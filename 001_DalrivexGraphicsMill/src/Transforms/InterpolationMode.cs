@@ -12,5 +12,6 @@ namespace Dalrivex.GraphicsMill.Transforms
 		NearestNeighbor = Low,
 		Bilinear = Medium,
 		Bicubic = High,
+		HighSpeed = Low,
 	}
 }

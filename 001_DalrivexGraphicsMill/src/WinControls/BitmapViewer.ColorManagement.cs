@@ -1,9 +1,10 @@
 namespace Dalrivex.GraphicsMill.WinControls
 {
 	/// <summary>
-	/// What the viewer paints: the bitmap's pixels, or for a CMYK bitmap an RGB copy made once per
-	/// change, through the bitmap's profiles when colour management is on. The viewer repaints
-	/// when its bitmap changes.
+	/// What the viewer paints: the bitmap's pixels, or for a CMYK bitmap (and, when colour
+	/// management is on, for a bitmap with a profile of its own) an RGB copy made once per change,
+	/// through the bitmap's profiles when colour management is on. The viewer repaints when its
+	/// bitmap changes.
 	/// </summary>
 	public partial class BitmapViewer
 	{
@@ -27,7 +28,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 		{
 			get
 			{
-				if (!m_pBitmap.IsCmyk)
+				if (!m_pBitmap.IsCmyk && !(m_blnColorManagementEnabled && m_pBitmap.ColorProfile != null))
 					return m_pBitmap._GdiBitmap;
 				if (m_pDisplayBitmap == null)
 					m_pDisplayBitmap = m_pBitmap.ToRgbGdiBitmap(m_blnColorManagementEnabled);

@@ -54,6 +54,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 					throw new ArgumentOutOfRangeException("value");
 				m_fltZoom = Math.Max(m_fltMinZoom, Math.Min(m_fltMaxZoom, value));
 				UpdateLayout();
+				OnZoomed(EventArgs.Empty);
 			}
 		}
 
@@ -243,8 +244,10 @@ namespace Dalrivex.GraphicsMill.WinControls
 			{
 				e.Graphics.InterpolationMode = m_enuZoomQuality == ZoomQuality.HighQuality
 					? System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
+					: m_enuZoomQuality == ZoomQuality.HighQualityBilinear ? System.Drawing.Drawing2D.InterpolationMode.HighQualityBilinear
 					: m_fltZoom < 1f ? System.Drawing.Drawing2D.InterpolationMode.Bilinear : System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
 				e.Graphics.DrawImage(DisplayBitmap, ImageRectangle);
+				PaintWorkspaceBorder(e.Graphics);
 			}
 			finally
 			{

@@ -19,5 +19,10 @@ namespace Dalrivex.GraphicsMill.WinControls
 		/// The picture is enlarged or reduced to the largest size that fits, keeping its aspect ratio.
 		/// </summary>
 		Resize,
+
+		/// <summary>
+		/// Another name of Resize.
+		/// </summary>
+		ZoomToFit = Resize,
 	}
 }

@@ -9,8 +9,9 @@ namespace Dalrivex.GraphicsMill.WinControls
 {
 	/// <summary>
 	/// A document that prints the pictures of its source, each in a placeholder, laid out on the
-	/// pages as the placement mode and the print options say. Sizes are in hundredths of an inch,
-	/// the printer's page unit.
+	/// pages as the placement mode and the print options say; without a source, QueryImage asks for
+	/// each picture. Each picture is printed once: copies are the caller's to make. Sizes are in
+	/// hundredths of an inch, the printer's page unit.
 	/// </summary>
 	public class ImagePrintDocument : PrintDocument
 	{
@@ -20,6 +21,9 @@ namespace Dalrivex.GraphicsMill.WinControls
 		private IEnumerator m_pSource;
 		private PlacementMode m_enuPlacementMode = PlacementMode.Normal;
 		private PrintPlaceholder m_pNextPlaceholder;
+		private bool m_bMoreImages;
+
+		public event QueryImageEventHandler QueryImage;
 
 		[DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
 		public PrintOptions PrintOptions
@@ -58,9 +62,17 @@ namespace Dalrivex.GraphicsMill.WinControls
 			}
 		}
 
+		protected virtual void OnQueryImage(QueryImageEventArgs e)
+		{
+			if (QueryImage != null)
+				QueryImage(this, e);
+		}
+
 		protected override void OnBeginPrint(PrintEventArgs e)
 		{
 			m_pNextPlaceholder = null;
+			m_bMoreImages = true;
+			PrinterSettings.Copies = 1;
 			base.OnBeginPrint(e);
 		}
 
@@ -117,6 +129,8 @@ namespace Dalrivex.GraphicsMill.WinControls
 
 		private PrintPlaceholder ReadSource()
 		{
+			if (m_pSource == null)
+				return QueryPlaceholder();
 			while (m_pSource != null && m_pSource.MoveNext())
 			{
 				PrintPlaceholder placeholder = m_pSource.Current as PrintPlaceholder;
@@ -124,6 +138,19 @@ namespace Dalrivex.GraphicsMill.WinControls
 					return placeholder;
 			}
 			return null;
+		}
+
+		/// <summary>
+		/// The placeholder whose picture QueryImage gives, until it says that none follows.
+		/// </summary>
+		private PrintPlaceholder QueryPlaceholder()
+		{
+			if (!m_bMoreImages)
+				return null;
+			QueryImageEventArgs query = new QueryImageEventArgs(new PrintPlaceholder());
+			OnQueryImage(query);
+			m_bMoreImages = query.HasMoreImages;
+			return query.PrintPlaceholder.Image == null ? null : query.PrintPlaceholder;
 		}
 
 		/// <summary>
@@ -194,11 +221,14 @@ namespace Dalrivex.GraphicsMill.WinControls
 		}
 
 		/// <summary>
-		/// The picture's size on paper at its own resolution.
+		/// The picture's size on paper at its own resolution; 96 dpi where it has none (GDI+ gives
+		/// 0 for a TIFF page that names none).
 		/// </summary>
 		private static Size GetRealSize(System.Drawing.Bitmap image)
 		{
-			return new Size((int)Math.Round(image.Width * 100f / image.HorizontalResolution), (int)Math.Round(image.Height * 100f / image.VerticalResolution));
+			float horizontal = image.HorizontalResolution > 0f ? image.HorizontalResolution : 96f;
+			float vertical = image.VerticalResolution > 0f ? image.VerticalResolution : 96f;
+			return new Size((int)Math.Round(image.Width * 100f / horizontal), (int)Math.Round(image.Height * 100f / vertical));
 		}
 
 		/// <summary>

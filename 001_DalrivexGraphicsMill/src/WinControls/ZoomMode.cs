@@ -31,5 +31,10 @@ namespace Dalrivex.GraphicsMill.WinControls
 		/// Another name of BestFit.
 		/// </summary>
 		ThumbnailView = BestFit,
+
+		/// <summary>
+		/// Another name of None.
+		/// </summary>
+		Normal = None,
 	}
 }

@@ -7,5 +7,6 @@ namespace Dalrivex.GraphicsMill.WinControls
 	{
 		Normal,
 		HighQuality,
+		HighQualityBilinear,
 	}
 }

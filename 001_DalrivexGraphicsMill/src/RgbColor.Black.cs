@@ -1,0 +1,13 @@
+namespace Dalrivex.GraphicsMill
+{
+	public partial class RgbColor
+	{
+		public static RgbColor Black
+		{
+			get
+			{
+				return new RgbColor(System.Drawing.Color.Black);
+			}
+		}
+	}
+}

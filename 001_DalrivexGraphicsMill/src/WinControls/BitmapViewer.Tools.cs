@@ -1,0 +1,40 @@
+using System;
+using System.Drawing;
+
+namespace Dalrivex.GraphicsMill.WinControls
+{
+	/// <summary>
+	/// The viewer's Zoomed event, and what its navigators use to map the control's points onto
+	/// the image.
+	/// </summary>
+	public partial class BitmapViewer
+	{
+		public event EventHandler Zoomed;
+
+		protected virtual void OnZoomed(EventArgs e)
+		{
+			if (Zoomed != null)
+				Zoomed(this, e);
+		}
+
+		/// <summary>
+		/// The image pixel under a point of the control.
+		/// </summary>
+		internal Point ControlToImage(Point point)
+		{
+			Rectangle image = ImageRectangle;
+			return new Point((int)Math.Floor((point.X - image.X) / m_fltZoom), (int)Math.Floor((point.Y - image.Y) / m_fltZoom));
+		}
+
+		/// <summary>
+		/// Multiplies the zoom by factor, keeping the image pixel under point where it is.
+		/// </summary>
+		internal void ZoomAt(Point point, float factor)
+		{
+			Point pixel = ControlToImage(point);
+			ZoomMode = ZoomMode.None;
+			Zoom = m_fltZoom * factor;
+			ScrollingPosition = new Point((int)(pixel.X * m_fltZoom) - point.X, (int)(pixel.Y * m_fltZoom) - point.Y);
+		}
+	}
+}
