@@ -50,11 +50,7 @@ Public Class PrintingTests
     End Function
 
     Private Shared Sub AddFile(ByVal form As Printing.Form1, ByVal fileName As String)
-        Dim dialog As FileDialog = CType(GetField(form, "openFileDialog1"), FileDialog)
-        WhenReady(Shown(dialog), Sub()
-                                     CType(GetField(dialog, "fileNameComboBox"), ComboBox).Text = fileName
-                                     CType(GetField(dialog, "openSaveButton"), Button).PerformClick()
-                                 End Sub)
+        AnswerFileDialog(CType(GetField(form, "openFileDialog1"), FileDialog), fileName)
         Click(form, "addFilesButton")
     End Sub
 
@@ -283,7 +279,15 @@ Public Class PrintingTests
             Dim broken As String = IO.Path.Combine(folder, "broken.png")
             IO.File.WriteAllText(broken, "not a picture")
             AddFile(form, broken)
-            AddFile(form, Picture(folder, "lime.bmp", Color.Lime, 300, 400))
+            ' A BMP that holds no resolution prints at 96 dpi.
+            Dim lime As String = IO.Path.Combine(folder, "lime.bmp")
+            Using source As New System.Drawing.Bitmap(Picture(folder, "lime.png", Color.Lime, 300, 400))
+                source.Save(lime, Imaging.ImageFormat.Bmp)
+            End Using
+            Dim bytes As Byte() = IO.File.ReadAllBytes(lime)
+            Array.Clear(bytes, 38, 8)
+            IO.File.WriteAllBytes(lime, bytes)
+            AddFile(form, lime)
             AddFile(form, Picture(folder, "blue.gif", Color.Blue))
             Dim pdf As String = PrintToPdf(form)
             Assert.Equal({Color.Red.ToArgb(), Color.Lime.ToArgb(), Color.Blue.ToArgb()}, PageColours(pdf).Select(Function(c) c.ToArgb()))
@@ -295,10 +299,9 @@ Public Class PrintingTests
     Public Sub AboutShowsTheAboutBoxAndExitCloses()
         Dim form As Printing.Form1 = OpenForm(NewFolder())
         Dim about As Form = Nothing
-        Dim aboutBox As Func(Of Form) = Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "AboutForm")
-        WhenReady(Function() aboutBox() IsNot Nothing,
+        WhenReady(Function() Application.OpenForms.OfType(Of MultiFrameTiff.AboutForm)().Any(),
                   Sub()
-                      about = aboutBox()
+                      about = Application.OpenForms.OfType(Of MultiFrameTiff.AboutForm)().First()
                       about.Close()
                   End Sub)
         Click(form, "AboutToolStripMenuItem")

@@ -221,13 +221,13 @@ namespace Dalrivex.GraphicsMill.WinControls
 		}
 
 		/// <summary>
-		/// The picture's size on paper at its own resolution; 96 dpi where it has none (GDI+ gives
-		/// 0 for a TIFF page that names none).
+		/// The picture's size on paper at its own resolution; a picture that holds none is taken
+		/// at 96 dpi.
 		/// </summary>
 		private static Size GetRealSize(System.Drawing.Bitmap image)
 		{
-			float horizontal = image.HorizontalResolution > 0f ? image.HorizontalResolution : 96f;
-			float vertical = image.VerticalResolution > 0f ? image.VerticalResolution : 96f;
+			float horizontal = image.HorizontalResolution > 0 ? image.HorizontalResolution : 96f;
+			float vertical = image.VerticalResolution > 0 ? image.VerticalResolution : 96f;
 			return new Size((int)Math.Round(image.Width * 100f / horizontal), (int)Math.Round(image.Height * 100f / vertical));
 		}
 
