@@ -1,58 +1,75 @@
-using System.Drawing.Imaging;
-using Dalrivex.GraphicsMill.Drawing;
-using Dalrivex.GraphicsMill.Transforms;
+using System;
 
 namespace Dalrivex.GraphicsMill
 {
 	public partial class Bitmap
 	{
 		/// <summary>
-		/// A new bitmap of the size and format, filled with the colour.
+		/// A bitmap of the size and format filled with the colour.
 		/// </summary>
 		public Bitmap(Color color, int width, int height, PixelFormat pixelFormat) : this(width, height, pixelFormat)
 		{
-			using (System.Drawing.Graphics graphics = System.Drawing.Graphics.FromImage(m_pGdiBitmap))
-				graphics.Clear(color.ToGdiplusColor());
+			if (color == null)
+				throw new ArgumentNullException("color");
+			using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(m_pGdiBitmap))
+				g.Clear(color.ToGdiplusColor());
 		}
 
 		/// <summary>
-		/// Draws on the bitmap with GDI+; dispose the graphics when done.
+		/// Draws on the bitmap's pixels; the bitmap must be in an RGB format.
 		/// </summary>
-		public GdiGraphics GetGdiGraphics()
+		public Drawing.GdiGraphics GetGdiGraphics()
 		{
 			if (m_pGdiBitmap == null)
 				throw new Exception("The bitmap is empty.");
-			return new GdiGraphics(this);
+			return new Drawing.GdiGraphics(System.Drawing.Graphics.FromImage(m_pGdiBitmap));
+		}
+
+		/// <summary>
+		/// A GDI+ surface that draws on the bitmap's pixels; the caller disposes it.
+		/// </summary>
+		public System.Drawing.Graphics GetGdiplusGraphics()
+		{
+			if (m_pGdiBitmap == null)
+				throw new Exception("The bitmap is empty.");
+			return System.Drawing.Graphics.FromImage(m_pGdiBitmap);
+		}
+
+		/// <summary>
+		/// Draws this bitmap onto the destination, scaled into the rectangle.
+		/// </summary>
+		public void Draw(Bitmap destination, int x, int y, int width, int height)
+		{
+			if (destination == null)
+				throw new ArgumentNullException("destination");
+			if (m_pGdiBitmap == null || destination.m_pGdiBitmap == null)
+				throw new Exception("The bitmap is empty.");
+			using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(destination.m_pGdiBitmap))
+			{
+				g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic;
+				g.DrawImage(m_pGdiBitmap, new System.Drawing.Rectangle(x, y, width, height));
+			}
 		}
 
 		/// <summary>
 		/// Draws this bitmap onto the destination, scaled into the rectangle. CombineMode.Copy puts
 		/// the pixels in place of those under them; opacity below 1 lets the destination show through.
 		/// </summary>
-		public void Draw(Bitmap destination, System.Drawing.Rectangle rectangle, CombineMode combineMode, float opacity, InterpolationMode interpolationMode)
+		public void Draw(Bitmap destination, System.Drawing.Rectangle rectangle, Drawing.CombineMode combineMode, float opacity, Dalrivex.GraphicsMill.Transforms.InterpolationMode interpolationMode)
 		{
 			if (destination == null)
-				throw new System.ArgumentNullException("destination");
-			Lock();
-			destination.Lock();
-			try
+				throw new ArgumentNullException("destination");
+			if (m_pGdiBitmap == null || destination.m_pGdiBitmap == null)
+				throw new Exception("The bitmap is empty.");
+			using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(destination.m_pGdiBitmap))
+			using (System.Drawing.Imaging.ImageAttributes attributes = new System.Drawing.Imaging.ImageAttributes())
 			{
-				using (System.Drawing.Graphics graphics = System.Drawing.Graphics.FromImage(destination._GdiBitmap))
-				using (ImageAttributes attributes = new ImageAttributes())
-				{
-					graphics.CompositingMode = opacity < 1f ? System.Drawing.Drawing2D.CompositingMode.SourceOver : System.Drawing.Drawing2D.CompositingMode.SourceCopy;
-					graphics.InterpolationMode = interpolationMode == InterpolationMode.High ? System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
-						: interpolationMode == InterpolationMode.Medium ? System.Drawing.Drawing2D.InterpolationMode.Bilinear : System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
-					attributes.SetColorMatrix(new ColorMatrix { Matrix33 = opacity });
-					graphics.DrawImage(m_pGdiBitmap, rectangle, 0, 0, m_pGdiBitmap.Width, m_pGdiBitmap.Height, System.Drawing.GraphicsUnit.Pixel, attributes);
-				}
+				g.CompositingMode = opacity < 1f ? System.Drawing.Drawing2D.CompositingMode.SourceOver : System.Drawing.Drawing2D.CompositingMode.SourceCopy;
+				g.InterpolationMode = interpolationMode == Dalrivex.GraphicsMill.Transforms.InterpolationMode.High ? System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
+					: interpolationMode == Dalrivex.GraphicsMill.Transforms.InterpolationMode.Medium ? System.Drawing.Drawing2D.InterpolationMode.Bilinear : System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
+				attributes.SetColorMatrix(new System.Drawing.Imaging.ColorMatrix { Matrix33 = opacity });
+				g.DrawImage(m_pGdiBitmap, rectangle, 0, 0, m_pGdiBitmap.Width, m_pGdiBitmap.Height, System.Drawing.GraphicsUnit.Pixel, attributes);
 			}
-			finally
-			{
-				destination.Unlock();
-				Unlock();
-			}
-			destination.OnChanged(new BitmapChangedEventArgs());
 		}
 	}
 }

@@ -62,8 +62,13 @@ Public Class TiffViewerTests
         End Using
     End Function
 
+    ' The message box that the program shows.
+    Private Shared Function MessageBoxWindow() As Form
+        Return Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+    End Function
+
     Private Shared Sub Mouse(ByVal viewer As BitmapViewer, ByVal handler As String, ByVal x As Integer, ByVal y As Integer)
-        CallMethod(viewer, handler, New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+        CallMethod(viewer, handler, New System.Windows.Forms.MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
     End Sub
 
     ' "R", "G" or "B": the strongest channel of a colour; "-" for grey or white.
@@ -131,14 +136,13 @@ Public Class TiffViewerTests
         Dim form As MainForm = CreateBehindLicenceCheck(Of MainForm)(Sub(f) SetField(f, "copiesCount", 1))
         CallMethod(form, "InitializeForm")
         form.Show()
-        Dim dialog As FileDialog = CType(GetField(form, "openFileDialog"), FileDialog)
         Dim caption As String = Nothing
-        ' Once the file is chosen, the message box that follows is read and closed.
-        AddHandler dialog.FileOk, Sub(sender, e) AnswerDialog(Sub(box)
-                                                                  caption = box.Text
-                                                                  box.Close()
-                                                              End Sub)
-        AnswerFileDialog(dialog, notTiff)
+        WhenShown(AddressOf MessageBoxWindow,
+                  Sub()
+                      caption = MessageBoxWindow().Text
+                      MessageBoxWindow().Close()
+                  End Sub)
+        AnswerFileDialog(CType(GetField(form, "openFileDialog"), FileDialog), notTiff)
         Click(form, "openToolStripButton")
         Using form
             Assert.Equal("Open file error", caption)
@@ -183,7 +187,7 @@ Public Class TiffViewerTests
             ' A 40 x 20 rectangle dragged over the page is zoomed to fill the view.
             Click(form, "zoomRectToolStripButton")
             Mouse(view, "OnMouseDown", x - 20, y - 10)
-            Mouse(view, "OnMouseMove", x, y)
+            Mouse(view, "OnMouseMove", x + 20, y + 10)
             Mouse(view, "OnMouseUp", x + 20, y + 10)
             Assert.Equal(Math.Min(view.ClientSize.Width / 40.0F, view.ClientSize.Height / 20.0F), view.Zoom, 1)
             Click(form, "panToolStripButton")
@@ -211,10 +215,11 @@ Public Class TiffViewerTests
             Assert.Equal(ZoomMode.Normal, view.ZoomMode)
             Assert.Equal(2.5F, view.Zoom)
             Dim message As String = Nothing
-            AnswerDialog(Sub(box)
-                             message = CStr(GetField(box, "msgbox_text"))
-                             box.Close()
-                         End Sub)
+            WhenShown(AddressOf MessageBoxWindow,
+                      Sub()
+                          message = CStr(GetField(MessageBoxWindow(), "msgbox_text"))
+                          MessageBoxWindow().Close()
+                      End Sub)
             zoomBox.Text = "huge"
             CallMethod(form, "comboBoxZoom_KeyPressed", zoomBox, New KeyPressEventArgs(ChrW(13)))
             Assert.Equal("Enter Best Fit, Fit to Width, Fit to Height or a zoom from 1% to 3200%.", message)
@@ -245,14 +250,15 @@ Public Class TiffViewerTests
     Public Sub PrintingPagesTwoToThreeTwicePrintsThemToThePdfPrinter(ByVal collate As Boolean, ByVal pages As String)
         Using form As MainForm = OpenViewer(RedLimeBlue())
             Dim dialog As PrintDialog = CType(GetField(form, "printDialog"), PrintDialog)
-            AnswerDialog(Sub(box)
-                             CType(GetField(dialog, "radio_pages"), RadioButton).Checked = True
-                             CType(GetField(dialog, "txtFrom"), TextBox).Text = "2"
-                             CType(GetField(dialog, "txtTo"), TextBox).Text = "3"
-                             CType(GetField(dialog, "updown_copies"), NumericUpDown).Value = 2
-                             CType(GetField(dialog, "chkbox_collate"), CheckBox).Checked = collate
-                             CType(GetField(dialog, "accept_button"), Button).PerformClick()
-                         End Sub)
+            WhenShown(Function() CType(GetField(dialog, "form"), Form),
+                      Sub()
+                          CType(GetField(dialog, "radio_pages"), RadioButton).Checked = True
+                          CType(GetField(dialog, "txtFrom"), TextBox).Text = "2"
+                          CType(GetField(dialog, "txtTo"), TextBox).Text = "3"
+                          CType(GetField(dialog, "updown_copies"), NumericUpDown).Value = 2
+                          CType(GetField(dialog, "chkbox_collate"), CheckBox).Checked = collate
+                          CType(GetField(dialog, "accept_button"), Button).PerformClick()
+                      End Sub)
             Dim before As Integer = LastPrintJob()
             Click(form, "printToolStripButton")
             Assert.Equal(before + 1, LastPrintJob())
@@ -264,21 +270,24 @@ Public Class TiffViewerTests
     Public Sub PrintPreviewShowsEveryPageAsPageSetupLaysItOut()
         Using form As MainForm = OpenViewer(RedLimeBlue())
             Dim setup As PageSetupDialog = CType(GetField(form, "PageSetupDialog1"), PageSetupDialog)
-            AnswerDialog(Sub(box)
-                             CType(GetField(setup, "radio_landscape"), RadioButton).Checked = True
-                             CType(GetField(setup, "button_ok"), Button).PerformClick()
-                         End Sub)
+            WhenShown(Function() CType(GetField(setup, "form"), Form),
+                      Sub()
+                          CType(GetField(setup, "radio_landscape"), RadioButton).Checked = True
+                          CType(GetField(setup, "button_ok"), Button).PerformClick()
+                      End Sub)
             Click(form, "PageSetupToolStripMenuItem")
             ' Each page is printed at its own size, in the middle of the landscape page's margins.
             Dim page As Rectangle = CType(GetField(form, "printDocument"), ImagePrintDocument).DefaultPageSettings.Bounds
             Dim pages As String() = Nothing
-            AnswerDialog(Sub(preview)
-                             Dim control As PrintPreviewControl = CType(preview, PrintPreviewDialog).PrintPreviewControl
-                             PumpUntil(Function() GetField(control, "page_infos") IsNot Nothing)
-                             pages = CType(GetField(control, "page_infos"), PreviewPageInfo()).Select(
-                                 Function(p) Channel(CType(p.Image, System.Drawing.Bitmap).GetPixel(page.X + page.Width \ 2, page.Y + page.Height \ 2))).ToArray()
-                             preview.Close()
-                         End Sub)
+            Dim preview As PrintPreviewDialog = CType(GetField(form, "PrintPreviewDialog1"), PrintPreviewDialog)
+            WhenShown(Function() preview,
+                      Sub()
+                          Dim control As PrintPreviewControl = preview.PrintPreviewControl
+                          PumpUntil(Function() GetField(control, "page_infos") IsNot Nothing)
+                          pages = CType(GetField(control, "page_infos"), PreviewPageInfo()).Select(
+                              Function(p) Channel(CType(p.Image, System.Drawing.Bitmap).GetPixel(page.X + page.Width \ 2, page.Y + page.Height \ 2))).ToArray()
+                          preview.Close()
+                      End Sub)
             Click(form, "PrintPreviewToolStripMenuItem")
             Assert.True(page.Width > page.Height)
             Assert.Equal({"R", "G", "B"}, pages)

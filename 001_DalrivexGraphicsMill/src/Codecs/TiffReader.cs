@@ -4,24 +4,23 @@ using ImageMagick;
 namespace Dalrivex.GraphicsMill.Codecs
 {
 	/// <summary>
-	/// Reads the pages of a TIFF file as TiffFrames. GDI+ decodes the pixels; ImageMagick reads
-	/// each page's compression and colour profile, which goes with the page's bitmap. The file is
-	/// read into memory, so it is not kept open.
+	/// Reads TIFF files: the pages through GDI+, each with its compression and colour profile
+	/// (read by ImageMagick), and the metadata of the first page's directory: its tags as EXIF
+	/// (with the EXIF and GPS directories), its IPTC and XMP tags.
 	/// </summary>
 	public sealed class TiffReader : FormatReader
 	{
-		private readonly GdiplusReader m_pPages;
+		private GdiplusReader m_pPixels;
+		private MetadataBlocks m_pMetadata;
 		private CompressionType[] m_aenuCompressions;
 		private ColorProfile[] m_apColorProfiles;
 
 		public TiffReader()
 		{
-			MagickNative.EnsureLoaded();
 			_Info.MediaFormat = Codecs.MediaFormat.Tiff;
 			_Info.Name = "TIFF";
 			_Info.Description = "TIFF Files";
 			_Info.FilterString = "*.tif;*.tiff";
-			m_pPages = new GdiplusReader(_Info);
 		}
 
 		public TiffReader(string fileName) : this()
@@ -42,6 +41,9 @@ namespace Dalrivex.GraphicsMill.Codecs
 			return new TiffReader();
 		}
 
+		/// <summary>
+		/// The pages are TiffFrames.
+		/// </summary>
 		protected internal override IFrame OnFrameLoad(int index)
 		{
 			TiffFrame frame = new TiffFrame();
@@ -49,27 +51,62 @@ namespace Dalrivex.GraphicsMill.Codecs
 			return frame;
 		}
 
+		/// <summary>
+		/// A new dictionary of the file's EXIF metadata, or null when it has none.
+		/// </summary>
+		public ExifDictionary Exif
+		{
+			get
+			{
+				CheckOpened();
+				return m_pMetadata.GetExif(false);
+			}
+		}
+
+		/// <summary>
+		/// A new dictionary of the file's IPTC metadata, or null when it has none.
+		/// </summary>
+		public IptcDictionary Iptc
+		{
+			get
+			{
+				CheckOpened();
+				return m_pMetadata.GetIptc();
+			}
+		}
+
+		/// <summary>
+		/// The file's XMP packet, or null.
+		/// </summary>
+		public string Xmp
+		{
+			get
+			{
+				CheckOpened();
+				return m_pMetadata.Xmp;
+			}
+		}
+
 		internal override void _OpenReader(string fileName)
 		{
-			OpenPages(File.ReadAllBytes(fileName));
+			_OpenReader(new MemoryStream(File.ReadAllBytes(fileName)));
 		}
 
 		internal override void _OpenReader(Stream stream)
 		{
 			MemoryStream data = new MemoryStream();
 			stream.CopyTo(data);
-			OpenPages(data.ToArray());
-		}
-
-		private void OpenPages(byte[] data)
-		{
-			m_pPages.Open(new MemoryStream(data));
-			_FrameCount = m_pPages.FrameCount;
+			m_pMetadata = MetadataBlocks.FromTiff(data.ToArray());
+			data.Position = 0;
+			m_pPixels = new GdiplusReader(_Info);
+			m_pPixels.Open(data);
+			_FrameCount = m_pPixels._FrameCount;
 			m_aenuCompressions = new CompressionType[_FrameCount];
 			m_apColorProfiles = new ColorProfile[_FrameCount];
+			MagickNative.EnsureLoaded();
 			using (MagickImageCollection pages = new MagickImageCollection())
 			{
-				pages.Ping(data);
+				pages.Ping(data.ToArray());
 				for (int i = 0; i < _FrameCount && i < pages.Count; i++)
 				{
 					IColorProfile profile = pages[i].GetColorProfile();
@@ -77,23 +114,6 @@ namespace Dalrivex.GraphicsMill.Codecs
 					m_apColorProfiles[i] = profile == null ? null : new ColorProfile(profile.ToByteArray());
 				}
 			}
-		}
-
-		internal override void _CloseReader()
-		{
-			m_pPages.Close();
-		}
-
-		internal override void _LoadFrameParameters(Frame frame)
-		{
-			m_pPages._LoadFrameParameters(frame);
-			((TiffFrame)frame).Compression = m_aenuCompressions[frame._Index];
-		}
-
-		internal override void _LoadFrameBitmap(Frame frame, Bitmap bitmap, int thumbnailWidth, int thumbnailHeight)
-		{
-			m_pPages._LoadFrameBitmap(frame, bitmap, thumbnailWidth, thumbnailHeight);
-			bitmap.ColorProfile = m_apColorProfiles[frame._Index];
 		}
 
 		private static CompressionType ToCompressionType(CompressionMethod compression)
@@ -111,6 +131,23 @@ namespace Dalrivex.GraphicsMill.Codecs
 				default:
 					return CompressionType.Uncompressed;
 			}
+		}
+
+		internal override void _CloseReader()
+		{
+			m_pPixels.Close();
+		}
+
+		internal override void _LoadFrameParameters(Frame frame)
+		{
+			m_pPixels._LoadFrameParameters(frame);
+			((TiffFrame)frame).Compression = m_aenuCompressions[frame._Index];
+		}
+
+		internal override void _LoadFrameBitmap(Frame frame, Bitmap bitmap, int thumbnailWidth, int thumbnailHeight)
+		{
+			m_pPixels._LoadFrameBitmap(frame, bitmap, thumbnailWidth, thumbnailHeight);
+			bitmap.ColorProfile = m_apColorProfiles[frame._Index];
 		}
 	}
 }

@@ -3,32 +3,38 @@ using System;
 namespace Dalrivex.GraphicsMill.Drawing
 {
 	/// <summary>
-	/// Draws on a bitmap through GDI+ (Bitmap.GetGdiGraphics). Disposing it ends the drawing.
+	/// Draws on a Bitmap (Bitmap.GetGdiGraphics).
 	/// </summary>
-	public sealed class GdiGraphics : IDisposable
+	public class GdiGraphics : IDisposable
 	{
-		private readonly Bitmap m_pBitmap;
 		private readonly System.Drawing.Graphics m_pGraphics;
 
-		internal GdiGraphics(Bitmap bitmap)
+		internal GdiGraphics(System.Drawing.Graphics graphics)
 		{
-			m_pBitmap = bitmap;
-			m_pGraphics = System.Drawing.Graphics.FromImage(bitmap._GdiBitmap);
+			m_pGraphics = graphics;
 		}
 
 		/// <summary>
-		/// Outlines the rectangle whose top left pixel is (x, y), width and height pixels apart.
+		/// The outline of the rectangle; with an inset pen, its width lies inside the rectangle.
 		/// </summary>
 		public void DrawRectangle(Pen pen, int x, int y, int width, int height)
 		{
 			using (System.Drawing.Pen gdiPen = pen.ToGdiplusPen())
-				m_pGraphics.DrawRectangle(gdiPen, x, y, width, height);
+			{
+				if (pen.Alignment == System.Drawing.Drawing2D.PenAlignment.Inset)
+				{
+					float inset = gdiPen.Width / 2f;
+					gdiPen.Alignment = System.Drawing.Drawing2D.PenAlignment.Center;
+					m_pGraphics.DrawRectangle(gdiPen, x + inset, y + inset, width - 2 * inset, height - 2 * inset);
+				}
+				else
+					m_pGraphics.DrawRectangle(gdiPen, x, y, width, height);
+			}
 		}
 
 		public void Dispose()
 		{
 			m_pGraphics.Dispose();
-			m_pBitmap.OnChanged(new BitmapChangedEventArgs());
 		}
 	}
 }

@@ -13,5 +13,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 		Bilinear = Medium,
 		Bicubic = High,
 		HighSpeed = Low,
+		HighQuality = High,
+		Linear = Medium,
 	}
 }

@@ -4,8 +4,8 @@ using System.Drawing;
 namespace Dalrivex.GraphicsMill.WinControls
 {
 	/// <summary>
-	/// The viewer's Zoomed event, and what its navigators use to map the control's points onto
-	/// the image.
+	/// The viewer's Zoomed event, and what its navigators and rubberband use to
+	/// map the control's points onto the image.
 	/// </summary>
 	public partial class BitmapViewer
 	{
@@ -24,6 +24,16 @@ namespace Dalrivex.GraphicsMill.WinControls
 		{
 			Rectangle image = ImageRectangle;
 			return new Point((int)Math.Floor((point.X - image.X) / m_fltZoom), (int)Math.Floor((point.Y - image.Y) / m_fltZoom));
+		}
+
+		/// <summary>
+		/// Where a rectangle of image pixels shows in the control.
+		/// </summary>
+		internal Rectangle ImageToControl(Rectangle rectangle)
+		{
+			Rectangle image = ImageRectangle;
+			return Rectangle.FromLTRB(image.X + (int)Math.Round(rectangle.Left * m_fltZoom), image.Y + (int)Math.Round(rectangle.Top * m_fltZoom),
+				image.X + (int)Math.Round(rectangle.Right * m_fltZoom), image.Y + (int)Math.Round(rectangle.Bottom * m_fltZoom));
 		}
 
 		/// <summary>

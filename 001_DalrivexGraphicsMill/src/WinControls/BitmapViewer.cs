@@ -22,7 +22,9 @@ namespace Dalrivex.GraphicsMill.WinControls
 
 		public BitmapViewer()
 		{
-			SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
+			// Not double-buffered: under Mono a double-buffered scrolling control shows nothing once
+			// its painting reaches under the scroll bars.
+			SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
 			AutoScroll = true;
 			WatchBitmap(null, m_pBitmap);
 		}
@@ -123,25 +125,32 @@ namespace Dalrivex.GraphicsMill.WinControls
 			}
 		}
 
-		protected override void OnMouseDown(MouseEventArgs e)
+		protected override void OnMouseDown(System.Windows.Forms.MouseEventArgs e)
 		{
 			base.OnMouseDown(e);
+			OnWorkspaceMouseDown(e);
 			if (m_pNavigator != null)
 				m_pNavigator.OnMouseDown(this, e);
+			if (m_pRubberband != null)
+				m_pRubberband.OnMouseDown(this, e);
 		}
 
-		protected override void OnMouseMove(MouseEventArgs e)
+		protected override void OnMouseMove(System.Windows.Forms.MouseEventArgs e)
 		{
 			base.OnMouseMove(e);
 			if (m_pNavigator != null)
 				m_pNavigator.OnMouseMove(this, e);
+			if (m_pRubberband != null)
+				m_pRubberband.OnMouseMove(this, e);
 		}
 
-		protected override void OnMouseUp(MouseEventArgs e)
+		protected override void OnMouseUp(System.Windows.Forms.MouseEventArgs e)
 		{
 			base.OnMouseUp(e);
 			if (m_pNavigator != null)
 				m_pNavigator.OnMouseUp(this, e);
+			if (m_pRubberband != null)
+				m_pRubberband.OnMouseUp(this, e);
 		}
 
 		/// <summary>
@@ -194,6 +203,8 @@ namespace Dalrivex.GraphicsMill.WinControls
 					fit = (float)ClientSize.Height / m_pBitmap.Height;
 				else if (m_enuZoomMode == ZoomMode.BestFit)
 					fit = Math.Min(1f, fit);
+				else if (m_enuZoomMode == ZoomMode.ActualSize)
+					fit = 1f;
 				if (fit > 0f)
 				{
 					Zoom = fit;
@@ -253,6 +264,8 @@ namespace Dalrivex.GraphicsMill.WinControls
 			{
 				m_pBitmap.Unlock();
 			}
+			if (m_pRubberband != null)
+				m_pRubberband.Paint(this, e.Graphics);
 		}
 	}
 }

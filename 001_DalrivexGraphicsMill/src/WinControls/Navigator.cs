@@ -8,15 +8,15 @@ namespace Dalrivex.GraphicsMill.WinControls
 	/// </summary>
 	public abstract class Navigator : Component
 	{
-		protected internal virtual void OnMouseDown(BitmapViewer viewer, MouseEventArgs e)
+		protected internal virtual void OnMouseDown(BitmapViewer viewer, System.Windows.Forms.MouseEventArgs e)
 		{
 		}
 
-		protected internal virtual void OnMouseMove(BitmapViewer viewer, MouseEventArgs e)
+		protected internal virtual void OnMouseMove(BitmapViewer viewer, System.Windows.Forms.MouseEventArgs e)
 		{
 		}
 
-		protected internal virtual void OnMouseUp(BitmapViewer viewer, MouseEventArgs e)
+		protected internal virtual void OnMouseUp(BitmapViewer viewer, System.Windows.Forms.MouseEventArgs e)
 		{
 		}
 	}

@@ -7,7 +7,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 	/// </summary>
 	public class ZoomInNavigator : Navigator
 	{
-		protected internal override void OnMouseUp(BitmapViewer viewer, MouseEventArgs e)
+		protected internal override void OnMouseUp(BitmapViewer viewer, System.Windows.Forms.MouseEventArgs e)
 		{
 			if (e.Button == MouseButtons.Left)
 				viewer.ZoomAt(e.Location, 2f);
