@@ -52,10 +52,10 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
-		/// Draws this bitmap onto the destination, scaled into the rectangle. CombineMode.Copy puts
-		/// the pixels in place of those under them; opacity below 1 lets the destination show through.
+		/// Draws this bitmap onto the destination, scaled into the rectangle, combined as the mode
+		/// says; opacity below 1 lets the destination show through.
 		/// </summary>
-		public void Draw(Bitmap destination, System.Drawing.Rectangle rectangle, Drawing.CombineMode combineMode, float opacity, Dalrivex.GraphicsMill.Transforms.InterpolationMode interpolationMode)
+		public void Draw(Bitmap destination, System.Drawing.Rectangle rectangle, Dalrivex.GraphicsMill.Transforms.CombineMode combineMode, float opacity, Dalrivex.GraphicsMill.Transforms.InterpolationMode interpolationMode)
 		{
 			if (destination == null)
 				throw new ArgumentNullException("destination");
@@ -64,7 +64,7 @@ namespace Dalrivex.GraphicsMill
 			using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(destination.m_pGdiBitmap))
 			using (System.Drawing.Imaging.ImageAttributes attributes = new System.Drawing.Imaging.ImageAttributes())
 			{
-				g.CompositingMode = opacity < 1f ? System.Drawing.Drawing2D.CompositingMode.SourceOver : System.Drawing.Drawing2D.CompositingMode.SourceCopy;
+				g.CompositingMode = combineMode == Dalrivex.GraphicsMill.Transforms.CombineMode.Copy && opacity >= 1f ? System.Drawing.Drawing2D.CompositingMode.SourceCopy : System.Drawing.Drawing2D.CompositingMode.SourceOver;
 				g.InterpolationMode = interpolationMode == Dalrivex.GraphicsMill.Transforms.InterpolationMode.High ? System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
 					: interpolationMode == Dalrivex.GraphicsMill.Transforms.InterpolationMode.Medium ? System.Drawing.Drawing2D.InterpolationMode.Bilinear : System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
 				attributes.SetColorMatrix(new System.Drawing.Imaging.ColorMatrix { Matrix33 = opacity });
