@@ -50,5 +50,26 @@ namespace Dalrivex.GraphicsMill
 				g.DrawImage(m_pGdiBitmap, new System.Drawing.Rectangle(x, y, width, height));
 			}
 		}
+
+		/// <summary>
+		/// Draws this bitmap onto the destination, scaled into the rectangle, combined as the mode
+		/// says; opacity below 1 lets the destination show through.
+		/// </summary>
+		public void Draw(Bitmap destination, System.Drawing.Rectangle rectangle, Dalrivex.GraphicsMill.Transforms.CombineMode combineMode, float opacity, Dalrivex.GraphicsMill.Transforms.InterpolationMode interpolationMode)
+		{
+			if (destination == null)
+				throw new ArgumentNullException("destination");
+			if (m_pGdiBitmap == null || destination.m_pGdiBitmap == null)
+				throw new Exception("The bitmap is empty.");
+			using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(destination.m_pGdiBitmap))
+			using (System.Drawing.Imaging.ImageAttributes attributes = new System.Drawing.Imaging.ImageAttributes())
+			{
+				g.CompositingMode = combineMode == Dalrivex.GraphicsMill.Transforms.CombineMode.Copy && opacity >= 1f ? System.Drawing.Drawing2D.CompositingMode.SourceCopy : System.Drawing.Drawing2D.CompositingMode.SourceOver;
+				g.InterpolationMode = interpolationMode == Dalrivex.GraphicsMill.Transforms.InterpolationMode.High ? System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
+					: interpolationMode == Dalrivex.GraphicsMill.Transforms.InterpolationMode.Medium ? System.Drawing.Drawing2D.InterpolationMode.Bilinear : System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
+				attributes.SetColorMatrix(new System.Drawing.Imaging.ColorMatrix { Matrix33 = opacity });
+				g.DrawImage(m_pGdiBitmap, rectangle, 0, 0, m_pGdiBitmap.Width, m_pGdiBitmap.Height, System.Drawing.GraphicsUnit.Pixel, attributes);
+			}
+		}
 	}
 }

@@ -255,8 +255,10 @@ namespace Dalrivex.GraphicsMill.WinControls
 			{
 				e.Graphics.InterpolationMode = m_enuZoomQuality == ZoomQuality.HighQuality
 					? System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
+					: m_enuZoomQuality == ZoomQuality.HighQualityBilinear ? System.Drawing.Drawing2D.InterpolationMode.HighQualityBilinear
 					: m_fltZoom < 1f ? System.Drawing.Drawing2D.InterpolationMode.Bilinear : System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor;
 				e.Graphics.DrawImage(DisplayBitmap, ImageRectangle);
+				PaintWorkspaceBorder(e.Graphics);
 			}
 			finally
 			{
