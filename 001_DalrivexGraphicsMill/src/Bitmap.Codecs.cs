@@ -84,11 +84,13 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
-		/// Takes the pixels of source, which is left empty.
+		/// Takes the pixels of source, with their colour space and profile; source is left empty.
 		/// </summary>
 		internal void _TakePixels(Bitmap source)
 		{
 			_GdiBitmap = source.m_pGdiBitmap;
+			m_blnCmyk = source.m_blnCmyk;
+			m_pColorProfile = source.m_pColorProfile;
 			source.m_pGdiBitmap = null;
 		}
 	}

@@ -8,5 +8,6 @@ namespace Dalrivex.GraphicsMill
 		Rgb,
 		Cmyk,
 		GrayScale,
+		Unknown,
 	}
 }
