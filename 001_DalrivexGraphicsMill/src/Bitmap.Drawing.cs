@@ -1,65 +1,53 @@
-using Dalrivex.GraphicsMill.Drawing;
-using Dalrivex.GraphicsMill.Transforms;
+using System;
 
 namespace Dalrivex.GraphicsMill
 {
 	public partial class Bitmap
 	{
 		/// <summary>
-		/// A new bitmap of the size and format, filled with the colour.
+		/// A bitmap of the size and format filled with the colour.
 		/// </summary>
 		public Bitmap(Color color, int width, int height, PixelFormat pixelFormat) : this(width, height, pixelFormat)
 		{
-			using (System.Drawing.Graphics graphics = System.Drawing.Graphics.FromImage(m_pGdiBitmap))
-				graphics.Clear(color.ToGdiplusColor());
-		}
-
-		public float HorizontalResolution
-		{
-			get
-			{
-				return m_pGdiBitmap == null ? 0 : m_pGdiBitmap.HorizontalResolution;
-			}
-		}
-
-		public float VerticalResolution
-		{
-			get
-			{
-				return m_pGdiBitmap == null ? 0 : m_pGdiBitmap.VerticalResolution;
-			}
-		}
-
-		public ChannelsProvider Channels
-		{
-			get
-			{
-				return new ChannelsProvider(this);
-			}
+			if (color == null)
+				throw new ArgumentNullException("color");
+			using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(m_pGdiBitmap))
+				g.Clear(color.ToGdiplusColor());
 		}
 
 		/// <summary>
-		/// Draws on the pixels; dispose it when done.
+		/// Draws on the bitmap's pixels; the bitmap must be in an RGB format.
 		/// </summary>
-		public GdiGraphics GetGdiGraphics()
+		public Drawing.GdiGraphics GetGdiGraphics()
 		{
 			if (m_pGdiBitmap == null)
 				throw new Exception("The bitmap is empty.");
-			return new GdiGraphics(m_pGdiBitmap);
+			return new Drawing.GdiGraphics(System.Drawing.Graphics.FromImage(m_pGdiBitmap));
 		}
 
 		/// <summary>
-		/// Draws the bitmap into the rectangle (x, y, width, height) of another, resized to it; Paste
-		/// replaces the pixels there, alpha included.
+		/// A GDI+ surface that draws on the bitmap's pixels; the caller disposes it.
 		/// </summary>
-		public void Draw(Bitmap destination, int x, int y, int width, int height, CombineMode combineMode)
+		public System.Drawing.Graphics GetGdiplusGraphics()
+		{
+			if (m_pGdiBitmap == null)
+				throw new Exception("The bitmap is empty.");
+			return System.Drawing.Graphics.FromImage(m_pGdiBitmap);
+		}
+
+		/// <summary>
+		/// Draws this bitmap onto the destination, scaled into the rectangle.
+		/// </summary>
+		public void Draw(Bitmap destination, int x, int y, int width, int height)
 		{
 			if (destination == null)
-				throw new System.ArgumentNullException("destination");
-			using (System.Drawing.Graphics graphics = System.Drawing.Graphics.FromImage(destination._GdiBitmap))
+				throw new ArgumentNullException("destination");
+			if (m_pGdiBitmap == null || destination.m_pGdiBitmap == null)
+				throw new Exception("The bitmap is empty.");
+			using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(destination.m_pGdiBitmap))
 			{
-				graphics.CompositingMode = System.Drawing.Drawing2D.CompositingMode.SourceCopy;
-				graphics.DrawImage(m_pGdiBitmap, new System.Drawing.Rectangle(x, y, width, height));
+				g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic;
+				g.DrawImage(m_pGdiBitmap, new System.Drawing.Rectangle(x, y, width, height));
 			}
 		}
 	}

@@ -1,7 +1,9 @@
+using System.Drawing;
+
 namespace Dalrivex.GraphicsMill
 {
 	/// <summary>
-	/// The operations on a bitmap's channels (Bitmap.Channels).
+	/// The channel operations of a bitmap in place (Bitmap.Channels).
 	/// </summary>
 	public sealed partial class ChannelsProvider
 	{
@@ -13,10 +15,10 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
-		/// Blends the pixels over the background colour and drops the alpha channel: the bitmap
+		/// Removes the alpha channel: every pixel is laid over the background colour, and the bitmap
 		/// becomes 24-bit RGB.
 		/// </summary>
-		public void DiscardAlpha(Color background)
+		public void DiscardAlpha(RgbColor background)
 		{
 			m_pBitmap.Lock();
 			try
@@ -25,17 +27,29 @@ namespace Dalrivex.GraphicsMill
 				if (source == null)
 					throw new Exception("The bitmap is empty.");
 				System.Drawing.Bitmap result = new System.Drawing.Bitmap(source.Width, source.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb);
-				result.SetResolution(source.HorizontalResolution, source.VerticalResolution);
-				using (System.Drawing.Graphics graphics = System.Drawing.Graphics.FromImage(result))
+				if (source.HorizontalResolution > 0 && source.VerticalResolution > 0)
+					result.SetResolution(source.HorizontalResolution, source.VerticalResolution);
+				using (Graphics g = Graphics.FromImage(result))
 				{
-					graphics.Clear(background.ToGdiplusColor());
-					graphics.DrawImage(source, new System.Drawing.Rectangle(0, 0, source.Width, source.Height));
+					g.Clear(background.ToGdiplusColor());
+					g.DrawImage(source, new Rectangle(0, 0, source.Width, source.Height), 0, 0, source.Width, source.Height, GraphicsUnit.Pixel);
 				}
 				m_pBitmap._GdiBitmap = result;
 			}
 			finally
 			{
 				m_pBitmap.Unlock();
+			}
+		}
+	}
+
+	public partial class Bitmap
+	{
+		public ChannelsProvider Channels
+		{
+			get
+			{
+				return new ChannelsProvider(this);
 			}
 		}
 	}

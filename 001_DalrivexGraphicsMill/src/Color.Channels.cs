@@ -30,14 +30,6 @@ namespace Dalrivex.GraphicsMill
 
 	public partial class RgbColor
 	{
-		public static RgbColor Black
-		{
-			get
-			{
-				return new RgbColor(System.Drawing.Color.Black);
-			}
-		}
-
 		public override ColorSpace ColorSpace
 		{
 			get

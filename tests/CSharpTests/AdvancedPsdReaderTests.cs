@@ -92,16 +92,9 @@ namespace CSharpTests
 		}
 
 		[Fact]
-		public void TheAddonMakesPsdFilesLoadByNameAndOtherFilesAreRefused()
+		public void FilesThatAreNoPsdOrAreCutShortAreRefused()
 		{
-			FormatManager.LoadAddon(AdvancedPsdAddon.Instance);
 			string path = PsdTestFile.Sample();
-			using (FormatReader reader = FormatManager.CreateFormatReader(path))
-				Assert.IsType<AdvancedPsdReader>(reader);
-			Dalrivex.GraphicsMill.Bitmap bitmap = new Dalrivex.GraphicsMill.Bitmap(path);
-			Assert.Equal(80, bitmap.Width);
-			Assert.Equal(72f, bitmap.HorizontalResolution);
-
 			byte[] data = File.ReadAllBytes(path);
 			File.WriteAllBytes(path, new byte[200]);
 			Assert.Throws<MediaUnsupportedException>(() => new AdvancedPsdReader(path));

@@ -5,7 +5,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 	/// name, place in the document, visibility and kind. Its pixels are the layer's own, of its
 	/// size.
 	/// </summary>
-	public class AdvancedPsdFrame : CustomFrame
+	public class AdvancedPsdFrame : Frame
 	{
 		internal PsdLayer _Layer;
 

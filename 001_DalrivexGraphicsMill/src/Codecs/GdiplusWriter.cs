@@ -53,7 +53,17 @@ namespace Dalrivex.GraphicsMill.Codecs
 						image.Write(encoded, (ImageMagick.MagickFormat)Enum.Parse(typeof(ImageMagick.MagickFormat), _Info.Name, true));
 				else
 					bitmap._GdiBitmap.Save(encoded, ImageFormatOf(MediaFormat));
-				encoded.WriteTo(m_pStream);
+				if (MediaFormat != Codecs.MediaFormat.Png)
+				{
+					encoded.WriteTo(m_pStream);
+					return;
+				}
+				// libgdiplus writes no resolution: ImageMagick writes the PNG with it.
+				using (ImageMagick.MagickImage image = new ImageMagick.MagickImage(encoded.ToArray()))
+				{
+					image.Density = new ImageMagick.Density(bitmap._GdiBitmap.HorizontalResolution, bitmap._GdiBitmap.VerticalResolution, ImageMagick.DensityUnit.PixelsPerInch);
+					image.Write(m_pStream, ImageMagick.MagickFormat.Png);
+				}
 			}
 		}
 

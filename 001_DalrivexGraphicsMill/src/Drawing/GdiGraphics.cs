@@ -3,16 +3,15 @@ using System;
 namespace Dalrivex.GraphicsMill.Drawing
 {
 	/// <summary>
-	/// Draws on a bitmap's pixels (Bitmap.GetGdiGraphics) through GDI+.
+	/// Draws on a Bitmap (Bitmap.GetGdiGraphics).
 	/// </summary>
 	public partial class GdiGraphics : IDisposable
 	{
 		private readonly System.Drawing.Graphics m_pGraphics;
 
-		internal GdiGraphics(System.Drawing.Bitmap bitmap)
+		internal GdiGraphics(System.Drawing.Graphics graphics)
 		{
-			m_pGraphics = System.Drawing.Graphics.FromImage(bitmap);
-			m_pGraphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias;
+			m_pGraphics = graphics;
 		}
 
 		public void DrawRectangle(Pen pen, int x, int y, int width, int height)
@@ -21,29 +20,21 @@ namespace Dalrivex.GraphicsMill.Drawing
 		}
 
 		/// <summary>
-		/// An inset pen's outline lies inside the rectangle.
+		/// The outline of the rectangle; with an inset pen, its width lies inside the rectangle.
 		/// </summary>
 		public void DrawRectangle(Pen pen, float x, float y, float width, float height)
 		{
-			if (pen.Alignment == System.Drawing.Drawing2D.PenAlignment.Inset)
+			using (System.Drawing.Pen gdiPen = pen.ToGdiplusPen())
 			{
-				float half = pen._GdiPen.Width / 2;
-				x += half;
-				y += half;
-				width -= pen._GdiPen.Width;
-				height -= pen._GdiPen.Width;
+				if (pen.Alignment == System.Drawing.Drawing2D.PenAlignment.Inset)
+				{
+					float inset = gdiPen.Width / 2f;
+					gdiPen.Alignment = System.Drawing.Drawing2D.PenAlignment.Center;
+					m_pGraphics.DrawRectangle(gdiPen, x + inset, y + inset, width - 2 * inset, height - 2 * inset);
+				}
+				else
+					m_pGraphics.DrawRectangle(gdiPen, x, y, width, height);
 			}
-			m_pGraphics.DrawRectangle(pen._GdiPen, x, y, width, height);
-		}
-
-		/// <summary>
-		/// Draws the text in the rectangle, placed there by the font's alignments.
-		/// </summary>
-		public void DrawString(string text, Font font, Brush brush, int x, int y, int width, int height)
-		{
-			using (System.Drawing.Font gdiFont = font._CreateGdiFont())
-			using (System.Drawing.StringFormat format = font._CreateGdiFormat())
-				m_pGraphics.DrawString(text, gdiFont, brush._GdiBrush, new System.Drawing.RectangleF(x, y, width, height), format);
 		}
 
 		public void Dispose()

@@ -1,22 +1,23 @@
+using System.Drawing.Drawing2D;
+
 namespace Dalrivex.GraphicsMill.Drawing
 {
 	/// <summary>
-	/// Draws lines and outlines (GdiGraphics), through a GDI+ pen.
+	/// How lines are drawn: colour, width and where the width lies on the line.
 	/// </summary>
-	public partial class Pen
+	public class Pen
 	{
-		internal readonly System.Drawing.Pen _GdiPen;
-		private System.Drawing.Drawing2D.PenAlignment m_enuAlignment;
+		private readonly RgbColor m_pColor;
+		private readonly float m_fltWidth;
+		private PenAlignment m_enuAlignment = PenAlignment.Center;
 
-		public Pen(Color color, float width)
+		public Pen(RgbColor color, float width)
 		{
-			_GdiPen = new System.Drawing.Pen(color.ToGdiplusColor(), width);
+			m_pColor = color;
+			m_fltWidth = width;
 		}
 
-		/// <summary>
-		/// Where the outline lies: centred on the shape's edge, or inside it (Inset).
-		/// </summary>
-		public System.Drawing.Drawing2D.PenAlignment Alignment
+		public PenAlignment Alignment
 		{
 			get
 			{
@@ -26,6 +27,13 @@ namespace Dalrivex.GraphicsMill.Drawing
 			{
 				m_enuAlignment = value;
 			}
+		}
+
+		internal System.Drawing.Pen ToGdiplusPen()
+		{
+			System.Drawing.Pen pen = new System.Drawing.Pen(m_pColor.ToGdiplusColor(), m_fltWidth);
+			pen.Alignment = m_enuAlignment;
+			return pen;
 		}
 	}
 }

@@ -12,7 +12,7 @@ namespace Dalrivex.GraphicsMill.WinControls
 		private Point m_objScrollStart;
 		private bool m_bDragging;
 
-		protected internal override void OnMouseDown(BitmapViewer viewer, MouseEventArgs e)
+		protected internal override void OnMouseDown(BitmapViewer viewer, System.Windows.Forms.MouseEventArgs e)
 		{
 			if (e.Button != MouseButtons.Left)
 				return;
@@ -21,13 +21,13 @@ namespace Dalrivex.GraphicsMill.WinControls
 			m_objScrollStart = viewer.ScrollingPosition;
 		}
 
-		protected internal override void OnMouseMove(BitmapViewer viewer, MouseEventArgs e)
+		protected internal override void OnMouseMove(BitmapViewer viewer, System.Windows.Forms.MouseEventArgs e)
 		{
 			if (m_bDragging)
 				viewer.ScrollingPosition = new Point(m_objScrollStart.X - (e.X - m_objDragStart.X), m_objScrollStart.Y - (e.Y - m_objDragStart.Y));
 		}
 
-		protected internal override void OnMouseUp(BitmapViewer viewer, MouseEventArgs e)
+		protected internal override void OnMouseUp(BitmapViewer viewer, System.Windows.Forms.MouseEventArgs e)
 		{
 			m_bDragging = false;
 		}

@@ -28,8 +28,18 @@ namespace Dalrivex.GraphicsMill.WinControls
 		FitToHeight = 4,
 
 		/// <summary>
+		/// The image at its own size (zoom 1).
+		/// </summary>
+		ActualSize = 5,
+
+		/// <summary>
 		/// Another name of BestFit.
 		/// </summary>
 		ThumbnailView = BestFit,
+
+		/// <summary>
+		/// Another name of AspectRatioFit: the image is sized to the control.
+		/// </summary>
+		Autosize = AspectRatioFit,
 	}
 }
