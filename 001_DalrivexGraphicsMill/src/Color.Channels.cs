@@ -53,4 +53,50 @@ namespace Dalrivex.GraphicsMill
 			}
 		}
 	}
+
+	public partial class CmykColor
+	{
+		public override ColorSpace ColorSpace
+		{
+			get
+			{
+				return ColorSpace.Cmyk;
+			}
+		}
+
+		public override byte GetChannel(ColorChannel channel)
+		{
+			switch (channel)
+			{
+				case ColorChannel.Cyan:
+					return m_bytC;
+				case ColorChannel.Magenta:
+					return m_bytM;
+				case ColorChannel.Yellow:
+					return m_bytY;
+				case ColorChannel.Black:
+					return m_bytK;
+				default:
+					throw new System.ArgumentOutOfRangeException("channel");
+			}
+		}
+	}
+
+	public partial class GrayScaleColor
+	{
+		public override ColorSpace ColorSpace
+		{
+			get
+			{
+				return ColorSpace.GrayScale;
+			}
+		}
+
+		public override byte GetChannel(ColorChannel channel)
+		{
+			if (channel != ColorChannel.Channel0)
+				throw new System.ArgumentOutOfRangeException("channel");
+			return m_bytL;
+		}
+	}
 }
