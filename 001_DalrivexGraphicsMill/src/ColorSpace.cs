@@ -9,5 +9,8 @@ namespace Dalrivex.GraphicsMill
 		Cmyk,
 		GrayScale,
 		Unknown,
+		Lab,
+
+		Grayscale = GrayScale,
 	}
 }

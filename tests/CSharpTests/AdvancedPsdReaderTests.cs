@@ -79,7 +79,7 @@ namespace CSharpTests
 				Assert.Equal("Überschrift ✓", frame.Name);
 				Assert.Equal("Hi (there)", frame.Text);
 				Assert.Equal("ArialMT", frame.Font.Name);
-				// 12 pt scaled by the layer's transform.
+				// 12 pt scaled by the layer's transform: 24 pixels at 72 DPI.
 				Assert.Equal(24f, frame.Font.Size);
 				Assert.Equal(ColorSpace.Rgb, frame.Color.ColorSpace);
 				Assert.Equal(new byte[] { 51, 102, 204 }, new byte[] { frame.Color.GetChannel(ColorChannel.Red), frame.Color.GetChannel(ColorChannel.Green), frame.Color.GetChannel(ColorChannel.Blue) });

@@ -186,9 +186,11 @@ namespace Dalrivex.GraphicsMill.Codecs
 			layer.RightIndent = Number(paragraph, "EndIndent");
 			layer.SpaceBeforeParagraph = Number(paragraph, "SpaceBefore");
 			layer.SpaceAfterParagraph = Number(paragraph, "SpaceAfter");
-			// The font size is scaled by the layer's transform.
+			// The size in points, scaled by the layer's transform, becomes pixels at the document's
+			// resolution.
 			string font = (string)Find(engine, "ResourceDict", "FontSet", (int)Number(style, "Font"), "Name");
-			layer.Font = new Drawing.Font(font, (float)(Number(style, "FontSize") * transform[3]), true.Equals(Find(style, "FauxBold")), true.Equals(Find(style, "FauxItalic")));
+			int size = (int)Math.Round(Number(style, "FontSize") * transform[3] * VerticalResolution / 72);
+			layer.Font = new Drawing.Font(font, size, true.Equals(Find(style, "FauxBold")), true.Equals(Find(style, "FauxItalic")));
 			// ARGB from 0 to 1; black when the style names none.
 			List<object> argb = Find(style, "FillColor", "Values") as List<object>;
 			layer.Color = argb == null ? RgbColor.Black : new RgbColor(System.Drawing.Color.FromArgb(Channel(argb[0]), Channel(argb[1]), Channel(argb[2]), Channel(argb[3])));

@@ -17,31 +17,19 @@ namespace Dalrivex.GraphicsMill.Drawing
 	}
 
 	/// <summary>
-	/// A font for GdiGraphics.DrawString: its size is in points, drawn at the bitmap's resolution,
-	/// and the alignments place the text in the rectangle that it is drawn into.
+	/// The font's name and size, and the alignments that place text in the rectangle that
+	/// GdiGraphics.DrawString draws it into.
 	/// </summary>
 	public partial class Font
 	{
-		private readonly string m_strName;
-		private readonly float m_fltSize;
-		private readonly bool m_bBold;
-		private readonly bool m_bItalic;
 		private HorizontalAlignment m_enuHorizontalAlignment;
 		private VerticalAlignment m_enuVerticalAlignment;
-
-		public Font(string name, float size, bool bold, bool italic)
-		{
-			m_strName = name;
-			m_fltSize = size;
-			m_bBold = bold;
-			m_bItalic = italic;
-		}
 
 		public string Name
 		{
 			get
 			{
-				return m_strName;
+				return m_strFamily;
 			}
 		}
 
@@ -49,7 +37,7 @@ namespace Dalrivex.GraphicsMill.Drawing
 		{
 			get
 			{
-				return m_fltSize;
+				return m_intSize;
 			}
 		}
 
@@ -75,12 +63,6 @@ namespace Dalrivex.GraphicsMill.Drawing
 			{
 				m_enuVerticalAlignment = value;
 			}
-		}
-
-		internal System.Drawing.Font _CreateGdiFont()
-		{
-			FontStyle style = (m_bBold ? FontStyle.Bold : FontStyle.Regular) | (m_bItalic ? FontStyle.Italic : FontStyle.Regular);
-			return new System.Drawing.Font(m_strName, m_fltSize, style, GraphicsUnit.Point);
 		}
 
 		internal StringFormat _CreateGdiFormat()
