@@ -33,7 +33,7 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
-		/// Draws this bitmap onto destination, over its pixels by alpha.
+		/// Draws this bitmap onto destination, over its pixels by alpha (Paste: in place of them).
 		/// </summary>
 		public void Draw(Bitmap destination, int x, int y, int width, int height, Transforms.CombineMode combineMode)
 		{
@@ -41,7 +41,10 @@ namespace Dalrivex.GraphicsMill
 			{
 				if ((destination.m_pGdiBitmap.PixelFormat & System.Drawing.Imaging.PixelFormat.Indexed) != 0)
 					destination.ColorManagement.Convert(PixelFormat.Format32bppArgb);
-				Draw(destination, x, y, width, height);
+				if (combineMode == Dalrivex.GraphicsMill.Transforms.CombineMode.Paste)
+					Paste(destination, x, y, width, height);
+				else
+					Draw(destination, x, y, width, height);
 				return;
 			}
 			Bitmap top = Clone();

@@ -5,7 +5,7 @@ namespace Dalrivex.GraphicsMill.Drawing
 	/// <summary>
 	/// Draws on a Bitmap (Bitmap.GetGdiGraphics).
 	/// </summary>
-	public class GdiGraphics : IDisposable
+	public partial class GdiGraphics : IDisposable
 	{
 		private readonly System.Drawing.Graphics m_pGraphics;
 
@@ -14,10 +14,15 @@ namespace Dalrivex.GraphicsMill.Drawing
 			m_pGraphics = graphics;
 		}
 
+		public void DrawRectangle(Pen pen, int x, int y, int width, int height)
+		{
+			DrawRectangle(pen, (float)x, (float)y, (float)width, (float)height);
+		}
+
 		/// <summary>
 		/// The outline of the rectangle; with an inset pen, its width lies inside the rectangle.
 		/// </summary>
-		public void DrawRectangle(Pen pen, int x, int y, int width, int height)
+		public void DrawRectangle(Pen pen, float x, float y, float width, float height)
 		{
 			using (System.Drawing.Pen gdiPen = pen.ToGdiplusPen())
 			{
