@@ -42,7 +42,7 @@ namespace Dalrivex.GraphicsMill.Drawing
 	/// <summary>
 	/// A font by family name and size in pixels.
 	/// </summary>
-	public class Font : IDisposable
+	public partial class Font : IDisposable
 	{
 		private readonly string m_strFamily;
 		private readonly int m_intSize;

@@ -1,0 +1,18 @@
+namespace Dalrivex.GraphicsMill
+{
+	public partial class Bitmap
+	{
+		/// <summary>
+		/// Draws this bitmap into the rectangle of the destination, resized to it, in place of the
+		/// pixels there (CombineMode.Paste).
+		/// </summary>
+		private void Paste(Bitmap destination, int x, int y, int width, int height)
+		{
+			using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(destination.m_pGdiBitmap))
+			{
+				g.CompositingMode = System.Drawing.Drawing2D.CompositingMode.SourceCopy;
+				g.DrawImage(m_pGdiBitmap, new System.Drawing.Rectangle(x, y, width, height));
+			}
+		}
+	}
+}
