@@ -34,7 +34,7 @@ namespace Dalrivex.GraphicsMill
 	/// <summary>
 	/// A CMYK colour with alpha; shown in RGB by the plain conversion.
 	/// </summary>
-	public class CmykColor : Color
+	public partial class CmykColor : Color
 	{
 		private byte m_bytA, m_bytC, m_bytM, m_bytY, m_bytK;
 
@@ -53,7 +53,7 @@ namespace Dalrivex.GraphicsMill
 	/// <summary>
 	/// A grey level with alpha.
 	/// </summary>
-	public class GrayScaleColor : Color
+	public partial class GrayScaleColor : Color
 	{
 		private byte m_bytA, m_bytL;
 

@@ -1,15 +1,19 @@
 using System.IO;
+using ImageMagick;
 
 namespace Dalrivex.GraphicsMill.Codecs
 {
 	/// <summary>
-	/// Reads TIFF files: the pages through GDI+, and the metadata of the first page's directory:
-	/// its tags as EXIF (with the EXIF and GPS directories), its IPTC and XMP tags.
+	/// Reads TIFF files: the pages through GDI+, each with its compression and colour profile
+	/// (read by ImageMagick), and the metadata of the first page's directory: its tags as EXIF
+	/// (with the EXIF and GPS directories), its IPTC and XMP tags.
 	/// </summary>
 	public sealed class TiffReader : FormatReader
 	{
 		private GdiplusReader m_pPixels;
 		private MetadataBlocks m_pMetadata;
+		private CompressionType[] m_aenuCompressions;
+		private ColorProfile[] m_apColorProfiles;
 
 		public TiffReader()
 		{
@@ -97,6 +101,36 @@ namespace Dalrivex.GraphicsMill.Codecs
 			m_pPixels = new GdiplusReader(_Info);
 			m_pPixels.Open(data);
 			_FrameCount = m_pPixels._FrameCount;
+			m_aenuCompressions = new CompressionType[_FrameCount];
+			m_apColorProfiles = new ColorProfile[_FrameCount];
+			MagickNative.EnsureLoaded();
+			using (MagickImageCollection pages = new MagickImageCollection())
+			{
+				pages.Ping(data.ToArray());
+				for (int i = 0; i < _FrameCount && i < pages.Count; i++)
+				{
+					IColorProfile profile = pages[i].GetColorProfile();
+					m_aenuCompressions[i] = ToCompressionType(pages[i].Compression);
+					m_apColorProfiles[i] = profile == null ? null : new ColorProfile(profile.ToByteArray());
+				}
+			}
+		}
+
+		private static CompressionType ToCompressionType(CompressionMethod compression)
+		{
+			switch (compression)
+			{
+				case CompressionMethod.JPEG:
+					return CompressionType.Jpeg;
+				case CompressionMethod.Group4:
+					return CompressionType.CcittFax4;
+				case CompressionMethod.LZW:
+					return CompressionType.Lzw;
+				case CompressionMethod.Zip:
+					return CompressionType.Zip;
+				default:
+					return CompressionType.Uncompressed;
+			}
 		}
 
 		internal override void _CloseReader()
@@ -107,11 +141,13 @@ namespace Dalrivex.GraphicsMill.Codecs
 		internal override void _LoadFrameParameters(Frame frame)
 		{
 			m_pPixels._LoadFrameParameters(frame);
+			((TiffFrame)frame).Compression = m_aenuCompressions[frame._Index];
 		}
 
 		internal override void _LoadFrameBitmap(Frame frame, Bitmap bitmap, int thumbnailWidth, int thumbnailHeight)
 		{
 			m_pPixels._LoadFrameBitmap(frame, bitmap, thumbnailWidth, thumbnailHeight);
+			bitmap.ColorProfile = m_apColorProfiles[frame._Index];
 		}
 	}
 }

@@ -41,5 +41,10 @@ namespace Dalrivex.GraphicsMill.WinControls
 		/// Another name of AspectRatioFit: the image is sized to the control.
 		/// </summary>
 		Autosize = AspectRatioFit,
+
+		/// <summary>
+		/// Another name of None.
+		/// </summary>
+		Normal = None,
 	}
 }
