@@ -49,7 +49,6 @@ namespace Dalrivex.GraphicsMill.Drawing
 		private bool m_blnBold;
 		private bool m_blnItalic;
 		private bool m_blnUnderline;
-		private HorizontalAlignment m_enuHorizontalAlignment = HorizontalAlignment.Left;
 
 		public Font(string family, int size) : this(family, size, false, false)
 		{
@@ -87,22 +86,6 @@ namespace Dalrivex.GraphicsMill.Drawing
 			}
 		}
 
-		/// <summary>
-		/// Where the text stands from the point it is drawn at: the point is its left edge, centre
-		/// or right edge.
-		/// </summary>
-		public HorizontalAlignment HorizontalAlignment
-		{
-			get
-			{
-				return m_enuHorizontalAlignment;
-			}
-			set
-			{
-				m_enuHorizontalAlignment = value;
-			}
-		}
-
 		public bool Underline
 		{
 			get
@@ -124,13 +107,6 @@ namespace Dalrivex.GraphicsMill.Drawing
 		public void Dispose()
 		{
 		}
-	}
-
-	public enum HorizontalAlignment
-	{
-		Left,
-		Center,
-		Right,
 	}
 
 	public class SolidBrush
