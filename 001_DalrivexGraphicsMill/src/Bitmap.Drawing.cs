@@ -65,6 +65,24 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
+		/// Draws this bitmap onto the destination at x, y; a width or height of 0 keeps the bitmap's
+		/// own, or follows the other in proportion.
+		/// </summary>
+		public void Draw(Bitmap destination, int x, int y, int width, int height, Dalrivex.GraphicsMill.Transforms.CombineMode combineMode, float opacity, Dalrivex.GraphicsMill.Transforms.InterpolationMode interpolationMode)
+		{
+			if (width == 0 && height == 0)
+			{
+				width = Width;
+				height = Height;
+			}
+			else if (height == 0)
+				height = Height * width / Math.Max(1, Width);
+			else if (width == 0)
+				width = Width * height / Math.Max(1, Height);
+			Draw(destination, new System.Drawing.Rectangle(x, y, width, height), combineMode, opacity, interpolationMode);
+		}
+
+		/// <summary>
 		/// Draws this bitmap onto the destination, scaled into the rectangle, combined as the mode
 		/// says; opacity below 1 lets the destination show through.
 		/// </summary>

@@ -141,6 +141,38 @@ namespace CSharpTests
 		}
 
 		[Fact]
+		public void BusinessCardEditorDrawsTheTypedTextInTheTemplatesTextLayers()
+		{
+			System.Drawing.Rectangle fullName = new System.Drawing.Rectangle(30, 28, 260, 28), positionEnd = new System.Drawing.Rectangle(140, 62, 150, 18);
+			string html = Get("BusinessCardEditor.aspx");
+			using (System.Drawing.Bitmap card = ImageOf(html))
+			{
+				Assert.Equal(new System.Drawing.Size(300, 170), card.Size);
+				Assert.True(Ink(card, fullName) > 50);
+				Assert.Equal(0, Ink(card, positionEnd));
+			}
+			string answer = Post("BusinessCardEditor.aspx", html, new NameValueCollection { { "__BitmapViewer1_Callback", "Refresh" }, { "TextFullName", "" },
+				{ "TextPosition", "Senior Vice President of Sales" }, { "TextPhoneFax", "1" }, { "TextMobile", "2" }, { "TextEmail", "3" }, { "TextWebsite", "4" } });
+			using (System.Drawing.Bitmap card = ImageOf(answer))
+			{
+				Assert.Equal(0, Ink(card, fullName));
+				Assert.True(Ink(card, positionEnd) > 20);
+			}
+		}
+
+		/// <summary>
+		/// The dark (text) pixels in the rectangle of the card.
+		/// </summary>
+		private static int Ink(System.Drawing.Bitmap card, System.Drawing.Rectangle rectangle)
+		{
+			int count = 0;
+			for (int y = rectangle.Top; y < rectangle.Bottom; y++)
+				for (int x = rectangle.Left; x < rectangle.Right; x++)
+					count += card.GetPixel(x, y).R < 150 ? 1 : 0;
+			return count;
+		}
+
+		[Fact]
 		public void PhotoCroppingCropsTheViewersBitmapToTheRectangle()
 		{
 			string html = Get("PhotoCropping.aspx");

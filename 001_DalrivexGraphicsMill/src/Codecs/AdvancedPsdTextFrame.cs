@@ -34,6 +34,17 @@ namespace Dalrivex.GraphicsMill.Codecs
 			}
 		}
 
+		/// <summary>
+		/// A brush of the text's colour.
+		/// </summary>
+		public Drawing.SolidBrush TextBrush
+		{
+			get
+			{
+				return new Drawing.SolidBrush(Color);
+			}
+		}
+
 		public PsdTextJustification Justification
 		{
 			get

@@ -10,6 +10,11 @@ namespace Dalrivex.GraphicsMill.Codecs {
         Unknown = 0,
 
         Text = 2,
+
+        /// <summary>Other names of Unknown (the reader rasterizes no adjustment layer) and Text.</summary>
+        AdjustmentLayer = Unknown,
+
+        TextLayer = Text,
     }
 
     public enum PsdTextJustification {

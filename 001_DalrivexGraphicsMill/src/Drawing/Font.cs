@@ -65,6 +65,20 @@ namespace Dalrivex.GraphicsMill.Drawing
 			}
 		}
 
+		/// <summary>
+		/// The bounds of the ink of the text, relative to the point that GdiGraphics.DrawString
+		/// draws it at.
+		/// </summary>
+		public RectangleF GetBlackBox(string text)
+		{
+			using (System.Drawing.Font gdiFont = ToGdiplusFont())
+			using (System.Drawing.Drawing2D.GraphicsPath path = new System.Drawing.Drawing2D.GraphicsPath())
+			{
+				path.AddString(text, gdiFont.FontFamily, (int)gdiFont.Style, gdiFont.Size, PointF.Empty, StringFormat.GenericTypographic);
+				return path.GetBounds();
+			}
+		}
+
 		internal StringFormat _CreateGdiFormat()
 		{
 			StringFormat format = new StringFormat();

@@ -69,7 +69,7 @@ namespace Dalrivex.GraphicsMill.Drawing
 		/// The text without antialiasing; x is its left edge, centre or right edge as the font's
 		/// HorizontalAlignment says, y its top.
 		/// </summary>
-		public void DrawString(string text, Font font, SolidBrush brush, int x, int y)
+		public void DrawString(string text, Font font, SolidBrush brush, float x, float y)
 		{
 			using (System.Drawing.Font gdiFont = font.ToGdiplusFont())
 			using (System.Drawing.SolidBrush gdiBrush = new System.Drawing.SolidBrush(brush.Color.ToGdiplusColor()))

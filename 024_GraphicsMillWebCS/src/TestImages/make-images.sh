@@ -16,3 +16,8 @@ convert -size 200x260 xc:white -fill black -pointsize 28 -draw "text 30,60 'Page
   -monochrome -compress Group4 Fax.tif
 # SimpleImage reads the same picture under a capital B (two files on Linux).
 cp building.jpg Building.jpg
+# BusinessCard.psd was written once with tests/CSharpTests/PsdTestFile.cs: Write(300, 170, layers) with
+# Background (0,0 300x170, #F0F4FA), Stripe (0,0 10x170, #1E326E) and text layers made by
+# TextBlock(text, "DejaVuSans", size, 1, 0, colour, box): FullName "John Smith" 22 at 30,28 260x28 (#1E326E);
+# Position "Sales Manager" 13 at 30,62 260x18; PhoneFax, Mobile, Email, Website 11 at 30,96/113/130/147
+# 260x15 (#5A5A5A), each layer's own pixels transparent.
