@@ -76,7 +76,7 @@ namespace Dalrivex.GraphicsMill
 					System.Array.Clear(bits, 0, bits.Length);
 					for (int x = 0; x < width; x++)
 					{
-						Color color = Color.FromArgb(pixels[x]);
+						System.Drawing.Color color = System.Drawing.Color.FromArgb(pixels[x]);
 						if (color.R * 299 + color.G * 587 + color.B * 114 >= 128000)
 							bits[x >> 3] |= (byte)(0x80 >> (x & 7));
 					}

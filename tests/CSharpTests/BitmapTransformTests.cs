@@ -1,6 +1,7 @@
 using System.Drawing;
 using Dalrivex.GraphicsMill;
 using Dalrivex.GraphicsMill.Transforms;
+using Color = System.Drawing.Color;
 using Xunit;
 
 [assembly: CollectionBehavior(DisableTestParallelization = true)]

@@ -4,6 +4,7 @@ using System.IO;
 using System.Runtime.InteropServices;
 using Dalrivex.GraphicsMill;
 using Dalrivex.GraphicsMill.Codecs;
+using Color = System.Drawing.Color;
 using Xunit;
 
 namespace CSharpTests

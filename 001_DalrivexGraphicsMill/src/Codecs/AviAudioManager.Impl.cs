@@ -142,6 +142,14 @@ namespace Dalrivex.GraphicsMill.Codecs
 				_ExportAudioStream(streamIndex, stream, sourceOffset, duration);
 		}
 
+		/// <summary>
+		/// Whether a writer cuts the stream where its video ends.
+		/// </summary>
+		internal bool _CutToVideoDuration(int streamIndex)
+		{
+			return GetTrack(streamIndex).CutToVideoDuration;
+		}
+
 		private AviAudioTrack GetTrack(int streamIndex)
 		{
 			if (streamIndex < 0 || streamIndex >= m_pTracks.Count)

@@ -17,11 +17,11 @@ namespace Dalrivex.GraphicsMill.Codecs
       {
         // Allocates the native dissolve object. If construction fails, the allocation is freed in
         // the finally block, so the memory does not leak.
-        ImagingFramework.DissolveTransition* p = (ImagingFramework.DissolveTransition*)Dalrivex.GraphicsMill.Module.new_(20u);
+        ImagingFramework.DissolveTransition* p = (ImagingFramework.DissolveTransition*)Module1.@new(20u);
 
         try
         {
-          m_pInternalTransition = (ImagingFramework.AviTransition*)(p != null ? Dalrivex.GraphicsMill.Module.DissolveTransition_AlphaTransition(p) : (ImagingFramework.DissolveTransition*)null);
+          m_pInternalTransition = (ImagingFramework.AviTransition*)(p != null ? Module1.DissolveTransition_AlphaTransition(p) : (ImagingFramework.DissolveTransition*)null);
         }
         finally
         {
@@ -29,7 +29,7 @@ namespace Dalrivex.GraphicsMill.Codecs
           // allocation is freed here, and the null check below then throws.
           if(m_pInternalTransition == null)
           {
-            Dalrivex.GraphicsMill.Module.delete_((void*)p);
+            Module1.delete((void*)p);
           }
         }
 

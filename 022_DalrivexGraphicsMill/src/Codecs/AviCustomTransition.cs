@@ -8,7 +8,7 @@ namespace Dalrivex.GraphicsMill.Codecs
   /// Transition whose intermediate frames are drawn by user code through DrawTransition or an
   /// OnDrawTransition override.
   /// </summary>
-  public class AviCustomTransition : AviTransition
+  public partial class AviCustomTransition : AviTransition
   {
     private AviDrawTransitionEventHandler DrawTransitionEvent;
     private AviWriter m_pAviWriter;

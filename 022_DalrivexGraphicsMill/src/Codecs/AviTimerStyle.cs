@@ -6,5 +6,8 @@ namespace Dalrivex.GraphicsMill.Codecs {
         VideoTime = 0,
         CurrentDateTime = 2,
         VideoTimeAndFrame = 1,
+        // The names that 010_AviWatermark gives the same styles.
+        CustomFormat = CurrentDateTime,
+        FancyTime = VideoTimeAndFrame,
     }
 }

@@ -5,7 +5,7 @@ namespace Dalrivex.GraphicsMill.Codecs
   /// <summary>
   /// The <b>AviTransition</b> class is the base class for all AVI transitions.
   /// </summary>
-  public class AviTransition : LockableObject
+  public partial class AviTransition : LockableObject
   {
     #region Member variables
     /// <summary>

@@ -21,7 +21,7 @@ namespace Dalrivex.GraphicsMill.Codecs
   [
   Localizable(true),
   ]
-  public sealed class AviWatermark : LockableObject
+  public sealed partial class AviWatermark : LockableObject
   {
     private AviDrawWatermarkEventHandler setDrawingWatermark;
     private AviDrawWatermarkEventHandler setDrawnWatermark;

@@ -1251,7 +1251,7 @@ namespace Dalrivex.GraphicsMill.Codecs
           // and nothing else runs between them.
           comTransition.ReturnEvent();
 
-          Dalrivex.GraphicsMill.Module.AviFrame_ImportTransition((ImagingFramework.CallbackTransition*)comTransition._InternalTransition, 0);
+          Module1.AviFrame_ImportTransition((ImagingFramework.CallbackTransition*)comTransition._InternalTransition, 0);
         }
       }
     }

@@ -1,0 +1,52 @@
+namespace Dalrivex.GraphicsMill
+{
+	/// <summary>
+	/// Base of the library's colours: the members that the AVI watermark (010, 022) uses.
+	/// </summary>
+	public abstract partial class Color
+	{
+		/// <summary>
+		/// The colour as System.Drawing shows it.
+		/// </summary>
+		public abstract System.Drawing.Color ToGdiplusColor();
+	}
+
+	/// <summary>
+	/// An RGB colour with alpha.
+	/// </summary>
+	public partial class RgbColor : Color
+	{
+		private System.Drawing.Color m_pColor;
+
+		internal RgbColor(System.Drawing.Color color)
+		{
+			m_pColor = color;
+		}
+
+		public static RgbColor White
+		{
+			get
+			{
+				return new RgbColor(System.Drawing.Color.White);
+			}
+		}
+
+		public static RgbColor Black
+		{
+			get
+			{
+				return new RgbColor(System.Drawing.Color.Black);
+			}
+		}
+
+		public override System.Drawing.Color ToGdiplusColor()
+		{
+			return m_pColor;
+		}
+
+		public static explicit operator RgbColor(System.Drawing.Color color)
+		{
+			return new RgbColor(color);
+		}
+	}
+}

@@ -1,0 +1,10 @@
+namespace Dalrivex.GraphicsMill
+{
+	/// <summary>
+	/// The unit of workspace coordinates (BitmapViewer.ControlToWorkspace): image pixels.
+	/// </summary>
+	public enum Unit
+	{
+		Pixel = 0,
+	}
+}
