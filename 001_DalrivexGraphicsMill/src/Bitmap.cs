@@ -45,7 +45,7 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
-		/// The pixels; setting it disposes the ones held before.
+		/// The pixels; setting it disposes the ones held before, or keeps them for undo.
 		/// </summary>
 		internal System.Drawing.Bitmap _GdiBitmap
 		{
@@ -56,7 +56,7 @@ namespace Dalrivex.GraphicsMill
 			set
 			{
 				if (m_pGdiBitmap != null && !ReferenceEquals(m_pGdiBitmap, value))
-					m_pGdiBitmap.Dispose();
+					RetireGdiBitmap(value != null);
 				m_pGdiBitmap = value;
 			}
 		}
@@ -73,6 +73,7 @@ namespace Dalrivex.GraphicsMill
 			try
 			{
 				LoadFirstFrame(fileName);
+				LoadColorSpace(File.ReadAllBytes(fileName));
 			}
 			finally
 			{
@@ -103,7 +104,7 @@ namespace Dalrivex.GraphicsMill
 			{
 				if (m_pGdiBitmap == null)
 					return new Bitmap();
-				return new Bitmap(CloneGdiBitmap(m_pGdiBitmap));
+				return new Bitmap(CloneGdiBitmap(m_pGdiBitmap)) { m_blnCmyk = m_blnCmyk, m_pColorProfile = m_pColorProfile };
 			}
 			finally
 			{
@@ -135,7 +136,7 @@ namespace Dalrivex.GraphicsMill
 			{
 				if (m_pGdiBitmap == null)
 					throw new Exception("The bitmap is empty.");
-				return CloneGdiBitmap(m_pGdiBitmap);
+				return m_blnCmyk ? ToRgbGdiBitmap(true) : CloneGdiBitmap(m_pGdiBitmap);
 			}
 			finally
 			{

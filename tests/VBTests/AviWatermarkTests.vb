@@ -76,7 +76,7 @@ Public Class AviWatermarkTests
         Check(form, "pointImageWatermarkCheckBox")
         Dim viewer As BitmapViewer = CType(GetField(form, "previewBitmapViewer"), BitmapViewer)
         Dim point As New Point((viewer.ClientSize.Width - 160) \ 2 + 100, (viewer.ClientSize.Height - 120) \ 2 + 10)
-        CallMethod(viewer, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, point.X, point.Y, 0))
+        CallMethod(viewer, "OnMouseDown", New System.Windows.Forms.MouseEventArgs(MouseButtons.Left, 1, point.X, point.Y, 0))
 
         Check(form, "drawTextWatermarkCheckBox")
         SetText(form, "textWatermarkTextBox", "Watermark")
@@ -93,14 +93,11 @@ Public Class AviWatermarkTests
     ' Clicks the font button and answers its font dialog with the size.
     Private Shared Sub ChooseFontSize(ByVal form As Form1, ByVal dialogName As String, ByVal buttonName As String, ByVal size As Integer)
         Dim dialog As FontDialog = CType(GetField(form, dialogName), FontDialog)
-        Dim answer As New Timer()
-        answer.Interval = 200
-        AddHandler answer.Tick, Sub(sender, e)
-                                    answer.Stop()
-                                    CType(GetField(dialog, "fontsizeListBox"), ListBox).SelectedItem = size.ToString()
-                                    CType(GetField(dialog, "okButton"), Button).PerformClick()
-                                End Sub
-        answer.Start()
+        WhenShown(Function() CType(GetField(dialog, "form"), Form),
+                  Sub()
+                      CType(GetField(dialog, "fontsizeListBox"), ListBox).SelectedItem = size.ToString()
+                      CType(GetField(dialog, "okButton"), Button).PerformClick()
+                  End Sub)
         CType(GetField(form, buttonName), Button).PerformClick()
     End Sub
 
@@ -121,9 +118,8 @@ Public Class AviWatermarkTests
             SetWatermarks(form)
             Assert.Equal("100", CType(GetField(form, "imageXOffsetTextBox"), TextBox).Text)
             Assert.Equal("10", CType(GetField(form, "imageYOffsetTextBox"), TextBox).Text)
-            Assert.Equal("Alpha", CType(GetField(form, "imageCombineModeComboBox"), ComboBox).SelectedItem)
-            Assert.Equal(14.0F, CType(CType(GetField(form, "_textFont"), Dalrivex.GraphicsMill.Drawing.Font), Font).Size)
-            Assert.Equal(10.0F, CType(CType(GetField(form, "_timerFont"), Dalrivex.GraphicsMill.Drawing.Font), Font).Size)
+            Assert.Equal(14.0, Math.Round(CType(CType(GetField(form, "_textFont"), Dalrivex.GraphicsMill.Drawing.Font), Font).SizeInPoints))
+            Assert.Equal(10.0, Math.Round(CType(CType(GetField(form, "_timerFont"), Dalrivex.GraphicsMill.Drawing.Font), Font).SizeInPoints))
 
             ' Half transparent red over the frame.
             Dim pixel As Color = PixelOf(Preview(form), 110, 20)

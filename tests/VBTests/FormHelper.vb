@@ -40,18 +40,44 @@ Friend Module FormHelper
         Return form
     End Function
 
-    ' Answers the next ShowDialog of an open or save file dialog as a user would: once the dialog
-    ' runs, the file name is typed into it and its Open/Save button is clicked.
+    ' Answers the next ShowDialog of an open or save file dialog as a user would: once the dialog's
+    ' window is up, the file name is typed into it and its Open/Save button is clicked. A watcher
+    ' thread waits for the window and hands the clicks to its message loop. Mono's dialog lists its
+    ' folder and makes thumbnails of the pictures on threads that wait on the dialog, and a click
+    ' meanwhile deadlocks: the click waits until the listing is done and the thumbnails are stopped.
     Sub AnswerFileDialog(ByVal dialog As FileDialog, ByVal fileName As String)
-        Dim timer As New Timer()
-        timer.Interval = 200
-        AddHandler timer.Tick, Sub(sender, e)
-                                   timer.Stop()
-                                   timer.Dispose()
-                                   CType(GetField(dialog, "fileNameComboBox"), ComboBox).Text = fileName
-                                   CType(GetField(dialog, "openSaveButton"), Button).PerformClick()
-                               End Sub
-        timer.Start()
+        WhenShown(Function()
+                      Dim window As Form = CType(GetField(dialog, "form"), Form)
+                      Dim listing As Threading.Thread = CType(GetField(GetField(GetField(dialog, "mwfFileView"), "vfs"), "worker"), Threading.Thread)
+                      Return If(listing IsNot Nothing AndAlso listing.IsAlive, Nothing, window)
+                  End Function,
+                  Sub()
+                      Dim thumbnails As Object = GetField(GetField(dialog, "mwfFileView"), "thumbCreator")
+                      If thumbnails IsNot Nothing Then SetField(thumbnails, "stopped", True)
+                      CType(GetField(dialog, "form"), Form).BeginInvoke(
+                          Sub()
+                              CType(GetField(dialog, "fileNameComboBox"), ComboBox).Text = fileName
+                              CType(GetField(dialog, "openSaveButton"), Button).PerformClick()
+                          End Sub)
+                  End Sub)
+    End Sub
+
+    ' Runs answer on the window's own thread once the window (as window() finds it) is shown.
+    Sub WhenShown(ByVal window As Func(Of Form), ByVal answer As Action)
+        Dim watcher As New Threading.Thread(
+            Sub()
+                Dim deadline As DateTime = DateTime.Now.AddSeconds(30)
+                Do Until DateTime.Now > deadline
+                    Threading.Thread.Sleep(100)
+                    Dim shown As Form = window()
+                    If shown IsNot Nothing AndAlso shown.IsHandleCreated AndAlso shown.Visible Then
+                        shown.BeginInvoke(answer)
+                        Return
+                    End If
+                Loop
+            End Sub)
+        watcher.IsBackground = True
+        watcher.Start()
     End Sub
 
     ' Runs the message loop until the condition holds (or ten seconds pass).

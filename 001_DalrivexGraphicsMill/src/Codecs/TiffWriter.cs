@@ -7,7 +7,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 	/// Writes a multi-page TIFF file: every frame added is a page, compressed as its TiffFrame says
 	/// (LZW for other frames). ImageMagick encodes the file when the writer closes.
 	/// </summary>
-	public sealed class TiffWriter : FormatWriter
+	public sealed partial class TiffWriter : FormatWriter
 	{
 		private Stream m_pStream;
 		private MagickImageCollection m_pPages;
@@ -54,7 +54,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 			try
 			{
 				if (m_pPages.Count > 0)
-					m_pPages.Write(m_pStream, MagickFormat.Tiff);
+					WritePages();
 			}
 			finally
 			{
@@ -69,12 +69,15 @@ namespace Dalrivex.GraphicsMill.Codecs
 			TiffFrame tiffFrame = frame as TiffFrame;
 			CompressionType compression = tiffFrame == null ? CompressionType.Lzw : tiffFrame.Compression;
 			MagickImage page;
-			using (MemoryStream encoded = new MemoryStream())
-			{
-				bitmap._GdiBitmap.Save(encoded, System.Drawing.Imaging.ImageFormat.Png);
-				encoded.Position = 0;
-				page = new MagickImage(encoded, MagickFormat.Png);
-			}
+			if (bitmap.IsCmyk)
+				page = bitmap.ToMagickImage(true);
+			else
+				using (MemoryStream encoded = new MemoryStream())
+				{
+					bitmap._GdiBitmap.Save(encoded, System.Drawing.Imaging.ImageFormat.Png);
+					encoded.Position = 0;
+					page = new MagickImage(encoded, MagickFormat.Png);
+				}
 			if (bitmap.PixelFormat == PixelFormat.Format1bppIndexed)
 				page.ColorType = ColorType.Bilevel;
 			else if (bitmap.PixelFormat == PixelFormat.Format8bppGrayScale)

@@ -89,6 +89,8 @@ namespace Dalrivex.GraphicsMill.Transforms
 				m_pRun = run;
 				System.Exception error = Work(run, input, result);
 				m_pRun = null;
+				if (error == null)
+					result.OnChanged(new BitmapChangedEventArgs());
 				OnStopped(new ErrorEventArgs(error));
 				if (error != null)
 					throw error;
@@ -104,6 +106,8 @@ namespace Dalrivex.GraphicsMill.Transforms
 					{
 						if (m_pRun == run)
 							m_pRun = null;
+						if (error == null && !run.Aborted)
+							result.OnChanged(new BitmapChangedEventArgs());
 						OnStopped(new ErrorEventArgs(run.Aborted ? new OperationCancelledException() : error));
 					});
 				});

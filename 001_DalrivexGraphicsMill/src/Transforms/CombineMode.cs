@@ -1,12 +1,15 @@
 namespace Dalrivex.GraphicsMill.Transforms
 {
 	/// <summary>
-	/// How Bitmap.Draw puts pixels on the destination: Copy replaces its pixels, Alpha blends over
-	/// them by the source's alpha.
+	/// How a drawn image meets the image under it: Alpha (SourceOver) lays it over by its alpha;
+	/// Copy puts its pixels in place of those under it.
 	/// </summary>
 	public enum CombineMode
 	{
-		Copy = 0,
-		Alpha = 1,
+		Alpha,
+
+		SourceOver = Alpha,
+
+		Copy,
 	}
 }

@@ -1,4 +1,4 @@
-namespace Dalrivex.GraphicsMill
+namespace Dalrivex.GraphicsMill.WinControls
 {
 	/// <summary>
 	/// The unit of workspace coordinates (BitmapViewer.ControlToWorkspace): image pixels.
