@@ -2,7 +2,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 {
 	/// <summary>
 	/// How a drawn image meets the image under it: Alpha (SourceOver) lays it over by its alpha;
-	/// Copy puts its pixels in place of those under it.
+	/// Copy (or Paste) puts its pixels in place of those under it, alpha included.
 	/// </summary>
 	public enum CombineMode
 	{
@@ -11,5 +11,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 		SourceOver = Alpha,
 
 		Copy,
+
+		Paste = Copy,
 	}
 }
