@@ -43,7 +43,7 @@ namespace Dalrivex.GraphicsMill
 			m_bytA = alpha; m_bytC = cyan; m_bytM = magenta; m_bytY = yellow; m_bytK = black;
 		}
 
-		internal override System.Drawing.Color ToGdiplusColor()
+		public override System.Drawing.Color ToGdiplusColor()
 		{
 			return System.Drawing.Color.FromArgb(m_bytA, (255 - m_bytC) * (255 - m_bytK) / 255,
 				(255 - m_bytM) * (255 - m_bytK) / 255, (255 - m_bytY) * (255 - m_bytK) / 255);
@@ -62,7 +62,7 @@ namespace Dalrivex.GraphicsMill
 			m_bytA = alpha; m_bytL = level;
 		}
 
-		internal override System.Drawing.Color ToGdiplusColor()
+		public override System.Drawing.Color ToGdiplusColor()
 		{
 			return System.Drawing.Color.FromArgb(m_bytA, m_bytL, m_bytL, m_bytL);
 		}

@@ -8,7 +8,7 @@ namespace Dalrivex.GraphicsMill
 		/// <summary>
 		/// The colour as System.Drawing shows it.
 		/// </summary>
-		internal abstract System.Drawing.Color ToGdiplusColor();
+		public abstract System.Drawing.Color ToGdiplusColor();
 	}
 
 	/// <summary>
@@ -39,7 +39,7 @@ namespace Dalrivex.GraphicsMill
 			}
 		}
 
-		internal override System.Drawing.Color ToGdiplusColor()
+		public override System.Drawing.Color ToGdiplusColor()
 		{
 			return m_pColor;
 		}

@@ -66,8 +66,8 @@ namespace Dalrivex.GraphicsMill.Drawing
 		}
 
 		/// <summary>
-		/// The text without antialiasing; x is its left edge, centre or right edge as the font's
-		/// HorizontalAlignment says, y its top.
+		/// Draws the text with its top at y; x is its left edge, centre or right edge as the font's
+		/// HorizontalAlignment says.
 		/// </summary>
 		public void DrawString(string text, Font font, SolidBrush brush, float x, float y)
 		{
@@ -77,7 +77,6 @@ namespace Dalrivex.GraphicsMill.Drawing
 			{
 				format.Alignment = font.HorizontalAlignment == HorizontalAlignment.Center ? System.Drawing.StringAlignment.Center
 					: font.HorizontalAlignment == HorizontalAlignment.Right ? System.Drawing.StringAlignment.Far : System.Drawing.StringAlignment.Near;
-				m_pGraphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.SingleBitPerPixelGridFit;
 				m_pGraphics.DrawString(text, gdiFont, gdiBrush, x, y, format);
 			}
 		}

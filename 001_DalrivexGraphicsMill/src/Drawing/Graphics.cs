@@ -50,10 +50,6 @@ namespace Dalrivex.GraphicsMill.Drawing
 		private bool m_blnItalic;
 		private bool m_blnUnderline;
 
-		public Font(string family, int size) : this(family, size, false, false)
-		{
-		}
-
 		public Font(string family, int size, bool bold, bool italic)
 		{
 			m_strFamily = family;
