@@ -18,6 +18,12 @@ namespace Dalrivex.GraphicsMill
 		/// Error diffusion: each pixel's error is passed on to its neighbours.
 		/// </summary>
 		Color,
+
+		/// <summary>
+		/// Other names of Color (error diffusion).
+		/// </summary>
+		ColumnError = Color,
+		Advanced = Color,
 	}
 
 	public sealed partial class ColorManagementProvider

@@ -103,6 +103,11 @@ namespace Dalrivex.GraphicsMill
 		/// Format32bppArgb, keeping the alpha channel when alpha is true and the bitmap has one),
 		/// Format32bppCmyk or Format8bppGrayScale. The bitmap's profile becomes the target's.
 		/// </summary>
+		public void ConvertToContinuous(ColorSpace colorSpace)
+		{
+			ConvertToContinuous(colorSpace, false, false);
+		}
+
 		public void ConvertToContinuous(ColorSpace colorSpace, bool alpha, bool extended)
 		{
 			if (extended)

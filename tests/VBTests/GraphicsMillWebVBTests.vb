@@ -72,6 +72,91 @@ Public Class GraphicsMillWebVBTests
     End Sub
 
     <Fact>
+    Public Sub SimpleImageServesTheBuildingWithEachEffect()
+        Using client As New WebClient(), original As New Bitmap(New IO.MemoryStream(client.DownloadData(Site & "SimpleImage.aspx")))
+            For Each effect As String In {"Blur", "DrawingString", "DrawingShapes", "EdgeDetect", "Emboss", "MaximumFilter", "MedianFilter", "MinimumFilter", "Mosaic", "Noise", "ReduceColors", "Shadow", "Sharpen", "Solarize", "Spray", "Waddle"}
+                Using image As New Bitmap(New IO.MemoryStream(client.DownloadData(Site & "SimpleImage.aspx?transform=" & effect)))
+                    Assert.Equal(If(effect = "ReduceColors", "image/gif", "image/jpeg"), client.ResponseHeaders("Content-Type"))
+                    If effect = "Shadow" Then
+                        ' The light grey shadow lies 10 pixels right and down, beyond the picture.
+                        Assert.Equal(New Size(original.Width + 10, original.Height + 10), image.Size)
+                        Assert.InRange(CInt(image.GetPixel(image.Width - 5, image.Height - 5).R), 200, 220)
+                        Continue For
+                    End If
+                    Assert.Equal(original.Size, image.Size)
+                    Dim difference As Integer = 0
+                    For y As Integer = 0 To original.Height - 1 Step 4
+                        For x As Integer = 0 To original.Width - 1 Step 4
+                            difference += If(Math.Abs(image.GetPixel(x, y).ToArgb() - original.GetPixel(x, y).ToArgb()) > &H30, 1, 0)
+                        Next
+                    Next
+                    Assert.True(difference > 20, effect & " changed " & difference & " sampled pixels")
+                End Using
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A list's auto postback, with what the zoom rectangle navigator's script puts in its fields.
+    ''' </summary>
+    Private Shared Function ListChoice(ByVal list As String, ByVal value As String) As NameValueCollection
+        Return New NameValueCollection From {{"__EVENTTARGET", list}, {list, value}, {"__ZoomRectangleNavigator1_OutlineColor", "Black"}, {"__ZoomRectangleNavigator1_OutlineStyle", "Dashed"}, {"__ZoomRectangleNavigator1_OutlineWidth", "1"}}
+    End Function
+
+    Private Shared Function TransformList(ByVal html As String) As String
+        Return Regex.Match(html, "<select name=""DropDownListTransform"".*?</select>", RegexOptions.Singleline).Value
+    End Function
+
+    <Fact>
+    Public Sub ApplyingEffectsAppliesTheChosenEffectAndOffersWhatTheFormatAllows()
+        Dim html As String = [Get]("ApplyingEffects.aspx")
+        ' The placeholder, the two drawings and the 13 effects that take 24-bit RGB.
+        Assert.Equal(16, Regex.Matches(TransformList(html), "<option").Count)
+        Dim sky As Color
+        Using image As Bitmap = ImageOf(html)
+            sky = image.GetPixel(10, 10)
+        End Using
+        html = Post("ApplyingEffects.aspx", html, ListChoice("DropDownListTransform", "Solarize"))
+        Using image As Bitmap = ImageOf(html)
+            Assert.InRange(CInt(image.GetPixel(10, 10).B), 255 - sky.B - 3, 255 - sky.B + 3)
+        End Using
+        ' Indexed, the filters no longer apply; only the drawing is offered.
+        html = Post("ApplyingEffects.aspx", html, ListChoice("DropDownListColorSpace", "Indexed"))
+        Assert.Equal(3, Regex.Matches(TransformList(html), "<option").Count)
+        Assert.Contains("<option value=""DrawingShapes"">", TransformList(html))
+    End Sub
+
+    ''' <summary>
+    ''' The dark (text) pixels in the rectangle of the card.
+    ''' </summary>
+    Private Shared Function Ink(ByVal card As Bitmap, ByVal rectangle As Rectangle) As Integer
+        Dim count As Integer = 0
+        For y As Integer = rectangle.Top To rectangle.Bottom - 1
+            For x As Integer = rectangle.Left To rectangle.Right - 1
+                count += If(card.GetPixel(x, y).R < 150, 1, 0)
+            Next
+        Next
+        Return count
+    End Function
+
+    <Fact>
+    Public Sub BusinessCardEditorDrawsTheTypedTextInTheTemplatesTextLayers()
+        Dim fullName As New Rectangle(30, 28, 260, 28), positionEnd As New Rectangle(140, 62, 150, 18)
+        Dim html As String = [Get]("BusinessCardEditor.aspx")
+        Using card As Bitmap = ImageOf(html)
+            Assert.Equal(New Size(300, 170), card.Size)
+            Assert.True(Ink(card, fullName) > 50)
+            Assert.Equal(0, Ink(card, positionEnd))
+        End Using
+        Dim answer As String = Post("BusinessCardEditor.aspx", html, New NameValueCollection From {{"__BitmapViewer1_Callback", "Refresh"}, {"TextFullName", ""},
+            {"TextPosition", "Senior Vice President of Sales"}, {"TextPhoneFax", "1"}, {"TextMobile", "2"}, {"TextEmail", "3"}, {"TextWebsite", "4"}})
+        Using card As Bitmap = ImageOf(answer)
+            Assert.Equal(0, Ink(card, fullName))
+            Assert.True(Ink(card, positionEnd) > 20)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PhotoCroppingCropsTheViewersBitmapToTheRectangle()
         Dim html As String = [Get]("PhotoCropping.aspx")
         ' Mountain.jpg is 360x200: the largest centred 3:2 frame.

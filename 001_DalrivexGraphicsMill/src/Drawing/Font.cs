@@ -7,6 +7,11 @@ namespace Dalrivex.GraphicsMill.Drawing
 		Left,
 		Center,
 		Right,
+
+		/// <summary>
+		/// Another name of Right.
+		/// </summary>
+		Far = Right,
 	}
 
 	public enum VerticalAlignment

@@ -127,6 +127,12 @@ namespace Dalrivex.GraphicsMill.Transforms
 		/// The edges, dark on white.
 		/// </summary>
 		Darkest,
+
+		/// <summary>
+		/// Other names of Color and Darkest.
+		/// </summary>
+		EdgeDetectBoth = Color,
+		Robinson = Darkest,
 	}
 
 	/// <summary>
