@@ -16,10 +16,6 @@ Public Class AdvancedPsdViewerTests
         Return form
     End Function
 
-    Private Shared Sub Click(ByVal form As Form, ByVal name As String)
-        CType(GetField(form, name), ToolStripItem).PerformClick()
-    End Sub
-
     Private Shared Function Thumbnails(ByVal form As Form1) As ListView
         Return CType(GetField(form, "thumbnailsListView"), ListView)
     End Function

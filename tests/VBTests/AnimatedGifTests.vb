@@ -37,10 +37,6 @@ Public Class AnimatedGifTests
         Return form
     End Function
 
-    Private Shared Sub Click(ByVal form As Form, ByVal name As String)
-        CType(GetField(form, name), ToolStripItem).PerformClick()
-    End Sub
-
     Private Shared Function Shown(ByVal form As Form1) As Dalrivex.GraphicsMill.Bitmap
         Return CType(GetField(form, "_bitmapViewer"), Dalrivex.GraphicsMill.WinControls.BitmapViewer).Bitmap
     End Function

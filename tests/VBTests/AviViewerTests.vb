@@ -23,10 +23,6 @@ Public Class AviViewerTests
         Return FrameIndexOf(PixelOf(CType(GetField(form, "_bitmapViewer"), BitmapViewer).Bitmap, 30, 20))
     End Function
 
-    Private Shared Sub Click(ByVal form As Form, ByVal name As String)
-        CType(GetField(form, name), ToolStripItem).PerformClick()
-    End Sub
-
     Private Shared Function TextOf(ByVal form As Form, ByVal name As String) As String
         Return CType(GetField(form, name), Object).Text
     End Function

@@ -26,10 +26,6 @@ Public Class AviWatermarkTests
         Return path
     End Function
 
-    Private Shared Sub Click(ByVal form As Form, ByVal name As String)
-        CType(GetField(form, name), ToolStripItem).PerformClick()
-    End Sub
-
     Private Shared Sub SetText(ByVal form As Form, ByVal name As String, ByVal text As String)
         CType(GetField(form, name), TextBox).Text = text
     End Sub

@@ -32,10 +32,6 @@ Public Class ColorManagementTests
         Return form
     End Function
 
-    Private Shared Sub Click(ByVal form As Form, ByVal item As String)
-        CType(GetField(form, item), ToolStripItem).PerformClick()
-    End Sub
-
     Private Shared Sub Choose(ByVal form As FormMain, ByVal combo As String, ByVal index As Integer)
         CType(GetField(form, combo), ToolStripComboBox).SelectedIndex = index
     End Sub

@@ -24,6 +24,11 @@ Friend Module FormHelper
         type.GetField(name, Flags).SetValue(target, value)
     End Sub
 
+    ' Clicks a form's button, menu item or tool strip item, as the user does.
+    Sub Click(ByVal form As Form, ByVal name As String)
+        CallByName(GetField(form, name), "PerformClick", CallType.Method)
+    End Sub
+
     Function CallMethod(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
     End Function

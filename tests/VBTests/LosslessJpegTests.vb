@@ -71,10 +71,6 @@ Public Class LosslessJpegTests
         timer.Start()
     End Sub
 
-    Private Shared Sub Click(ByVal form As Form1, ByVal name As String)
-        CType(GetField(form, name), ToolStripItem).PerformClick()
-    End Sub
-
     Private Shared Function Viewer(ByVal form As Form1) As BitmapViewer
         Return CType(GetField(form, "_bitmapViewer"), BitmapViewer)
     End Function

@@ -50,11 +50,6 @@ Public Class MediaDataViewerTests
         Return CInt(color.R / 8) + 32 * CInt(color.G / 8)
     End Function
 
-    Private Shared Sub Click(ByVal form As Form, ByVal name As String)
-        Dim item As Object = GetField(form, name)
-        If TypeOf item Is Button Then CType(item, Button).PerformClick() Else CType(item, ToolStripItem).PerformClick()
-    End Sub
-
     Private Shared Function TextOf(ByVal form As Form, ByVal name As String) As String
         Return CType(GetField(form, name), Control).Text
     End Function

@@ -73,10 +73,6 @@ Public Class MetaDataViewerTests
         Return block.ToArray()
     End Function
 
-    Private Shared Sub Click(ByVal form As Form, ByVal item As String)
-        CType(GetField(form, item), ToolStripItem).PerformClick()
-    End Sub
-
     ' File > Open, answered with the file.
     Private Shared Function Open(ByVal form As mainForm, ByVal fileName As String) As mainForm
         AnswerFileDialog(CType(GetField(form, "openFileDialog"), FileDialog), fileName)

@@ -38,11 +38,6 @@ Public Class MultiFrameTiffTests
         Return result
     End Function
 
-    Private Shared Sub Click(ByVal form As Form, ByVal name As String)
-        Dim item As Object = GetField(form, name)
-        If TypeOf item Is Button Then CType(item, Button).PerformClick() Else CType(item, ToolStripItem).PerformClick()
-    End Sub
-
     ' Selects the files at the indices in the Files list and adds them with the Add button.
     Private Shared Sub AddPages(ByVal form As Form1, ByVal ParamArray indices() As Integer)
         For Each i As Integer In indices

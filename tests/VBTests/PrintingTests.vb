@@ -28,10 +28,6 @@ Public Class PrintingTests
         Return path
     End Function
 
-    Private Shared Sub Click(ByVal form As Printing.Form1, ByVal name As String)
-        CallByName(GetField(form, name), "PerformClick", CallType.Method)
-    End Sub
-
     ' Calls answer on the message loop of the modal dialog that is about to run, once ready holds.
     Private Shared Sub WhenReady(ByVal ready As Func(Of Boolean), ByVal answer As Action)
         Dim timer As New Timer()

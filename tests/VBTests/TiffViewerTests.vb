@@ -38,10 +38,6 @@ Public Class TiffViewerTests
         Return form
     End Function
 
-    Private Shared Sub Click(ByVal form As Form, ByVal name As String)
-        CType(GetField(form, name), ToolStripItem).PerformClick()
-    End Sub
-
     Private Shared Function Item(ByVal form As Form, ByVal name As String) As ToolStripButton
         Return CType(GetField(form, name), ToolStripButton)
     End Function
