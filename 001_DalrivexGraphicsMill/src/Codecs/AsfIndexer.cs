@@ -52,8 +52,15 @@ namespace Dalrivex.GraphicsMill.Codecs
 						current = (int)Math.Max(0, Math.Min(maximum, microseconds / 1000));
 					else if (line.StartsWith("progress=") && !ReportProgress(line == "progress=end" ? maximum : current, maximum))
 					{
-						if (!ffmpeg.HasExited)
-							ffmpeg.Kill();
+						try
+						{
+							if (!ffmpeg.HasExited)
+								ffmpeg.Kill();
+						}
+						catch (System.ComponentModel.Win32Exception)
+						{
+							// It ended between the two calls.
+						}
 						ffmpeg.WaitForExit();
 						File.Delete(destinationFileName);
 						throw new OperationCancelledException();

@@ -107,8 +107,15 @@ namespace Dalrivex.GraphicsMill.Codecs
 		{
 			if (m_pDecoder == null)
 				return;
-			if (!m_pDecoder.HasExited)
-				m_pDecoder.Kill();
+			try
+			{
+				if (!m_pDecoder.HasExited)
+					m_pDecoder.Kill();
+			}
+			catch (System.ComponentModel.Win32Exception)
+			{
+				// It ended between the two calls.
+			}
 			m_pDecoder.Dispose();
 			m_pDecoder = null;
 			m_abtFrame = null;
