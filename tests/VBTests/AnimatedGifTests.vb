@@ -154,11 +154,7 @@ Public Class AnimatedGifTests
             Assert.Null(Shown(form))
             Assert.Equal(0, CType(GetField(form, "_thumbnailsListView"), ListView).Items.Count)
             Assert.False(CType(GetField(form, "_saveAsMenuItem"), ToolStripMenuItem).Enabled)
-            Click(form, "_aboutMenuItem")
-            Dim about As MultiFrameTiff.AboutForm = Application.OpenForms.OfType(Of MultiFrameTiff.AboutForm)().Single()
-            about.Close()
-            Click(form, "_exitMenuItem")
-            Assert.True(form.IsDisposed)
+            AboutThenExit(form, "_aboutMenuItem", "_exitMenuItem")
         End Using
     End Sub
 

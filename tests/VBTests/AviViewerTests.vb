@@ -140,11 +140,7 @@ Public Class AviViewerTests
     <Fact>
     Public Sub AboutOpensTheAboutBoxAndExitCloses()
         Using form As Form1 = OpenForm(MakeAvi())
-            Click(form, "AbouMenuItem")
-            Dim about As MultiFrameTiff.AboutForm = Application.OpenForms.OfType(Of MultiFrameTiff.AboutForm)().Single()
-            about.Close()
-            Click(form, "ExitMenuItem")
-            Assert.True(form.IsDisposed)
+            AboutThenExit(form, "AbouMenuItem", "ExitMenuItem")
         End Using
     End Sub
 

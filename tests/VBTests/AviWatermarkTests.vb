@@ -175,11 +175,7 @@ Public Class AviWatermarkTests
     <Fact>
     Public Sub AboutOpensTheAboutBoxAndExitCloses()
         Using form As Form1 = OpenForm(MakeAvi())
-            Click(form, "AboutToolStripMenuItem")
-            Dim about As MultiFrameTiff.AboutForm = Application.OpenForms.OfType(Of MultiFrameTiff.AboutForm)().Single()
-            about.Close()
-            Click(form, "ExitToolStripMenuItem")
-            Assert.True(form.IsDisposed)
+            AboutThenExit(form, "AboutToolStripMenuItem", "ExitToolStripMenuItem")
         End Using
     End Sub
 

@@ -29,6 +29,16 @@ Friend Module FormHelper
         CallByName(GetField(form, name), "PerformClick", CallType.Method)
     End Sub
 
+    ' Opens the About box (018's AboutForm) from the menu, closes it, then clicks Exit: the form closes.
+    Sub AboutThenExit(ByVal form As Form, ByVal aboutItem As String, ByVal exitItem As String)
+        Click(form, aboutItem)
+        Dim about As Form = Application.OpenForms.OfType(Of MultiFrameTiff.AboutForm)().Single()
+        Assert.True(about.Visible)
+        about.Close()
+        Click(form, exitItem)
+        Assert.True(form.IsDisposed)
+    End Sub
+
     Function CallMethod(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return target.GetType().GetMethod(name, Flags).Invoke(target, args)
     End Function

@@ -295,12 +295,7 @@ Public Class TiffViewerTests
         Dim form As MainForm = CreateBehindLicenceCheck(Of MainForm)()
         CallMethod(form, "InitializeForm")
         form.Show()
-        Click(form, "AboutToolStripMenuItem")
-        Dim about As Form = Application.OpenForms.OfType(Of MultiFrameTiff.AboutForm)().Single()
-        Assert.True(about.Visible)
-        about.Close()
-        Click(form, "ExitToolStripMenuItem")
-        Assert.True(form.IsDisposed)
+        AboutThenExit(form, "AboutToolStripMenuItem", "ExitToolStripMenuItem")
         ' The quit message that Exit posts ends no later test's message loop.
         Application.DoEvents()
     End Sub
