@@ -90,9 +90,12 @@ Public Class MainForm
         End If
     End Sub
 
+    ' The page is taken out of the dialog before the dialog is disposed, so that the caller can
+    ' still read what it shows.
     Private Function ShowPage(ByVal page As Control, ByVal title As String) As Boolean
         Using dialog As New PropertyPageForm(page, title)
-            Return dialog.ShowDialog(Me) = DialogResult.OK
+            ShowPage = dialog.ShowDialog(Me) = DialogResult.OK
+            dialog.Controls.Remove(page)
         End Using
     End Function
 

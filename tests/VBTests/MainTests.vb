@@ -78,10 +78,10 @@ Public Class MainTests
                                                                          Slider(page, "TrackBarTextRadius").Value = 20
                                                                          CType(GetField(page, "DirectionSelector1"), DirectionSelector).Direction = Direction.UpRight
                                                                      End Sub)
-            ' Column 2 was all red; swayed, it crosses into the blue stripes.
-            Dim column As Integer() = Enumerable.Range(0, 40).Select(Function(y) PixelOf(Shown(form), 2, y).ToArgb()).ToArray()
-            Assert.Contains(Red.ToArgb(), column)
-            Assert.Contains(Blue.ToArgb(), column)
+            ' Column 2 was all red; swayed along the up-right diagonal it shows blue at row 6 and red
+            ' at row 16 (along the up-left one, red and blue).
+            Assert.Equal(Blue.ToArgb(), PixelOf(Shown(form), 2, 6).ToArgb())
+            Assert.Equal(Red.ToArgb(), PixelOf(Shown(form), 2, 16).ToArgb())
         End Using
     End Sub
 
@@ -93,10 +93,11 @@ Public Class MainTests
                                                                                Assert.Equal(20, Slider(page, "TrackBarTextBorderWidth").Maximum)
                                                                                Slider(page, "TrackBarTextBorderWidth").Value = 5
                                                                                CType(GetField(page, "RadioButtonFlat"), RadioButton).Checked = True
-                                                                               CType(GetField(page, "DirectionSelectorLight"), DirectionSelector).Direction = Direction.UpLeft
+                                                                               CType(GetField(page, "DirectionSelectorLight"), DirectionSelector).Direction = Direction.DownRight
                                                                            End Sub)
-            Assert.Equal(Color.FromArgb(255, 128, 128).ToArgb(), PixelOf(Shown(form), 4, 20).ToArgb())
-            Assert.Equal(Color.FromArgb(0, 0, 128).ToArgb(), PixelOf(Shown(form), 55, 20).ToArgb())
+            ' Lit from the lower right: the left edge (red) is shaded, the right edge (blue) lit.
+            Assert.Equal(Color.FromArgb(128, 0, 0).ToArgb(), PixelOf(Shown(form), 4, 20).ToArgb())
+            Assert.Equal(Color.FromArgb(128, 128, 255).ToArgb(), PixelOf(Shown(form), 55, 20).ToArgb())
             Assert.Equal(Blue.ToArgb(), PixelOf(Shown(form), 5, 20).ToArgb())
         End Using
     End Sub
