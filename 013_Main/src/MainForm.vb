@@ -15,7 +15,12 @@ Public Class MainForm
 
     Private Sub OpenImage(ByVal fileName As String)
         Dim image As New Bitmap
-        image.Load(fileName)
+        Try
+            image.Load(fileName)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Open Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End Try
         BitmapViewer1.Bitmap = image
         MenuItemEffects.Enabled = True
         MenuItemSaveAs.Enabled = True
@@ -31,7 +36,11 @@ Public Class MainForm
     ' SWF has a page of settings; the other formats are written as they are.
     Private Sub SaveAs(ByVal fileName As String)
         If Not fileName.ToLower().EndsWith(".swf") Then
-            BitmapViewer1.Bitmap.Save(fileName)
+            Try
+                BitmapViewer1.Bitmap.Save(fileName)
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, "Save Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
             Return
         End If
         Dim page As New SwfPropertyPage

@@ -178,6 +178,30 @@ Public Class MainTests
         End Using
     End Sub
 
+    ' A file that isn't a picture, then a format that the library doesn't write: each time a
+    ' message box tells why, and the picture opened before stays, unsaved.
+    <Fact>
+    Public Sub OpenAndSaveAsShowTheLibrarysErrorAndGoOn()
+        Dim notPicture As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
+        IO.File.WriteAllText(notPicture, "not a picture")
+        Dim xyz As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xyz")
+        Dim messages As New List(Of String)
+        Dim box As Func(Of Form) = Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+        Using form As MainForm = OpenForm()
+            For Each action As Action In {Sub() CallMethod(form, "OpenImage", notPicture), Sub() CallMethod(form, "SaveAs", xyz)}
+                WhenShown(box, Sub()
+                                   messages.Add(CStr(GetField(box(), "msgbox_text")))
+                                   box().Close()
+                               End Sub)
+                action()
+            Next
+            Assert.Equal({"The media data is corrupted.", "The media format is not supported."}, messages)
+            Assert.Equal(60, Shown(form).Width)
+            Assert.Equal(Red.ToArgb(), PixelOf(Shown(form), 2, 20).ToArgb())
+            Assert.False(IO.File.Exists(xyz))
+        End Using
+    End Sub
+
     ' Save As, once its dialog returns the file name; the SWF page sets the compression.
     Private Shared Function SavedAsSwf(ByVal jpeg As Boolean) As Byte()
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".swf")
