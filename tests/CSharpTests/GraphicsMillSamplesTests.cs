@@ -54,20 +54,47 @@ namespace CSharpTests
 				return zip.Entries.Select(e => e.Name).Where(n => !n.StartsWith("[")).ToArray();
 		}
 
+		/// <summary>
+		/// Posts the Resize page back with the file in its upload field.
+		/// </summary>
+		private string Upload(string html, string fileName, byte[] data)
+		{
+			MultipartFormDataContent form = new MultipartFormDataContent();
+			foreach (Match field in Regex.Matches(html, "<input type=\"hidden\" name=\"([^\"]+)\" id=\"[^\"]*\" value=\"([^\"]*)\""))
+				form.Add(new StringContent(WebUtility.HtmlDecode(field.Groups[2].Value)), field.Groups[1].Value);
+			form.Add(new StringContent(ImageId(html, "Lake.jpg")), "ctl00$ImageDropDownList");
+			form.Add(new ByteArrayContent(data), "ctl00$FileInput", fileName);
+			return m_pClient.PostAsync("Demos/Resize.aspx", form).Result.Content.ReadAsStringAsync().Result;
+		}
+
 		[Fact]
 		public void GalleryHoldsTheSamplesAndRefusesAnUploadOfAnotherType()
 		{
 			string html = Page("Demos/Resize.aspx");
 			Assert.Contains(">Lake.jpg</option>", html);
 			Assert.Contains(">Shapes.png</option>", html);
+			Assert.Contains("The \".txt\" files are not allowed.", Upload(html, "notes.txt", new byte[] { 1, 2, 3 }));
+		}
 
-			MultipartFormDataContent form = new MultipartFormDataContent();
-			foreach (Match field in Regex.Matches(html, "<input type=\"hidden\" name=\"([^\"]+)\" id=\"[^\"]*\" value=\"([^\"]*)\""))
-				form.Add(new StringContent(WebUtility.HtmlDecode(field.Groups[2].Value)), field.Groups[1].Value);
-			form.Add(new StringContent(ImageId(html, "Lake.jpg")), "ctl00$ImageDropDownList");
-			form.Add(new ByteArrayContent(new byte[] { 1, 2, 3 }), "ctl00$FileInput", "notes.txt");
-			string answer = m_pClient.PostAsync("Demos/Resize.aspx", form).Result.Content.ReadAsStringAsync().Result;
-			Assert.Contains("The \".txt\" files are not allowed.", answer);
+		/// <summary>
+		/// A black 24-bit BMP file: 700 pixels a side make 1.5 MB, 900 make 2.4 MB.
+		/// </summary>
+		private static byte[] Bmp(int side)
+		{
+			using (System.Drawing.Bitmap picture = new System.Drawing.Bitmap(side, side, System.Drawing.Imaging.PixelFormat.Format24bppRgb))
+			using (MemoryStream file = new MemoryStream())
+			{
+				picture.Save(file, System.Drawing.Imaging.ImageFormat.Bmp);
+				return file.ToArray();
+			}
+		}
+
+		[Fact]
+		public void UploadTakesAPictureUpTo2MBAndRefusesALargerOne()
+		{
+			string html = Page("Demos/Resize.aspx");
+			Assert.Matches("<option selected=\"selected\" value=\"\\d+\">Square.bmp</option>", Upload(html, "Square.bmp", Bmp(700)));
+			Assert.Contains("File size cannot be larger than 2 MB.", Upload(html, "Large.bmp", Bmp(900)));
 		}
 
 		[Fact]
