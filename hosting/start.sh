@@ -14,6 +14,8 @@ rm -rf "$RUN"
 [ "$PORT" = stop ] && exit 0
 mkdir -p "$RUN"
 sed -e "s|@PORT@|$PORT|g" -e "s|@RUN@|$RUN|g" hosting/nginx.conf > "$RUN/nginx.conf"
+mkdir "$RUN/www"
+for site in $(echo "$SITES" | tr ',' ' '); do ln -s "${site#*:}" "$RUN/www${site%%:*}"; done
 # Mono finds ImageMagick's native library (beside the sites' assemblies) through the library path.
 LIBS=$(echo "$SITES" | tr ',' '\n' | sed 's|^[^:]*:\(.*\)|\1/bin|' | paste -sd:)
 LD_LIBRARY_PATH="$LIBS" MONO_IOMAP=all setsid fastcgi-mono-server4 --applications="$SITES" --socket="unix:$RUN/mono.sock" \
