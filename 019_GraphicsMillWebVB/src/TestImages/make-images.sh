@@ -1,6 +1,7 @@
 #!/usr/bin/env bash
 # Makes the photo only this site reads with ImageMagick (run once; it is in the repository).
-# RedEye.jpg, Fax.tif and Building.jpg are links to the 024 site's test images.
+# RedEye.jpg, Fax.tif, Building.jpg, building.jpg and BusinessCard.psd are copies of the 024 site's test images
+# (real files: Mono's static file handler serves a link's own size, not its file's).
 set -e
 cd "$(dirname "$0")"
 convert -size 360x200 gradient:'#6fa0e0'-white -fill '#6d6a73' -draw 'polygon 0,170 120,40 230,170' \
