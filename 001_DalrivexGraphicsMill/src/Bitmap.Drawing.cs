@@ -65,10 +65,10 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
-		/// Draws this bitmap onto the destination at x, y; a width or height of 0 keeps the bitmap's
-		/// own, or follows the other in proportion.
+		/// The size to draw at: a width or height of 0 keeps the bitmap's own, or follows the other
+		/// in proportion.
 		/// </summary>
-		public void Draw(Bitmap destination, int x, int y, int width, int height, Dalrivex.GraphicsMill.Transforms.CombineMode combineMode, float opacity, Dalrivex.GraphicsMill.Transforms.InterpolationMode interpolationMode)
+		private void DrawingSize(ref int width, ref int height)
 		{
 			if (width == 0 && height == 0)
 			{
@@ -79,6 +79,15 @@ namespace Dalrivex.GraphicsMill
 				height = Height * width / Math.Max(1, Width);
 			else if (width == 0)
 				width = Width * height / Math.Max(1, Height);
+		}
+
+		/// <summary>
+		/// Draws this bitmap onto the destination at x, y; a width or height of 0 keeps the bitmap's
+		/// own, or follows the other in proportion.
+		/// </summary>
+		public void Draw(Bitmap destination, int x, int y, int width, int height, Dalrivex.GraphicsMill.Transforms.CombineMode combineMode, float opacity, Dalrivex.GraphicsMill.Transforms.InterpolationMode interpolationMode)
+		{
+			DrawingSize(ref width, ref height);
 			Draw(destination, new System.Drawing.Rectangle(x, y, width, height), combineMode, opacity, interpolationMode);
 		}
 

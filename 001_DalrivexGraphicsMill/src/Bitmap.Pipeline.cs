@@ -33,10 +33,12 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
-		/// Draws this bitmap onto destination, over its pixels by alpha (Paste: in place of them).
+		/// Draws this bitmap onto destination, over its pixels by alpha (Paste: in place of them); a
+		/// width or height of 0 keeps the bitmap's own, or follows the other in proportion.
 		/// </summary>
 		public void Draw(Bitmap destination, int x, int y, int width, int height, Transforms.CombineMode combineMode)
 		{
+			DrawingSize(ref width, ref height);
 			if (!destination.m_blnCmyk)
 			{
 				if ((destination.m_pGdiBitmap.PixelFormat & System.Drawing.Imaging.PixelFormat.Indexed) != 0)

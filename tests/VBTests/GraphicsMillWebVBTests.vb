@@ -145,6 +145,8 @@ Public Class GraphicsMillWebVBTests
         Dim html As String = [Get]("BusinessCardEditor.aspx")
         Using card As Bitmap = ImageOf(html)
             Assert.Equal(New Size(300, 170), card.Size)
+            ' The template's navy stripe layer, 10 pixels wide at the left edge.
+            Assert.Equal(Color.FromArgb(30, 50, 110), card.GetPixel(5, 85))
             Assert.True(Ink(card, fullName) > 50)
             Assert.Equal(0, Ink(card, positionEnd))
         End Using
