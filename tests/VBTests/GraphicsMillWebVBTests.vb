@@ -163,6 +163,12 @@ Public Class GraphicsMillWebVBTests
         Dim html As String = [Get]("PhotoCropping.aspx")
         ' Mountain.jpg is 360x200: the largest centred 3:2 frame.
         Assert.Contains("name=""__RectangleRubberband1_Rectangle"" id=""__RectangleRubberband1_Rectangle"" value=""30,0,300,200""", html)
+        ' A click without a drag sends a rectangle of no size: the page's error alert, and the picture stays.
+        Dim answer As String = Post("PhotoCropping.aspx", html, New NameValueCollection From {{"__BitmapViewer1_Callback", "Crop" & vbLf & "100" & vbLf & "150" & vbLf & "0" & vbLf & "0"}})
+        Assert.Contains("""The rectangle does not lie inside the bitmap.""", answer)
+        Using image As Bitmap = ImageOf(answer)
+            Assert.Equal(New Size(360, 200), image.Size)
+        End Using
         Using image As Bitmap = [Call]("PhotoCropping.aspx", html, "Crop", 100, 150, 60, 40)
             Assert.Equal(New Size(60, 40), image.Size)
             ' The meadow (green) fills the lower part of the rectangle; the mountain (grey) its top.

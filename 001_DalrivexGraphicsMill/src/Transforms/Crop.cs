@@ -23,7 +23,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 
 		internal override System.Drawing.Bitmap Apply(System.Drawing.Bitmap source, Action<int, int> progress)
 		{
-			if (m_objRectangle.IsEmpty || !new System.Drawing.Rectangle(0, 0, source.Width, source.Height).Contains(m_objRectangle))
+			if (m_objRectangle.Width == 0 || m_objRectangle.Height == 0 || !new System.Drawing.Rectangle(0, 0, source.Width, source.Height).Contains(m_objRectangle))
 				throw new Exception("The rectangle does not lie inside the bitmap.");
 			System.Drawing.Bitmap result = source.Clone(m_objRectangle, source.PixelFormat);
 			progress(1, 1);
