@@ -1,4 +1,5 @@
 using System.Drawing;
+using System.Linq;
 using Dalrivex.GraphicsMill;
 using Dalrivex.GraphicsMill.Transforms;
 using Color = System.Drawing.Color;
@@ -57,6 +58,23 @@ namespace CSharpTests
 			Assert.True(done.WaitOne(10000));
 			Assert.IsType<OperationCancelledException>(stopped.Exception);
 			Assert.True(result.IsEmpty);
+		}
+
+		[Fact]
+		public void ResizeGivesEachInterpolationModeItsOwnFilter()
+		{
+			string[] rows = new[] { InterpolationMode.Low, InterpolationMode.Medium, InterpolationMode.High }.Select(mode =>
+			{
+				System.Drawing.Bitmap picture = new System.Drawing.Bitmap(2, 1, System.Drawing.Imaging.PixelFormat.Format24bppRgb);
+				picture.SetPixel(0, 0, Color.Black);
+				picture.SetPixel(1, 0, Color.White);
+				Dalrivex.GraphicsMill.Bitmap bitmap = new Dalrivex.GraphicsMill.Bitmap(picture);
+				bitmap.Transforms.Resize(8, 1, mode);
+				using (System.Drawing.Bitmap pixels = bitmap.ToGdiplusBitmap())
+					return string.Join(",", Enumerable.Range(0, 8).Select(x => pixels.GetPixel(x, 0).R));
+			}).ToArray();
+			Assert.Equal("0,0,0,0,255,255,255,255", rows[0]);
+			Assert.Equal(3, rows.Distinct().Count());
 		}
 
 		[Fact]

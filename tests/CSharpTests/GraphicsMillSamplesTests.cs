@@ -108,6 +108,14 @@ namespace CSharpTests
 		}
 
 		[Fact]
+		public void ResizeQualitiesGiveDifferentPictures()
+		{
+			string query = "Handlers/BitmapResizeHandler.ashx?imageId=" + ImageId(Page("Demos/Resize.aspx"), "Lake.jpg") + "&preview=True&width=259&height=259&quality=";
+			string[] pictures = new[] { "NearestNeighbor", "Low", "Medium", "High" }.Select(quality => Convert.ToBase64String(Get(query + quality, "image/jpeg"))).ToArray();
+			Assert.Equal(4, pictures.Distinct().Count());
+		}
+
+		[Fact]
 		public void CropCutsTheRubberbandRectangle()
 		{
 			string html = Page("Demos/Crop.aspx");

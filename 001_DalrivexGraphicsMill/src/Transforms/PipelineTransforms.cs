@@ -37,6 +37,38 @@ namespace Dalrivex.GraphicsMill.Transforms
 			return new System.Drawing.Size(Math.Max(1, (int)Math.Round(width * scale)), Math.Max(1, (int)Math.Round(height * scale)));
 		}
 
+		/// <summary>
+		/// ImageMagick's filter for the interpolation mode (libgdiplus ignores GDI+'s modes).
+		/// </summary>
+		private ImageMagick.FilterType Filter
+		{
+			get
+			{
+				return m_enuInterpolationMode == ResizeInterpolationMode.NearestNeighbor ? ImageMagick.FilterType.Point
+					: m_enuInterpolationMode == ResizeInterpolationMode.Low ? ImageMagick.FilterType.Triangle
+					: m_enuInterpolationMode == ResizeInterpolationMode.Medium ? ImageMagick.FilterType.Catrom : ImageMagick.FilterType.Lanczos;
+			}
+		}
+
+		/// <summary>
+		/// The source resampled to size by ImageMagick with the filter given, as 32-bit ARGB.
+		/// </summary>
+		internal static System.Drawing.Bitmap Resample(System.Drawing.Bitmap source, System.Drawing.Size size, ImageMagick.FilterType filter)
+		{
+			byte[] pixels = new byte[source.Width * source.Height * 4];
+			Buffer.BlockCopy(GetPixels(source), 0, pixels, 0, pixels.Length);
+			using (ImageMagick.MagickImage image = new ImageMagick.MagickImage())
+			{
+				image.ReadPixels(pixels, new ImageMagick.PixelReadSettings((uint)source.Width, (uint)source.Height, ImageMagick.StorageType.Char, "BGRA"));
+				image.FilterType = filter;
+				image.Resize(new ImageMagick.MagickGeometry((uint)size.Width, (uint)size.Height) { IgnoreAspectRatio = true });
+				pixels = image.GetPixels().ToByteArray("BGRA");
+			}
+			int[] result = new int[size.Width * size.Height];
+			Buffer.BlockCopy(pixels, 0, result, 0, pixels.Length);
+			return ToBitmap(result, size.Width, size.Height);
+		}
+
 		internal override Bitmap ApplyTo(Bitmap input)
 		{
 			if (!input.IsCmyk)
@@ -45,6 +77,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 			Bitmap result = input.Clone();
 			using (ImageMagick.MagickImage image = input.ToMagickImage(false))
 			{
+				image.FilterType = Filter;
 				image.Resize(new ImageMagick.MagickGeometry((uint)size.Width, (uint)size.Height) { IgnoreAspectRatio = true });
 				result.SetPixels(image, ColorSpace.Cmyk, false);
 			}
@@ -54,15 +87,10 @@ namespace Dalrivex.GraphicsMill.Transforms
 		internal override System.Drawing.Bitmap Apply(System.Drawing.Bitmap source, Action<int, int> progress)
 		{
 			System.Drawing.Size size = TargetSize(source.Width, source.Height);
-			System.Drawing.Bitmap result = new System.Drawing.Bitmap(size.Width, size.Height, System.Drawing.Image.IsAlphaPixelFormat(source.PixelFormat) ? System.Drawing.Imaging.PixelFormat.Format32bppArgb : System.Drawing.Imaging.PixelFormat.Format24bppRgb);
-			using (System.Drawing.Graphics g = System.Drawing.Graphics.FromImage(result))
-			{
-				g.InterpolationMode = m_enuInterpolationMode == ResizeInterpolationMode.NearestNeighbor ? System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor
-					: m_enuInterpolationMode == ResizeInterpolationMode.Low ? System.Drawing.Drawing2D.InterpolationMode.Bilinear
-					: m_enuInterpolationMode == ResizeInterpolationMode.Medium ? System.Drawing.Drawing2D.InterpolationMode.Bicubic : System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic;
-				g.PixelOffsetMode = System.Drawing.Drawing2D.PixelOffsetMode.Half;
-				g.DrawImage(source, new System.Drawing.Rectangle(0, 0, size.Width, size.Height), 0, 0, source.Width, source.Height, System.Drawing.GraphicsUnit.Pixel);
-			}
+			System.Drawing.Bitmap result = Resample(source, size, Filter);
+			if (!System.Drawing.Image.IsAlphaPixelFormat(source.PixelFormat))
+				using (System.Drawing.Bitmap argb = result)
+					result = argb.Clone(new System.Drawing.Rectangle(0, 0, size.Width, size.Height), System.Drawing.Imaging.PixelFormat.Format24bppRgb);
 			progress(1, 1);
 			return result;
 		}

@@ -1,15 +1,15 @@
 using System;
 using System.Drawing;
-using System.Drawing.Drawing2D;
 
 namespace Dalrivex.GraphicsMill.Transforms
 {
 	public sealed partial class TransformsProvider
 	{
 		/// <summary>
-		/// Resamples the bitmap to width x height with the interpolation asked for; a side of 0
-		/// follows the other one, keeping the proportions. An indexed bitmap becomes 32-bit ARGB,
-		/// so that its transparent pixels stay transparent.
+		/// Resamples the bitmap to width x height with the interpolation asked for (ImageMagick's
+		/// point, triangle or Catmull-Rom filter); a side of 0 follows the other one, keeping the
+		/// proportions. An indexed bitmap becomes 32-bit ARGB, so that its transparent pixels stay
+		/// transparent.
 		/// </summary>
 		public void Resize(int width, int height, InterpolationMode interpolationMode)
 		{
@@ -29,18 +29,12 @@ namespace Dalrivex.GraphicsMill.Transforms
 				System.Drawing.Imaging.PixelFormat format = source.PixelFormat;
 				if ((format & System.Drawing.Imaging.PixelFormat.Indexed) != 0)
 					format = System.Drawing.Imaging.PixelFormat.Format32bppArgb;
-				System.Drawing.Bitmap result = new System.Drawing.Bitmap(width, height, format);
+				System.Drawing.Bitmap result;
+				using (System.Drawing.Bitmap argb = Dalrivex.GraphicsMill.Transforms.Resize.Resample(source, new Size(width, height), interpolationMode == InterpolationMode.Low ? ImageMagick.FilterType.Point
+					: interpolationMode == InterpolationMode.Medium ? ImageMagick.FilterType.Triangle : ImageMagick.FilterType.Catrom))
+					result = argb.Clone(new Rectangle(0, 0, width, height), format);
 				if (source.HorizontalResolution > 0 && source.VerticalResolution > 0)
 					result.SetResolution(source.HorizontalResolution, source.VerticalResolution);
-				using (Graphics g = Graphics.FromImage(result))
-				{
-					g.InterpolationMode = interpolationMode == InterpolationMode.Low ? System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor
-						: interpolationMode == InterpolationMode.Medium ? System.Drawing.Drawing2D.InterpolationMode.Bilinear
-						: System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic;
-					g.PixelOffsetMode = PixelOffsetMode.Half;
-					g.CompositingMode = CompositingMode.SourceCopy;
-					g.DrawImage(source, new Rectangle(0, 0, width, height), 0, 0, source.Width, source.Height, GraphicsUnit.Pixel);
-				}
 				m_pBitmap._GdiBitmap = result;
 			}
 			finally
