@@ -157,6 +157,19 @@ namespace CSharpTests
 		}
 
 		[Fact]
+		public void AutoContrastStretchesAllChannelsAlikeSoHuesStay()
+		{
+			string query = "Handlers/BitmapAdjustColorsHandler.ashx?imageId=" + ImageId(Page("Demos/AdjustColors.aspx"), "Lake.jpg") + "&preview=True&thumbWidth=390&thumbHeight=390";
+			using (System.Drawing.Bitmap plain = Picture(Get(query, "image/jpeg")))
+			using (System.Drawing.Bitmap stretched = Picture(Get(query + "&autoContrast=true", "image/jpeg")))
+			{
+				System.Drawing.Color before = plain.GetPixel(10, 10), after = stretched.GetPixel(10, 10);
+				Assert.True(after.R < before.R - 10, before + " " + after);
+				Assert.True(Math.Abs(after.GetHue() - before.GetHue()) < 5, before + " " + after);
+			}
+		}
+
+		[Fact]
 		public void CmykToRgbNamesTheProfilesAndConvertsBothWays()
 		{
 			string html = Page("Demos/ConvertingCmykToRgb.aspx");

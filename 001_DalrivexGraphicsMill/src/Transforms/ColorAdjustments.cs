@@ -134,7 +134,8 @@ namespace Dalrivex.GraphicsMill.Transforms
 	public partial class Contrast
 	{
 		/// <summary>
-		/// Stretches the darkest and brightest levels to black and white instead of Amount.
+		/// Stretches the darkest and brightest levels to black and white instead of Amount, with one
+		/// mapping for all channels, so that hues stay (Levels stretches each channel on its own).
 		/// </summary>
 		public bool Auto
 		{
