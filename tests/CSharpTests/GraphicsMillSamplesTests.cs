@@ -55,16 +55,16 @@ namespace CSharpTests
 		}
 
 		/// <summary>
-		/// Posts the Resize page back with the file in its upload field.
+		/// Posts the page's form back with a file to upload, as its Upload button does.
 		/// </summary>
-		private string Upload(string html, string fileName, byte[] data)
+		private string Upload(string page, string html, string fileName, byte[] data)
 		{
 			MultipartFormDataContent form = new MultipartFormDataContent();
 			foreach (Match field in Regex.Matches(html, "<input type=\"hidden\" name=\"([^\"]+)\" id=\"[^\"]*\" value=\"([^\"]*)\""))
 				form.Add(new StringContent(WebUtility.HtmlDecode(field.Groups[2].Value)), field.Groups[1].Value);
 			form.Add(new StringContent(ImageId(html, "Lake.jpg")), "ctl00$ImageDropDownList");
 			form.Add(new ByteArrayContent(data), "ctl00$FileInput", fileName);
-			return m_pClient.PostAsync("Demos/Resize.aspx", form).Result.Content.ReadAsStringAsync().Result;
+			return m_pClient.PostAsync(page, form).Result.Content.ReadAsStringAsync().Result;
 		}
 
 		[Fact]
@@ -73,7 +73,7 @@ namespace CSharpTests
 			string html = Page("Demos/Resize.aspx");
 			Assert.Contains(">Lake.jpg</option>", html);
 			Assert.Contains(">Shapes.png</option>", html);
-			Assert.Contains("The \".txt\" files are not allowed.", Upload(html, "notes.txt", new byte[] { 1, 2, 3 }));
+			Assert.Contains("The \".txt\" files are not allowed.", Upload("Demos/Resize.aspx", html, "notes.txt", new byte[] { 1, 2, 3 }));
 		}
 
 		/// <summary>
@@ -93,8 +93,8 @@ namespace CSharpTests
 		public void UploadTakesAPictureUpTo2MBAndRefusesALargerOne()
 		{
 			string html = Page("Demos/Resize.aspx");
-			Assert.Matches("<option selected=\"selected\" value=\"\\d+\">Square.bmp</option>", Upload(html, "Square.bmp", Bmp(700)));
-			Assert.Contains("File size cannot be larger than 2 MB.", Upload(html, "Large.bmp", Bmp(900)));
+			Assert.Matches("<option selected=\"selected\" value=\"\\d+\">Square.bmp</option>", Upload("Demos/Resize.aspx", html, "Square.bmp", Bmp(700)));
+			Assert.Contains("File size cannot be larger than 2 MB.", Upload("Demos/Resize.aspx", html, "Large.bmp", Bmp(900)));
 		}
 
 		[Fact]
@@ -189,6 +189,20 @@ namespace CSharpTests
 			Assert.Contains("Lake at dusk", html);
 			using (System.Drawing.Bitmap thumbnail = Picture(Get("Handlers/BitmapMetadataThumbnailHandler.ashx?imageId=" + ImageId(html, "Lake.jpg") + "&preview=True&thumbWidth=160&thumbHeight=120", "image/bmp")))
 				Assert.Equal(new System.Drawing.Size(80, 60), thumbnail.Size);
+		}
+
+		[Fact]
+		public void MetadataShowsTheXmpOfThePictureViewedOnly()
+		{
+			MemoryStream jpeg = new MemoryStream();
+			using (System.Drawing.Bitmap picture = new System.Drawing.Bitmap(40, 30))
+				picture.Save(jpeg, System.Drawing.Imaging.ImageFormat.Jpeg);
+			byte[] xmp = System.Text.Encoding.UTF8.GetBytes("http://ns.adobe.com/xap/1.0/\0<x:xmpmeta xmlns:x=\"adobe:ns:meta/\"><rdf:RDF xmlns:rdf=\"http://www.w3.org/1999/02/22-rdf-syntax-ns#\">"
+				+ "<rdf:Description rdf:about=\"\" xmlns:dc=\"http://purl.org/dc/elements/1.1/\"><dc:title><rdf:Alt><rdf:li xml:lang=\"x-default\">Pier at noon</rdf:li></rdf:Alt></dc:title></rdf:Description></rdf:RDF></x:xmpmeta>");
+			byte[] file = jpeg.ToArray().Take(2).Concat(new byte[] { 0xFF, 0xE1, (byte)((xmp.Length + 2) >> 8), (byte)(xmp.Length + 2) }).Concat(xmp).Concat(jpeg.ToArray().Skip(2)).ToArray();
+			string answer = Upload("Demos/Metadata.aspx", Page("Demos/Metadata.aspx"), "Pier.jpg", file);
+			Assert.Contains("Pier at noon", answer);
+			Assert.DoesNotContain("Lake at dusk", answer);
 		}
 
 		[Fact]

@@ -195,6 +195,7 @@ namespace GraphicsMillSamples.Demos
                     try
                     {
                         XmpLabel.Text = "";
+                        XmpDataTreeView.Nodes.Clear();
                         LoadXmpToTreeView(new XmpData(imageReader.Xmp), XmpDataTreeView);
                     }
                     catch
