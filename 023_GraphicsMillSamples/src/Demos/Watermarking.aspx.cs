@@ -71,7 +71,7 @@ namespace GraphicsMillSamples.Demos
                 FontFamilyDropDownList.DataSource =
                     fontCollection.Families.Select(font => font.Name);
                 FontFamilyDropDownList.DataBind();
-                FontFamilyDropDownList.SelectedValue = "Calibri";
+                FontFamilyDropDownList.SelectedValue = new FontFamily("Calibri").Name;
 
                 WatermarkTextBox.Value = "This is my watermark";
             }
