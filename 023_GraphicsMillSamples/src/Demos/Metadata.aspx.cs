@@ -78,6 +78,7 @@ namespace GraphicsMillSamples.Demos
 			ExtractXmpData(image.Path);			
 		}
 
+        #region Code snippet
         /// <summary>
         /// Builds raw HTML for the literal; the values come from the reader, not from the request.
         /// </summary>
@@ -153,6 +154,7 @@ namespace GraphicsMillSamples.Demos
                 }
             }
         }
+        #endregion Code snippet
 
         private void AddExifIptcDataTableHeader(string header)
         {
@@ -182,6 +184,7 @@ namespace GraphicsMillSamples.Demos
             ExifIptcDataTable.Rows.Add(row);
         }
 
+        #region Code snippet
         /// <summary>
         /// Any failure while parsing XMP is shown the same way as having no XMP at all, with the
         /// tree cleared.
@@ -242,6 +245,7 @@ namespace GraphicsMillSamples.Demos
                 xmpDataTreeView.Nodes.Add(treeNode);
             }
         }
+        #endregion Code snippet
 
         /// <summary>
         /// Recursive: arrays and structures call back here for each child, so nesting depth follows

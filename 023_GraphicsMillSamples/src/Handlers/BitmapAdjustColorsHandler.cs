@@ -126,6 +126,7 @@ namespace GraphicsMillSamples.Handlers
             return result;
         }
 
+        #region Code snippet
         /// <summary>
         /// Applies brightness, then contrast, then HSL, then optional auto levels; the order
         /// matters because each transform works on the previous result.
@@ -154,5 +155,6 @@ namespace GraphicsMillSamples.Handlers
                 bitmap.Save(outputStream, writerSettings);
             }
         }
+        #endregion Code snippet
     }
 }

@@ -12,6 +12,7 @@ namespace GraphicsMillSamples.Handlers
     /// </summary>
     public class BitmapCombineHandler : BaseCombineHandler
     {
+        #region Code snippet
         /// <summary>
         /// Combines background with overlay
         /// </summary>
@@ -54,5 +55,6 @@ namespace GraphicsMillSamples.Handlers
                 background.Save(output, writerSettings);
             }
         }
+        #endregion Code snippet
     }
 }

@@ -53,6 +53,7 @@ namespace GraphicsMillSamples.Handlers
             }
         }
 
+        #region Code snippet
         /// <summary>
         /// Crops an Image
         /// </summary>
@@ -71,5 +72,6 @@ namespace GraphicsMillSamples.Handlers
                 }
             }
         }
+        #endregion Code snippet
     }
 }

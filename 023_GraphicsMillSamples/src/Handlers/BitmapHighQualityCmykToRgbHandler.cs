@@ -12,6 +12,7 @@ namespace GraphicsMillSamples.Handlers
 {
     public class BitmapHighQualityCmykToRgbHandler : BaseColorSpaceConvertHandler
     {
+        #region Code snippet
         protected override void ConvertCmykToRgb(string filename, Stream outputStream, WriterSettings writerSettings, ColorManagementEngine colorManagementEngine)
         {
             using (Bitmap img = new Bitmap(filename))
@@ -24,5 +25,6 @@ namespace GraphicsMillSamples.Handlers
                 img.Save(outputStream, writerSettings);
             }
         }
+        #endregion Code snippet
     }
 }

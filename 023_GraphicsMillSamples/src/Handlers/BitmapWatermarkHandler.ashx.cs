@@ -8,6 +8,7 @@ namespace GraphicsMillSamples.Handlers
 {
     public class PipelineWatermarkHandler : BaseWatermarkHandler
     {
+        #region Code snippet
         protected override void Watermark(String filename, Stream outputStream, WriterSettings writerSettings, String text, TextSettings textSettings)
         {
             using (ImageReader input = ImageReader.Create(filename))
@@ -36,5 +37,6 @@ namespace GraphicsMillSamples.Handlers
                     Pipeline.Run(input + drawer + output);
             }
         }
+        #endregion Code snippet
     }
 }

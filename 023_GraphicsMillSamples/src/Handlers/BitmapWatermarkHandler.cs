@@ -9,6 +9,7 @@ namespace GraphicsMillSamples.Handlers
 {
     public class BitmapWatermarkHandler : BaseWatermarkHandler
     {
+        #region Code snippet
         protected override void Watermark(string filename, Stream outputStream, WriterSettings writerSettings, string text, TextSettings textSettings)
         {
             using (Bitmap image = new Bitmap(filename))
@@ -27,5 +28,6 @@ namespace GraphicsMillSamples.Handlers
                 }
             }
         }
+        #endregion Code snippet
     }
 }

@@ -13,6 +13,7 @@ namespace GraphicsMillSamples.Handlers
     /// </summary>
     public class PipelineCmykWatermarkHandler : BaseWatermarkHandler
     {        
+        #region Code snippet
         /// <summary>
         /// Text is drawn black on white and converted to grayscale. The grey levels then become the
         /// alpha channel of a bitmap filled with the text colour.
@@ -60,5 +61,6 @@ namespace GraphicsMillSamples.Handlers
                 }
             }
         }
+        #endregion Code snippet
     }
 }

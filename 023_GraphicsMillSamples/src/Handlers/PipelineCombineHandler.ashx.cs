@@ -14,6 +14,7 @@ namespace GraphicsMillSamples.Handlers
     /// </summary>
     public class PipelineCombineHandler : BaseCombineHandler
     {
+        #region Code snippet
         /// <summary>
         /// The top image is resized to the size of topImageRect, rotated, and drawn over the
         /// background. Its centre is offset from the background centre in the same proportion as
@@ -60,5 +61,6 @@ namespace GraphicsMillSamples.Handlers
                                     Pipeline.Run(backgroundImageReader + combinerTransform + resultImageWriter);
                                 }
         }                
+        #endregion Code snippet
     }
 }

@@ -78,6 +78,7 @@ namespace GraphicsMillSamples.Handlers
             }            
         }
 
+        #region Code snippet
         /// <summary>
         /// Only the requested channel gets a writer, so only that channel reaches outputStream.
         /// </summary>
@@ -137,6 +138,7 @@ namespace GraphicsMillSamples.Handlers
                     return new RgbChannelSplitter();
             }
         }
+        #endregion Code snippet
         
         /// <summary>
         /// For RGB, First maps to Blue and Third to Red. CMYK uses the enum name, and every other

@@ -9,6 +9,7 @@ namespace GraphicsMillSamples.Handlers
 {
     public class PipelineHighQualityCmykToRgbHandler: BaseColorSpaceConvertHandler
     {
+        #region Code snippet
         protected override void ConvertCmykToRgb(string filename, Stream outputStream, WriterSettings writerSettings, ColorManagementEngine colorManagementEngine)
         {
             using (ImageReader reader = ImageReader.Create(filename))
@@ -25,5 +26,6 @@ namespace GraphicsMillSamples.Handlers
                 }
             }
         }
+        #endregion Code snippet
     }
 }

@@ -8,6 +8,7 @@ namespace GraphicsMillSamples.Handlers
 {
     public class PipelineResizeHandler : BaseResizeHandler
     {        
+        #region Code snippet
         /// <summary>
         /// The image streams through the pipeline with no full bitmap in memory. With
         /// ResizeMode.Exact the output is width by height as passed.
@@ -21,5 +22,6 @@ namespace GraphicsMillSamples.Handlers
                         Pipeline.Run(imageReader + resizeTransform + resultImageWriter);
                     }
         }        
+        #endregion Code snippet
     }
 }
