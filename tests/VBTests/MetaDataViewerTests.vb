@@ -40,15 +40,22 @@ Public Class MetaDataViewerTests
         Return path
     End Function
 
-    ' A red picture (64 x 48) with EXIF (Make), IPTC (City) and XMP, as ImageMagick writes them; a
-    ' PSD file holds EXIF and IPTC as image resources.
+    ' A red picture (64 x 48) with EXIF (Make, Orientation 6, 300 dpi), IPTC (City) and XMP, as
+    ' ImageMagick writes them (the orientation and resolution from the image's); a PSD file holds
+    ' EXIF and IPTC as image resources.
     Private Shared Function Sample(ByVal extension As String, Optional ByVal width As Integer = 64, Optional ByVal height As Integer = 48) As String
         Dim path As String = NewPath(extension)
         Dim exif As New ImageMagick.ExifProfile()
         exif.SetValue(ImageMagick.ExifTag.Make, "Acme")
+        exif.SetValue(ImageMagick.ExifTag.Orientation, CUShort(6))
+        exif.SetValue(ImageMagick.ExifTag.XResolution, New ImageMagick.Rational(300, 1))
+        exif.SetValue(ImageMagick.ExifTag.YResolution, New ImageMagick.Rational(300, 1))
+        exif.SetValue(ImageMagick.ExifTag.ResolutionUnit, CUShort(2))
         Dim iptc As New ImageMagick.IptcProfile()
         iptc.SetValue(ImageMagick.IptcTag.City, "Oslo")
         Using picture As New ImageMagick.MagickImage(ImageMagick.MagickColors.Red, width, height)
+            picture.Orientation = ImageMagick.OrientationType.RightTop
+            picture.Density = New ImageMagick.Density(300, ImageMagick.DensityUnit.PixelsPerInch)
             If extension = ".psd" Then
                 Dim resources As New List(Of Byte)(Resource(&H404, iptc.ToByteArray()))
                 resources.AddRange(Resource(&H422, exif.ToByteArray().Skip(6).ToArray()))
@@ -242,6 +249,9 @@ Public Class MetaDataViewerTests
                     Assert.Equal("Ann", Value(reopened, "Person who created the image"))
                     Assert.Equal("Acme", Value(reopened, "Camera manufacturer"))
                     Assert.Equal("Oslo", Value(reopened, "City"))
+                    Assert.Equal("6", Value(reopened, "Orientation of image"))
+                    Assert.Equal("300/1", Value(reopened, "Image resolution in width direction"))
+                    Assert.Equal("2", Value(reopened, "Unit of X and Y resolution"))
                     Assert.Equal(1, CType(GetField(reopened, "xmpTreeView"), TreeView).Nodes.Count)
                     Assert.Equal("64x48", Label(reopened, "imageSizeLabel"))
                     If extension = ".jpg" Then

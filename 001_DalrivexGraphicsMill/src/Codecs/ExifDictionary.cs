@@ -459,8 +459,8 @@ namespace Dalrivex.GraphicsMill.Codecs
 
 		/// <summary>
 		/// Writes, at the writer's even position, IFD0 (the entries of a TIFF file's first
-		/// directory, which keep their tags but text ones, with the image items but the layout
-		/// ones), the EXIF, interoperability and GPS directories
+		/// directory, with the image items but the layout ones in place of their tags), the EXIF,
+		/// interoperability and GPS directories
 		/// it points at and, when withThumbnail, IFD1 with the thumbnail as JPEG. Strip offsets of
 		/// another file are not written. next is IFD0's link when there is no IFD1.
 		/// </summary>
@@ -480,8 +480,6 @@ namespace Dalrivex.GraphicsMill.Codecs
 				object[] values = GetItemArray(key);
 				TiffEntry entry = TiffEntry.Encode(tag, FieldType(key, values[0]), values);
 				TiffEntry given = directories[directory].Find(delegate(TiffEntry e) { return e.Tag == tag; });
-				if (given != null && entry.Type != ASCII)
-					continue;
 				directories[directory].Remove(given);
 				directories[directory].Add(entry);
 			}

@@ -106,6 +106,17 @@ namespace Dalrivex.GraphicsMill.Codecs
 			using (ImageMagick.MagickImage image = bitmap.ToMagickImage(true))
 			{
 				MetadataBlocks.SetProfiles(image, m_pExif, m_pIptc, m_strXmp);
+				// ImageMagick writes the EXIF orientation and resolution from the image's: the items'.
+				ImageMagick.IExifProfile exif = image.GetExifProfile();
+				if (exif != null)
+				{
+					ImageMagick.IExifValue<ushort> orientation = exif.GetValue(ImageMagick.ExifTag.Orientation), unit = exif.GetValue(ImageMagick.ExifTag.ResolutionUnit);
+					ImageMagick.IExifValue<ImageMagick.Rational> x = exif.GetValue(ImageMagick.ExifTag.XResolution), y = exif.GetValue(ImageMagick.ExifTag.YResolution);
+					if (orientation != null)
+						image.Orientation = (ImageMagick.OrientationType)orientation.Value;
+					if (x != null && y != null)
+						image.Density = new ImageMagick.Density(x.Value.ToDouble(), y.Value.ToDouble(), unit == null ? ImageMagick.DensityUnit.Undefined : (ImageMagick.DensityUnit)(unit.Value - 1));
+				}
 				JpegFrame options = frame as JpegFrame;
 				if (options != null)
 				{
