@@ -76,6 +76,7 @@ namespace Dalrivex.GraphicsMill
 			{
 				using (ImageMagick.MagickImage header = new ImageMagick.MagickImage())
 				{
+					header.Settings.SetDefine(ImageMagick.MagickFormat.Png, "preserve-iCCP", "true");
 					header.Ping(data);
 					ImageMagick.IColorProfile embedded = header.GetColorProfile();
 					if (embedded != null)

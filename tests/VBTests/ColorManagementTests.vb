@@ -139,6 +139,27 @@ Public Class ColorManagementTests
                 Assert.Equal(FirstBytes(Viewer(form, "bitmapViewerDestination"), 4), FirstBytes(saved, 4))
                 Assert.Equal("U.S. Web Coated (SWOP) v2", saved.ColorProfile.Description)
             End Using
+
+            ' RGB and grayscale files embed the converted image's profile too: sRGB, and then a grey
+            ' picture's own.
+            Dim gray As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".jpg")
+            Using picture As New ImageMagick.MagickImage(New ImageMagick.MagickColor(90, 90, 90), 40, 30)
+                picture.ColorType = ImageMagick.ColorType.Grayscale
+                picture.SetProfile(New ImageMagick.ColorProfile(Profiles & "sgray.icc"))
+                picture.Write(gray)
+            End Using
+            For Each space As Integer In {0, 2}
+                If space = 2 Then Open(form, gray)
+                Choose(form, "colorSpaceToolStripComboBox", space)
+                For Each extension As String In {".tif", ".png", ".jpg"}
+                    path = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & extension)
+                    AnswerFileDialog(CType(GetField(form, "saveFileDialog"), FileDialog), path)
+                    Click(form, "SaveToolStripMenuItem")
+                    Using saved As New Bitmap(path)
+                        Assert.Equal(If(space = 0, "sRGB IEC61966-2.1", "Artifex Software sGray ICC Profile") & extension, saved.ColorProfile?.Description & extension)
+                    End Using
+                Next
+            Next
         End Using
     End Sub
 

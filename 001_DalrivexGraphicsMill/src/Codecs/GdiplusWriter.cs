@@ -58,10 +58,14 @@ namespace Dalrivex.GraphicsMill.Codecs
 					encoded.WriteTo(m_pStream);
 					return;
 				}
-				// libgdiplus writes no resolution: ImageMagick writes the PNG with it.
+				// libgdiplus writes no resolution nor profile: ImageMagick writes the PNG with them (an
+				// sRGB profile too, not as an sRGB chunk).
 				using (ImageMagick.MagickImage image = new ImageMagick.MagickImage(encoded.ToArray()))
 				{
 					image.Density = new ImageMagick.Density(bitmap._GdiBitmap.HorizontalResolution, bitmap._GdiBitmap.VerticalResolution, ImageMagick.DensityUnit.PixelsPerInch);
+					if (bitmap.ColorProfile != null)
+						image.SetProfile(bitmap.ColorProfile.MagickProfile);
+					image.Settings.SetDefine(ImageMagick.MagickFormat.Png, "preserve-iCCP", "true");
 					image.Write(m_pStream, ImageMagick.MagickFormat.Png);
 				}
 			}

@@ -82,6 +82,8 @@ namespace Dalrivex.GraphicsMill.Codecs
 				page.ColorType = ColorType.Bilevel;
 			else if (bitmap.PixelFormat == PixelFormat.Format8bppGrayScale)
 				page.ColorType = ColorType.Grayscale;
+			if (bitmap.ColorProfile != null)
+				page.SetProfile(bitmap.ColorProfile.MagickProfile);
 			page.Settings.Compression = ToCompressionMethod(compression);
 			m_pPages.Add(page);
 		}
