@@ -105,8 +105,14 @@ Public Class MultiFrameTiffTests
 
     <Fact>
     Public Sub TheListIsSavedAsOneMultiPageTiffInItsOrder()
-        Using form As Form1 = OpenForm(PictureFolder())
-            AddPages(form, 0, 1, 2)
+        ' With an 8-bit palette GIF and a 1-bit PNG beside the 24-bit pictures.
+        Dim folder As String = PictureFolder()
+        Using palette As New Bitmap(60, 10), bits As New Bitmap(70, 10, PixelFormat.Format1bppIndexed)
+            palette.Save(IO.Path.Combine(folder, "d.gif"), ImageFormat.Gif)
+            bits.Save(IO.Path.Combine(folder, "e.png"), ImageFormat.Png)
+        End Using
+        Using form As Form1 = OpenForm(folder)
+            AddPages(form, 0, 1, 2, 3, 4)
             Dim pages As ThumbnailListView = List(form, "_thumbnailListViewSelectedFiles")
             pages.Items(2).Selected = True
             Click(form, "_buttonUp")
@@ -116,13 +122,17 @@ Public Class MultiFrameTiffTests
             Click(form, "_buttonSave")
 
             Using tiff As Image = Image.FromFile(fileName)
-                Assert.Equal(3, tiff.GetFrameCount(FrameDimension.Page))
+                Assert.Equal(5, tiff.GetFrameCount(FrameDimension.Page))
                 Dim widths As String = ""
-                For i As Integer = 0 To 2
+                For i As Integer = 0 To 4
                     tiff.SelectActiveFrame(FrameDimension.Page, i)
                     widths &= tiff.Width & " "
                 Next
-                Assert.Equal("30 50 40 ", widths)
+                Assert.Equal("30 50 40 60 70 ", widths)
+            End Using
+            ' Each page is compressed as its pixel format asks: JPEG, LZW, CCITT Group 4 (1 bit).
+            Using tiff As New ImageMagick.MagickImageCollection(fileName)
+                Assert.Equal("JPEG 8, JPEG 8, JPEG 8, LZW 8, Group4 1", String.Join(", ", tiff.Select(Function(page) page.Compression.ToString() & " " & page.Depth)))
             End Using
         End Using
     End Sub

@@ -67,6 +67,8 @@ namespace Dalrivex.GraphicsMill.Codecs
 		{
 			MagickImage first = (MagickImage)m_pPages[0];
 			MetadataBlocks.SetProfiles(first, null, m_pIptc, m_strXmp);
+			// ImageMagick writes all pages with the first page's settings: each keeps its own compression.
+			first.Settings.SetDefine(MagickFormat.Tiff, "preserve-compression", "true");
 			foreach (IMagickImage<byte> page in m_pPages)
 				page.Settings.Endian = Endian.LSB;
 			using (MemoryStream file = new MemoryStream())

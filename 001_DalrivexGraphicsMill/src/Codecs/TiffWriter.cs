@@ -84,7 +84,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 				page.ColorType = ColorType.Grayscale;
 			if (bitmap.ColorProfile != null)
 				page.SetProfile(bitmap.ColorProfile.MagickProfile);
-			page.Settings.Compression = ToCompressionMethod(compression);
+			page.SetCompression(ToCompressionMethod(compression));
 			m_pPages.Add(page);
 		}
 
