@@ -290,6 +290,41 @@ Public Class TiffViewerTests
         End Using
     End Sub
 
+    ' Print Preview from the menu: the strongest channel in the middle of each page it shows.
+    Private Shared Function Preview(ByVal form As MainForm) As String
+        Dim pages As String = Nothing
+        Dim dialog As PrintPreviewDialog = CType(GetField(form, "PrintPreviewDialog1"), PrintPreviewDialog)
+        WhenShown(Function() dialog,
+                  Sub()
+                      PumpUntil(Function() GetField(dialog.PrintPreviewControl, "page_infos") IsNot Nothing)
+                      pages = String.Concat(CType(GetField(dialog.PrintPreviewControl, "page_infos"), PreviewPageInfo()).Select(
+                          Function(p) Channel(CType(p.Image, System.Drawing.Bitmap).GetPixel(p.Image.Width \ 2, p.Image.Height \ 2))))
+                      dialog.Close()
+                  End Sub)
+        Click(form, "PrintPreviewToolStripMenuItem")
+        Return pages
+    End Function
+
+    ' Print, then Preview twice, twice over: each Print sends one job, each Preview shows the pages
+    ' and sends none.
+    <Fact>
+    Public Sub PreviewAfterAPrintShowsThePagesAndPrintsNothing()
+        Using form As MainForm = OpenViewer(RedLimeBlue())
+            Dim dialog As PrintDialog = CType(GetField(form, "printDialog"), PrintDialog)
+            Dim job As Integer = LastPrintJob()
+            For round As Integer = 1 To 2
+                WhenShown(Function() CType(GetField(dialog, "form"), Form), Sub() CType(GetField(dialog, "accept_button"), Button).PerformClick())
+                Click(form, "printToolStripButton")
+                job += 1
+                Assert.Equal(job, LastPrintJob())
+                Assert.Equal("RGB", Preview(form))
+                Assert.Equal("RGB", Preview(form))
+                Assert.Equal(job, LastPrintJob())
+            Next
+            Assert.Equal({"R", "G", "B"}, PrintedPages(job))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AboutShowsTheAboutBoxAndExitClosesTheViewer()
         Dim form As MainForm = CreateBehindLicenceCheck(Of MainForm)()

@@ -80,10 +80,10 @@ namespace Dalrivex.GraphicsMill.WinControls
 		{
 			base.OnEndPrint(e);
 			// Mono's print preview leaves its preview controller on the document, so that a later
-			// Print() would only preview again: the default controller comes back once the
-			// preview is made.
-			if (PrintController.IsPreview)
-				System.Windows.Forms.Application.Idle += RestorePrintController;
+			// Print() would only preview again, and its Print dialog leaves the printer's wrapped,
+			// which a later preview keeps and prints with: the default controller comes back once
+			// the pages are made.
+			System.Windows.Forms.Application.Idle += RestorePrintController;
 		}
 
 		private void RestorePrintController(object sender, EventArgs e)
