@@ -48,6 +48,10 @@ namespace Dalrivex.GraphicsMill
 			{
 				return m_blnCmyk;
 			}
+			set
+			{
+				m_blnCmyk = value;
+			}
 		}
 
 		internal void OnChanged(BitmapChangedEventArgs e)
@@ -117,8 +121,8 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
-		/// Replaces the pixels with an ImageMagick image's, in the colour space given; RGB keeps
-		/// the image's alpha channel when alpha is true.
+		/// Replaces the pixels with an ImageMagick image's, in the colour space given, at the
+		/// resolution of the pixels replaced; RGB keeps the image's alpha channel when alpha is true.
 		/// </summary>
 		internal void SetPixels(ImageMagick.MagickImage image, ColorSpace colorSpace, bool alpha)
 		{
@@ -127,7 +131,10 @@ namespace Dalrivex.GraphicsMill
 			System.Drawing.Imaging.PixelFormat format = mapping.Length == 4 ? System.Drawing.Imaging.PixelFormat.Format32bppArgb
 				: mapping.Length == 3 ? System.Drawing.Imaging.PixelFormat.Format24bppRgb : System.Drawing.Imaging.PixelFormat.Format8bppIndexed;
 			byte[] pixels = image.GetPixels().ToByteArray(mapping);
-			_GdiBitmap = new System.Drawing.Bitmap((int)image.Width, (int)image.Height, format);
+			System.Drawing.Bitmap result = new System.Drawing.Bitmap((int)image.Width, (int)image.Height, format);
+			if (m_pGdiBitmap != null && m_pGdiBitmap.HorizontalResolution > 0 && m_pGdiBitmap.VerticalResolution > 0)
+				result.SetResolution(m_pGdiBitmap.HorizontalResolution, m_pGdiBitmap.VerticalResolution);
+			_GdiBitmap = result;
 			if (colorSpace == ColorSpace.GrayScale)
 				SetGrayPalette(m_pGdiBitmap);
 			m_blnCmyk = colorSpace == ColorSpace.Cmyk;

@@ -88,9 +88,9 @@ Public Class TiffViewerTests
         Return Text.RegularExpressions.Regex.Matches(Run("lpstat", "-W all -o PDF"), "^PDF-(\d+)", Text.RegularExpressions.RegexOptions.Multiline).Cast(Of Text.RegularExpressions.Match)().Select(Function(m) CInt(m.Groups(1).Value)).DefaultIfEmpty(0).Max()
     End Function
 
-    ' The strongest channel at the centre of each page of the PDF that the CUPS PDF printer wrote
-    ' for the job (in ~/PDF, named with the job's number), once the file is complete.
-    Private Shared Function PrintedPages(ByVal job As Integer) As String()
+    ' The PDF that the CUPS PDF printer wrote for the job (in ~/PDF, named with the job's number),
+    ' once the file is complete.
+    Private Shared Function PrintedPdf(ByVal job As Integer) As String
         Dim folder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim pdf As String = Nothing
         Dim deadline As DateTime = DateTime.Now.AddSeconds(60)
@@ -99,6 +99,12 @@ Public Class TiffViewerTests
             pdf = If(IO.Directory.Exists(folder), IO.Directory.GetFiles(folder, "*-job_" & job & ".pdf").FirstOrDefault(), Nothing)
         Loop Until (pdf IsNot Nothing AndAlso Run("pdfinfo", """" & pdf & """") IsNot Nothing) OrElse DateTime.Now > deadline
         Assert.NotNull(pdf)
+        Return pdf
+    End Function
+
+    ' The strongest channel at the centre of each page of the PDF printed for the job.
+    Private Shared Function PrintedPages(ByVal job As Integer) As String()
+        Dim pdf As String = PrintedPdf(job)
         Dim prefix As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
         Assert.NotNull(Run("pdftoppm", "-r 20 -png """ & pdf & """ """ & prefix & """"))
         Return IO.Directory.GetFiles(IO.Path.GetTempPath(), IO.Path.GetFileName(prefix) & "-*.png").OrderBy(Function(f) f).Select(
@@ -305,23 +311,66 @@ Public Class TiffViewerTests
         Return pages
     End Function
 
+    ' Print from the toolbar, the Print dialog's OK taking every page once; the job's number.
+    Private Shared Function PrintAll(ByVal form As MainForm) As Integer
+        Dim dialog As PrintDialog = CType(GetField(form, "printDialog"), PrintDialog)
+        WhenShown(Function() CType(GetField(dialog, "form"), Form), Sub() CType(GetField(dialog, "accept_button"), Button).PerformClick())
+        Click(form, "printToolStripButton")
+        Return LastPrintJob()
+    End Function
+
     ' Print, then Preview twice, twice over: each Print sends one job, each Preview shows the pages
     ' and sends none.
     <Fact>
     Public Sub PreviewAfterAPrintShowsThePagesAndPrintsNothing()
         Using form As MainForm = OpenViewer(RedLimeBlue())
-            Dim dialog As PrintDialog = CType(GetField(form, "printDialog"), PrintDialog)
             Dim job As Integer = LastPrintJob()
             For round As Integer = 1 To 2
-                WhenShown(Function() CType(GetField(dialog, "form"), Form), Sub() CType(GetField(dialog, "accept_button"), Button).PerformClick())
-                Click(form, "printToolStripButton")
                 job += 1
-                Assert.Equal(job, LastPrintJob())
+                Assert.Equal(job, PrintAll(form))
                 Assert.Equal("RGB", Preview(form))
                 Assert.Equal("RGB", Preview(form))
                 Assert.Equal(job, LastPrintJob())
             Next
             Assert.Equal({"R", "G", "B"}, PrintedPages(job))
+        End Using
+    End Sub
+
+    Private Shared ReadOnly CmykCyan As New MagickColor(255, 0, 0, 0, 255)
+
+    ' A cyan CMYK page with the SWOP profile: plain cyan, or through its profile as ImageMagick
+    ' converts it, about (0, 175, 239). Its thumbnail is plain cyan; the RGB page after it is
+    ' shown as it is.
+    <Fact>
+    Public Sub ColourManagementShowsACmykPageThroughItsProfile()
+        Using form As MainForm = OpenViewer(TiffFile(ColorProfiles.USWebCoatedSWOP, CmykCyan, MagickColors.Red))
+            Using thumbnail As New System.Drawing.Bitmap(Thumbnails(form).LargeImageList.Images(0))
+                Assert.Equal(Color.Cyan.ToArgb(), thumbnail.GetPixel(100, 100).ToArgb())
+            End Using
+            Assert.Equal(Color.Cyan.ToArgb(), Shown(Viewer(form)).ToArgb())
+            Click(form, "profileToolStripButton")
+            Dim managed As Color = Shown(Viewer(form))
+            Assert.True(managed.R < 8 AndAlso Math.Abs(managed.G - 175) < 8 AndAlso Math.Abs(managed.B - 239) < 8, managed.ToString())
+            Click(form, "profileToolStripButton")
+            Assert.Equal(Color.Cyan.ToArgb(), Shown(Viewer(form)).ToArgb())
+            Click(form, "nextToolStripButton")
+            Assert.Equal(Color.Red.ToArgb(), Shown(Viewer(form)).ToArgb())
+        End Using
+    End Sub
+
+    ' Printed, that page is converted through its profile too, and keeps its 300 dpi.
+    <Fact>
+    Public Sub ACmykPagePrintsThroughItsProfileAtItsResolution()
+        Dim file As String = TiffFile(ColorProfiles.USWebCoatedSWOP, CmykCyan)
+        Using page As New MagickImage(file)
+            page.Density = New Density(300)
+            page.Write(file)
+        End Using
+        Using form As MainForm = OpenViewer(file)
+            Dim job As Integer = PrintAll(form)
+            Assert.Equal({"B"}, PrintedPages(job))
+            Dim image As String() = Run("pdfimages", "-list """ & PrintedPdf(job) & """").Split(ChrW(10))(2).Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+            Assert.Equal("300", image(12))
         End Using
     End Sub
 

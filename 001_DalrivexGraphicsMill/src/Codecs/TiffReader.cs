@@ -4,9 +4,10 @@ using ImageMagick;
 namespace Dalrivex.GraphicsMill.Codecs
 {
 	/// <summary>
-	/// Reads TIFF files: the pages through GDI+, each with its compression and colour profile
-	/// (read by ImageMagick), and the metadata of the first page's directory: its tags as EXIF
-	/// (with the EXIF and GPS directories), its IPTC and XMP tags.
+	/// Reads TIFF files: the pages through GDI+ (a CMYK page through ImageMagick, as GDI+ reads it
+	/// as RGB), each with its compression and colour profile (read by ImageMagick), and the
+	/// metadata of the first page's directory: its tags as EXIF (with the EXIF and GPS
+	/// directories), its IPTC and XMP tags.
 	/// </summary>
 	public sealed class TiffReader : FormatReader
 	{
@@ -14,6 +15,8 @@ namespace Dalrivex.GraphicsMill.Codecs
 		private MetadataBlocks m_pMetadata;
 		private CompressionType[] m_aenuCompressions;
 		private ColorProfile[] m_apColorProfiles;
+		private bool[] m_abCmyk;
+		private byte[] m_pData;
 
 		public TiffReader()
 		{
@@ -103,15 +106,18 @@ namespace Dalrivex.GraphicsMill.Codecs
 			_FrameCount = m_pPixels._FrameCount;
 			m_aenuCompressions = new CompressionType[_FrameCount];
 			m_apColorProfiles = new ColorProfile[_FrameCount];
+			m_abCmyk = new bool[_FrameCount];
+			m_pData = data.ToArray();
 			MagickNative.EnsureLoaded();
 			using (MagickImageCollection pages = new MagickImageCollection())
 			{
-				pages.Ping(data.ToArray());
+				pages.Ping(m_pData);
 				for (int i = 0; i < _FrameCount && i < pages.Count; i++)
 				{
 					IColorProfile profile = pages[i].GetColorProfile();
 					m_aenuCompressions[i] = ToCompressionType(pages[i].Compression);
 					m_apColorProfiles[i] = profile == null ? null : new ColorProfile(profile.ToByteArray());
+					m_abCmyk[i] = pages[i].ColorSpace == ImageMagick.ColorSpace.CMYK;
 				}
 			}
 		}
@@ -147,6 +153,12 @@ namespace Dalrivex.GraphicsMill.Codecs
 		internal override void _LoadFrameBitmap(Frame frame, Bitmap bitmap, int thumbnailWidth, int thumbnailHeight)
 		{
 			m_pPixels._LoadFrameBitmap(frame, bitmap, thumbnailWidth, thumbnailHeight);
+			// GDI+ reads a CMYK page as RGB: ImageMagick reads its inks. A thumbnail stays as GDI+
+			// reads it, as resizing and drawing take RGB.
+			bitmap.IsCmyk = false;
+			if (m_abCmyk[frame._Index] && thumbnailWidth == 0)
+				using (MagickImage page = new MagickImage(m_pData, new MagickReadSettings { FrameIndex = (uint)frame._Index, FrameCount = 1 }))
+					bitmap.SetPixels(page, ColorSpace.Cmyk, false);
 			bitmap.ColorProfile = m_apColorProfiles[frame._Index];
 		}
 	}

@@ -190,11 +190,12 @@ namespace Dalrivex.GraphicsMill.WinControls
 				}
 			}
 
-			System.Drawing.Bitmap image = placeholder.Image._GdiBitmap;
-			System.Drawing.Bitmap turned = null;
+			// GDI+ draws no CMYK: a CMYK picture is printed from an RGB copy.
+			System.Drawing.Bitmap turned = placeholder.Image.IsCmyk ? placeholder.Image.ToGdiplusBitmap() : null;
+			System.Drawing.Bitmap image = turned ?? placeholder.Image._GdiBitmap;
 			if (m_pPrintOptions.ImageAutoRotate && AreCrossed(image.Size, box.Size))
 			{
-				turned = Bitmap.CloneGdiBitmap(image);
+				turned = turned ?? Bitmap.CloneGdiBitmap(image);
 				turned.RotateFlip(RotateFlipType.Rotate90FlipNone);
 				image = turned;
 			}
