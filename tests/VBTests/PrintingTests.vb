@@ -173,6 +173,30 @@ Public Class PrintingTests
         End Using
     End Sub
 
+    ' The first picture is dragged onto the lower half of the last one, the list's drag handlers
+    ' called as the runtime calls them with what the list hands it to drag (its selected indices).
+    <Fact>
+    Public Sub DraggingAPictureMovesItWhereItIsDroppedAndPrintFollows()
+        Dim folder As String = NewFolder()
+        Using form As Printing.Form1 = OpenForm(folder)
+            Dim pictures As String() = {Picture(folder, "a.png", Color.Red), Picture(folder, "b.png", Color.Lime), Picture(folder, "c.png", Color.Blue)}
+            For Each file As String In pictures
+                AddFile(form, file)
+            Next
+            Dim view As ThumbnailListView = List(form)
+            CType(view.Items(0), ListViewItem).Selected = True
+            Dim target As Rectangle = CType(view.Items(2), ListViewItem).Bounds
+            Dim point As Point = view.PointToScreen(New Point(target.Left + 5, target.Bottom - 2))
+            Dim e As New DragEventArgs(New DataObject(view.SelectedIndices), 0, point.X, point.Y, DragDropEffects.Move, DragDropEffects.None)
+            CallMethod(view, "OnDragEnter", e)
+            CallMethod(view, "OnDragOver", e)
+            Assert.Equal(DragDropEffects.Move, e.Effect)
+            CallMethod(view, "OnDragDrop", e)
+            Assert.Equal({pictures(1), pictures(2), pictures(0)}, Paths(form))
+            Assert.Equal({Color.Lime.ToArgb(), Color.Blue.ToArgb(), Color.Red.ToArgb()}, PageColours(PrintToPdf(form)).Select(Function(c) c.ToArgb()))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ContextMenuSwitchesThumbnailsAndDetails()
         Dim folder As String = NewFolder()

@@ -157,6 +157,8 @@ namespace Dalrivex.GraphicsMill.WinControls
 			set
 			{
 				m_bUseDragToMove = value;
+				if (value)
+					AllowDrop = true;
 			}
 		}
 
@@ -199,6 +201,71 @@ namespace Dalrivex.GraphicsMill.WinControls
 			base.OnSelectedIndexChanged(e);
 			if (SelectedItemsChanged != null)
 				SelectedItemsChanged(this, e);
+		}
+
+		/// <summary>
+		/// With UseDragToMove, the selected items are dragged by their indices.
+		/// </summary>
+		protected override void OnItemDrag(ItemDragEventArgs e)
+		{
+			base.OnItemDrag(e);
+			if (m_bUseDragToMove)
+				DoDragDrop(SelectedIndices, DragDropEffects.Move);
+		}
+
+		protected override void OnDragEnter(DragEventArgs e)
+		{
+			base.OnDragEnter(e);
+			if (m_bUseDragToMove && e.Data.GetDataPresent(typeof(int[])))
+				e.Effect = DragDropEffects.Move;
+		}
+
+		/// <summary>
+		/// The insertion mark shows where the dragged items would go.
+		/// </summary>
+		protected override void OnDragOver(DragEventArgs e)
+		{
+			base.OnDragOver(e);
+			if (!m_bUseDragToMove || !e.Data.GetDataPresent(typeof(int[])))
+				return;
+			e.Effect = DragDropEffects.Move;
+			int index = -1;
+			bool afterItem = false;
+			InsertMarkHitTest(PointToClient(new Point(e.X, e.Y)), ref index, ref afterItem);
+			SetInsertMark(index, afterItem);
+		}
+
+		protected override void OnDragLeave(EventArgs e)
+		{
+			base.OnDragLeave(e);
+			if (m_bUseDragToMove)
+				SetInsertMark(-1, false);
+		}
+
+		/// <summary>
+		/// Moves the dragged items, in their order, to the insertion mark; none where it shows none
+		/// (over the dragged item itself).
+		/// </summary>
+		protected override void OnDragDrop(DragEventArgs e)
+		{
+			base.OnDragDrop(e);
+			int[] indices = e.Data.GetData(typeof(int[])) as int[];
+			if (!m_bUseDragToMove || indices == null || InsertionMark.Index < 0)
+				return;
+			int index = InsertionMark.Index + (InsertionMark.AppearsAfterItem ? 1 : 0);
+			SetInsertMark(-1, false);
+			ListViewItem[] items = Array.ConvertAll(indices, i => base.Items[i]);
+			BeginUpdate();
+			foreach (ListViewItem item in items)
+			{
+				if (item.Index < index)
+					index--;
+				base.Items.Remove(item);
+			}
+			foreach (ListViewItem item in items)
+				base.Items.Insert(index++, item);
+			EndUpdate();
+			m_pItems.Sync();
 		}
 
 		/// <summary>
