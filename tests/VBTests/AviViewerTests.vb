@@ -3,12 +3,12 @@ Imports AviViewer
 
 Public Class AviViewerTests
 
-    ' A 12 s AVI (MPEG-4 video, 64x48 at 10 fps, key frames every 25) with a 440 Hz tone (8 kHz,
-    ' 16-bit mono PCM). Frame n is coloured red (n Mod 32) * 8, green (n \ 32) * 8.
-    Friend Shared Function MakeAvi() As String
+    ' A 12 s AVI (MPEG-4 video, 64x48 at 10 fps, key frames every 25, or the video codec given) with
+    ' a 440 Hz tone (8 kHz, 16-bit mono PCM). Frame n is coloured red (n Mod 32) * 8, green (n \ 32) * 8.
+    Friend Shared Function MakeAvi(Optional ByVal codec As String = "mpeg4 -q:v 2 -g 25") As String
         Dim fileName As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".avi")
         Dim info As New ProcessStartInfo("ffmpeg", "-v error -f lavfi -i ""color=c=black:s=64x48:r=10:d=12,geq=r='mod(N,32)*8':g='floor(N/32)*8':b=128"" " &
-            "-f lavfi -i ""sine=frequency=440:sample_rate=8000:duration=12"" -c:v mpeg4 -q:v 2 -g 25 -c:a pcm_s16le """ & fileName & """")
+            "-f lavfi -i ""sine=frequency=440:sample_rate=8000:duration=12"" -c:v " & codec & " -c:a pcm_s16le """ & fileName & """")
         info.UseShellExecute = False
         Process.Start(info).WaitForExit()
         Return fileName
@@ -69,6 +69,18 @@ Public Class AviViewerTests
             Assert.Equal("15", TextOf(form, "currentFrameTextBox"))
             Assert.Equal("00:00:02", TextOf(form, "currentTimeLabel"))
         End Using
+    End Sub
+
+    ' AVI keeps B-frames in decoding order and without times: frames are counted, not seeked to.
+    <Fact>
+    Public Sub AvisWithBFramesShowTheFrameOfTheNumberAskedFor()
+        For Each codec As String In {"mpeg4 -q:v 2 -bf 2", "libx264"}
+            Using form As Form1 = OpenForm(MakeAvi(codec))
+                Assert.Equal(0, ShownFrame(form))
+                CType(GetField(form, "_trackBar"), TrackBar).Value = 25
+                Assert.Equal(25, ShownFrame(form))
+            End Using
+        Next
     End Sub
 
     <Fact>

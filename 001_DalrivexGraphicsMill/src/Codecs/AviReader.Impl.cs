@@ -1,6 +1,5 @@
 using System.ComponentModel;
 using System.Diagnostics;
-using System.Globalization;
 using System.IO;
 
 namespace Dalrivex.GraphicsMill.Codecs
@@ -92,7 +91,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 			try
 			{
 				CheckOpened();
-				bitmap._GdiBitmap = _DecodeFrame(m_pFile.FileName, (double)frame._Index * m_pFile.Scale / m_pFile.Rate);
+				bitmap._GdiBitmap = _DecodeFrame("-i \"" + m_pFile.FileName + "\" -vf trim=start_frame=" + frame._Index);
 			}
 			finally
 			{
@@ -101,12 +100,14 @@ namespace Dalrivex.GraphicsMill.Codecs
 		}
 
 		/// <summary>
-		/// The frame shown at the time (in seconds) of a media file, decoded by ffmpeg, which seeks
-		/// there (decoding on from the key frame before it) and gives the frame as a BMP image.
+		/// The first frame that ffmpeg gives of its input (the file, with a seek or a filter that
+		/// drops the frames before), as a BMP image. An AVI's frames are counted from the first (the
+		/// trim filter's start_frame), not sought by time: its B-frames come in decoding order and
+		/// without times.
 		/// </summary>
-		internal static System.Drawing.Bitmap _DecodeFrame(string fileName, double time)
+		internal static System.Drawing.Bitmap _DecodeFrame(string input)
 		{
-			ProcessStartInfo info = new ProcessStartInfo("ffmpeg", "-v error -ss " + time.ToString("0.000000", CultureInfo.InvariantCulture) + " -i \"" + fileName + "\" -an -frames:v 1 -f image2pipe -c:v bmp -");
+			ProcessStartInfo info = new ProcessStartInfo("ffmpeg", "-v error " + input + " -an -frames:v 1 -f image2pipe -c:v bmp -");
 			info.UseShellExecute = false;
 			info.RedirectStandardOutput = true;
 			MemoryStream image = new MemoryStream();

@@ -112,7 +112,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 
 		internal override void _LoadFrameBitmap(Frame frame, Bitmap bitmap, int thumbnailWidth, int thumbnailHeight)
 		{
-			bitmap._GdiBitmap = AviReader._DecodeFrame(m_strFileName, frame._Index / m_dblFrameRate);
+			bitmap._GdiBitmap = AviReader._DecodeFrame("-ss " + (frame._Index / m_dblFrameRate).ToString("0.000000", CultureInfo.InvariantCulture) + " -i \"" + m_strFileName + "\"");
 		}
 
 		/// <summary>
