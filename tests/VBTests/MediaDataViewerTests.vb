@@ -15,12 +15,13 @@ Public Class MediaDataViewerTests
         End Using
     End Function
 
-    ' A 12 s movie (64x48 at 10 fps, titled "Sea" by "Ann"): frame n is coloured red (n Mod 32) * 8,
-    ' green (n \ 32) * 8. ".mov" is QuickTime (MPEG-4 video), ".wmv" Windows Media.
-    Friend Shared Function MakeMovie(ByVal extension As String) As String
+    ' A 12 s movie (64x48 at 10 fps or the rate given, titled "Sea" by "Ann", with a tone if asked):
+    ' frame n is coloured red (n Mod 32) * 8, green (n \ 32) * 8. ".mov" is QuickTime (MPEG-4 video),
+    ' ".wmv" Windows Media.
+    Friend Shared Function MakeMovie(ByVal extension As String, Optional ByVal rate As Integer = 10, Optional ByVal withSound As Boolean = False) As String
         Dim fileName As String = IO.Path.Combine(Folder, Guid.NewGuid().ToString("N") & extension)
-        Run("ffmpeg", "-v error -f lavfi -i ""color=c=black:s=64x48:r=10:d=12,geq=r='mod(N,32)*8':g='floor(N/32)*8':b=128"" " &
-            If(extension = ".wmv", "-c:v wmv2", "-c:v mpeg4") & " -q:v 2 -g 25 -metadata title=Sea -metadata artist=Ann """ & fileName & """")
+        Run("ffmpeg", "-v error -f lavfi -i ""color=c=black:s=64x48:r=" & rate & ":d=12,geq=r='mod(N,32)*8':g='floor(N/32)*8':b=128"" " &
+            If(withSound, "-f lavfi -i sine=duration=12 ", "") & If(extension = ".wmv", "-c:v wmv2", "-c:v mpeg4") & " -q:v 2 -g 25 -metadata title=Sea -metadata artist=Ann """ & fileName & """")
         Return fileName
     End Function
 
@@ -123,6 +124,16 @@ Public Class MediaDataViewerTests
             Click(form, "_next1FrameButton")
             Assert.Equal(2, ShownFrame(form))
             Assert.Equal("2", TextOf(form, "_currentFrameTextBox"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AWindowsMediaFileWhoseVideoStartsAfterItsSoundShowsTheRightFrames()
+        Using form As Form1 = NewForm()
+            ' The video starts 46 ms after the sound, more than a frame at 25 fps.
+            Open(form, "_autoMenuItem", MakeMovie(".wmv", 25, True))
+            CType(GetField(form, "_trackBar"), TrackBar).Value = 60
+            Assert.Equal(60, ShownFrame(form))
         End Using
     End Sub
 

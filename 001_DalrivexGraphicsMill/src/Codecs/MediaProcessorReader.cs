@@ -20,6 +20,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 		internal int m_intWidth;
 		internal int m_intHeight;
 		private double m_dblFrameRate;
+		private double m_dblStartTime;
 		private int m_intDuration;
 		private MediaProcessorMetadataDictionary m_pMetadata;
 
@@ -82,6 +83,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 				string[] rate = value.Split('/');
 				m_dblFrameRate = double.Parse(rate[0], CultureInfo.InvariantCulture) / double.Parse(rate[1], CultureInfo.InvariantCulture);
 			}
+			m_dblStartTime = probe.TryGetValue("start_time", out value) && value != "N/A" ? double.Parse(value, CultureInfo.InvariantCulture) : 0;
 			m_intDuration = probe.TryGetValue("duration", out value) && value != "N/A" ? (int)(double.Parse(value, CultureInfo.InvariantCulture) * 100) : 0;
 
 			m_pMetadata = new MediaProcessorMetadataDictionary();
@@ -112,7 +114,10 @@ namespace Dalrivex.GraphicsMill.Codecs
 
 		internal override void _LoadFrameBitmap(Frame frame, Bitmap bitmap, int thumbnailWidth, int thumbnailHeight)
 		{
-			bitmap._GdiBitmap = AviReader._DecodeFrame("-ss " + (frame._Index / m_dblFrameRate).ToString("0.000000", CultureInfo.InvariantCulture) + " -i \"" + m_strFileName + "\"");
+			// The frame's own timestamp (-seek_timestamp: not counted from the file's start), from the
+			// video stream's start, which may come after the sound's.
+			double time = m_dblStartTime + frame._Index / m_dblFrameRate;
+			bitmap._GdiBitmap = AviReader._DecodeFrame("-seek_timestamp 1 -ss " + time.ToString("0.000000", CultureInfo.InvariantCulture) + " -i \"" + m_strFileName + "\"");
 		}
 
 		/// <summary>
@@ -121,7 +126,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 		/// </summary>
 		internal static Dictionary<string, string> _Probe(string fileName)
 		{
-			ProcessStartInfo info = new ProcessStartInfo("ffprobe", "-v error -select_streams v:0 -count_packets -show_entries stream=width,height,r_frame_rate,nb_read_packets:format=format_name,format_long_name,duration:format_tags -of default=noprint_wrappers=1 \"" + fileName + "\"");
+			ProcessStartInfo info = new ProcessStartInfo("ffprobe", "-v error -select_streams v:0 -count_packets -show_entries stream=width,height,r_frame_rate,start_time,nb_read_packets:format=format_name,format_long_name,duration:format_tags -of default=noprint_wrappers=1 \"" + fileName + "\"");
 			info.UseShellExecute = false;
 			info.RedirectStandardOutput = true;
 			Dictionary<string, string> probe = new Dictionary<string, string>();
