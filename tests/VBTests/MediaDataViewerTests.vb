@@ -25,14 +25,15 @@ Public Class MediaDataViewerTests
         Return fileName
     End Function
 
-    ' ffmpeg's MP3 behind an ID3v2.3 tag written here: title "Song" and lyrics "Hello" at 500 ms,
-    ' "World" at 1500 ms.
+    ' ffmpeg's MP3 behind an ID3v2.3 tag written here: title "Song", a cover picture and lyrics
+    ' "Hello" at 500 ms, "World" at 1500 ms.
     Friend Shared Function MakeSongWithLyrics() As String
         Dim audio As String = IO.Path.Combine(Folder, Guid.NewGuid().ToString("N") & ".mp3")
         Run("ffmpeg", "-v error -f lavfi -i sine=duration=2 -id3v2_version 0 """ & audio & """")
         Dim latin As Text.Encoding = Text.Encoding.GetEncoding(28591)
         Dim frames As New List(Of Byte)
         For Each frame As KeyValuePair(Of String, Byte()) In {New KeyValuePair(Of String, Byte())("TIT2", latin.GetBytes(ChrW(0) & "Song")),
+                New KeyValuePair(Of String, Byte())("APIC", latin.GetBytes(ChrW(0) & "image/png" & ChrW(0) & ChrW(3) & ChrW(0)).Concat(IO.File.ReadAllBytes(SolidImageFile(16, 16, Color.Blue, ".png"))).ToArray()),
                 New KeyValuePair(Of String, Byte())("SYLT", latin.GetBytes(ChrW(0) & "eng" & ChrW(2) & ChrW(1) & ChrW(0) & "Hello" & ChrW(0) & ChrW(0) & ChrW(0) & ChrW(1) & ChrW(&HF4) & "World" & ChrW(0) & ChrW(0) & ChrW(0) & ChrW(5) & ChrW(&HDC)))}
             frames.AddRange(latin.GetBytes(frame.Key))
             frames.AddRange(BitConverter.GetBytes(frame.Value.Length).Reverse())
@@ -57,6 +58,24 @@ Public Class MediaDataViewerTests
 
     Private Shared Function Rows(ByVal form As Form, ByVal name As String) As String()
         Return CType(GetField(form, name), ListView).Items.Cast(Of ListViewItem)().Select(Function(row) row.Text & "=" & row.SubItems(1).Text).ToArray()
+    End Function
+
+    ' What the message box that shows while action runs says (the box is closed), or Nothing.
+    Private Shared Function MessageShownBy(ByVal action As Action) As String
+        Dim message As String = Nothing
+        Using timer As New Timer()
+            timer.Interval = 100
+            AddHandler timer.Tick, Sub(sender, e)
+                                       Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible)
+                                       If box IsNot Nothing Then
+                                           message = CStr(GetField(box, "msgbox_text"))
+                                           box.Close()
+                                       End If
+                                   End Sub
+            timer.Start()
+            action()
+        End Using
+        Return message
     End Function
 
     ' Form1 behind its licence check: the field initialisers and the constructor's indexer.
@@ -150,7 +169,8 @@ Public Class MediaDataViewerTests
             Assert.Equal("Format24bppRgb", TextOf(form, "_pixelFormatValueLabel"))
             Assert.Equal({"Artist=Ann", "Title=Sea"}, Rows(form, "_metaDataListView").Where(Function(row) Not row.StartsWith("Encoder=")).ToArray())
 
-            Open(form, "_autoMenuItem", MakeSongWithLyrics())
+            ' The cover is no video.
+            Assert.Null(MessageShownBy(Sub() Open(form, "_autoMenuItem", MakeSongWithLyrics())))
             Assert.Equal("Windows Media", TextOf(form, "_readerValueLabel"))
             Assert.Equal("0", TextOf(form, "_frameCountValueLabel"))
             Assert.Contains("Title=Song", Rows(form, "_metaDataListView"))
@@ -195,17 +215,9 @@ Public Class MediaDataViewerTests
             ' Cancel pressed in the progress dialog.
             Dim cancelled As String = IO.Path.Combine(Folder, Guid.NewGuid().ToString("N") & ".wmv")
             AddHandler CType(GetField(form, "_asfIndexer"), AsfIndexer).Progress, Sub(sender, e) Click(dialog, "_cancelButton")
-            Dim message As String = Nothing
-            WhenShown(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm"),
-                      Sub()
-                          Dim box As Form = Application.OpenForms.Cast(Of Form)().First(Function(f) f.GetType().Name = "MessageBoxForm")
-                          message = CStr(GetField(box, "msgbox_text"))
-                          box.Close()
-                      End Sub)
             AnswerFileDialog(CType(GetField(form, "_indexOpenFileDialog"), FileDialog), source)
             AnswerFileDialog(CType(GetField(form, "_indexSaveFileDialog"), FileDialog), cancelled)
-            Click(form, "_indexMenuItem")
-            Assert.Equal("The operation was cancelled.", message)
+            Assert.Equal("The operation was cancelled.", MessageShownBy(Sub() Click(form, "_indexMenuItem")))
             Assert.False(IO.File.Exists(cancelled))
         End Using
     End Sub

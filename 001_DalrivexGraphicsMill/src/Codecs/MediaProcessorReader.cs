@@ -122,11 +122,12 @@ namespace Dalrivex.GraphicsMill.Codecs
 
 		/// <summary>
 		/// What ffprobe tells of the file's format, tags ("TAG:title") and first video stream (its
-		/// packets counted); a file that ffprobe can't read throws MediaUnsupportedException.
+		/// packets counted; "V" leaves out attached pictures, such as an MP3's cover); a file that
+		/// ffprobe can't read throws MediaUnsupportedException.
 		/// </summary>
 		internal static Dictionary<string, string> _Probe(string fileName)
 		{
-			ProcessStartInfo info = new ProcessStartInfo("ffprobe", "-v error -select_streams v:0 -count_packets -show_entries stream=width,height,r_frame_rate,start_time,nb_read_packets:format=format_name,format_long_name,duration:format_tags -of default=noprint_wrappers=1 \"" + fileName + "\"");
+			ProcessStartInfo info = new ProcessStartInfo("ffprobe", "-v error -select_streams V:0 -count_packets -show_entries stream=width,height,r_frame_rate,start_time,nb_read_packets:format=format_name,format_long_name,duration:format_tags -of default=noprint_wrappers=1 \"" + fileName + "\"");
 			info.UseShellExecute = false;
 			info.RedirectStandardOutput = true;
 			Dictionary<string, string> probe = new Dictionary<string, string>();
