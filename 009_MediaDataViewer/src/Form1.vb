@@ -113,7 +113,7 @@ Partial Public Class Form1
             ' Integer.Parse throws on empty, non-numeric or overflowing text. Range checking is
             ' left to SwitchFrame.
             index = Integer.Parse(_currentFrameTextBox.Text)
-        Catch ex As Exception
+        Catch ex As System.Exception
             MessageBox.Show("Cannot parse entered index value.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return
         End Try
@@ -154,7 +154,7 @@ Partial Public Class Form1
             UpdateMetaInformation()
             _fileNameTextBox.Text = fileName
 
-        Catch ex As Exception
+        Catch ex As System.Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -353,7 +353,7 @@ Partial Public Class Form1
             End If
 
             _bitmapViewer.Bitmap = bitmap
-        Catch ex As Exception
+        Catch ex As System.Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End Try
@@ -554,7 +554,7 @@ Partial Public Class Form1
 	Private Sub IndexAsf(ByVal srcFile As String, ByVal destFile As String)
 		Try
 			_asfIndexer.Index(srcFile, destFile)
-		Catch ex As Exception
+		Catch ex As System.Exception
 			MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 		End Try
 	End Sub

@@ -225,7 +225,7 @@ Public Class Form1
             UpdateTimerWatermarkPreview()
 
             previewBitmapViewer.Bitmap = _previewImage
-        Catch ex As Exception
+        Catch ex As System.Exception
             If Not IsNothing(_previewImage) Then
                 _previewImage.Dispose()
                 _previewImage = Nothing
@@ -380,7 +380,7 @@ Public Class Form1
             ' The writer is closed before it is disposed.
             writer.Close()
             writer.Dispose()
-        Catch ex As Exception
+        Catch ex As System.Exception
             MessageBox.Show("Error. Cannot apply watermark." + ex.Message)
             Exit Sub
         Finally
@@ -485,7 +485,7 @@ Public Class Form1
         Try
             result.X = Integer.Parse(xTextBox.Text)
             result.Y = Integer.Parse(yTextBox.Text)
-        Catch ex As Exception
+        Catch ex As System.Exception
             Throw New ApplicationException("Cannot parse entered offset value.")
         End Try
         Return result

@@ -173,6 +173,14 @@ Public Class AviWatermarkTests
     End Sub
 
     <Fact>
+    Public Sub ApplyingWithNoWatermarkTickedAsksForOne()
+        Using form As Form1 = OpenForm(MakeAvi())
+            AnswerFileDialog(CType(GetField(form, "aviSaveFileDialog"), FileDialog), IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".avi"))
+            Assert.Equal("Error. Cannot apply watermark. Please select at least one watermark.", MessageShownBy(Sub() Click(form, "applyMenuItem")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AboutOpensTheAboutBoxAndExitCloses()
         Using form As Form1 = OpenForm(MakeAvi())
             AboutThenExit(form, "AboutToolStripMenuItem", "ExitToolStripMenuItem")

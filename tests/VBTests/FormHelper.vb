@@ -95,6 +95,24 @@ Friend Module FormHelper
         watcher.Start()
     End Sub
 
+    ' What the message box that shows while action runs says (the box is closed), or Nothing.
+    Function MessageShownBy(ByVal action As Action) As String
+        Dim message As String = Nothing
+        Using timer As New Timer()
+            timer.Interval = 100
+            AddHandler timer.Tick, Sub(sender, e)
+                                       Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible)
+                                       If box IsNot Nothing Then
+                                           message = CStr(GetField(box, "msgbox_text"))
+                                           box.Close()
+                                       End If
+                                   End Sub
+            timer.Start()
+            action()
+        End Using
+        Return message
+    End Function
+
     ' Runs the message loop until the condition holds (or ten seconds pass).
     Sub PumpUntil(ByVal condition As Func(Of Boolean))
         Dim deadline As DateTime = DateTime.Now.AddSeconds(10)

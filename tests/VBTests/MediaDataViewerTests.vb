@@ -60,24 +60,6 @@ Public Class MediaDataViewerTests
         Return CType(GetField(form, name), ListView).Items.Cast(Of ListViewItem)().Select(Function(row) row.Text & "=" & row.SubItems(1).Text).ToArray()
     End Function
 
-    ' What the message box that shows while action runs says (the box is closed), or Nothing.
-    Private Shared Function MessageShownBy(ByVal action As Action) As String
-        Dim message As String = Nothing
-        Using timer As New Timer()
-            timer.Interval = 100
-            AddHandler timer.Tick, Sub(sender, e)
-                                       Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible)
-                                       If box IsNot Nothing Then
-                                           message = CStr(GetField(box, "msgbox_text"))
-                                           box.Close()
-                                       End If
-                                   End Sub
-            timer.Start()
-            action()
-        End Using
-        Return message
-    End Function
-
     ' Form1 behind its licence check: the field initialisers and the constructor's indexer.
     Private Shared Function NewForm() As Form1
         Dim form As Form1 = CreateBehindLicenceCheck(Of Form1)(Sub(f)
@@ -143,6 +125,16 @@ Public Class MediaDataViewerTests
             Click(form, "_next1FrameButton")
             Assert.Equal(2, ShownFrame(form))
             Assert.Equal("2", TextOf(form, "_currentFrameTextBox"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AFrameNumberThatIsNoNumberIsRefusedWithAMessage()
+        Using form As Form1 = NewForm()
+            Open(form, "_autoMenuItem", MakeMovie(".mov"))
+            CType(GetField(form, "_currentFrameTextBox"), TextBox).Text = "abc"
+            Assert.Equal("Cannot parse entered index value.", MessageShownBy(Sub() Click(form, "_loadFrameButton")))
+            Assert.Equal(0, ShownFrame(form))
         End Using
     End Sub
 
