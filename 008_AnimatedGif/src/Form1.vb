@@ -202,7 +202,7 @@ Public Class Form1
             ' The copy becomes the open document, so a later Save writes to it.
             Me.OpenGif(fileName, False, False)
 
-        Catch ex As Exception
+        Catch ex As System.Exception
             MessageBox.Show(ex.Message, "Save Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub

@@ -126,7 +126,7 @@ Public Class Form1
             If _cleanFrameImage.PixelFormat <> PixelFormat.Format24bppRgb And _cleanFrameImage.PixelFormat <> PixelFormat.Format32bppArgb Then
                 _cleanFrameImage.ColorManagement.Convert(PixelFormat.Format24bppRgb)
             End If
-        Catch ex As Exception
+        Catch ex As System.Exception
             MessageBox.Show("Sample error. Cannot open specified AVI file.", "GraphicsMill", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 

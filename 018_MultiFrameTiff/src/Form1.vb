@@ -243,7 +243,7 @@ Public Class Form1
             Else
                 _thumbnailListViewSelectedFiles.Items(_thumbnailListViewSelectedFiles.Items.Count - 1).Selected = True
             End If
-        Catch e As Exception
+        Catch e As System.Exception
             ' Nothing to do
         End Try
 

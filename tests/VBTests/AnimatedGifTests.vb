@@ -134,6 +134,18 @@ Public Class AnimatedGifTests
     End Sub
 
     <Fact>
+    Public Sub SavingAsTheOpenFileShowsTheError()
+        Dim fileName As String = MakeGif()
+        Using form As Form1 = OpenForm(fileName)
+            ' The user chooses the open file and confirms overwriting it.
+            Dim dialog As SaveFileDialog = CType(GetField(form, "_saveFileDialog"), SaveFileDialog)
+            dialog.OverwritePrompt = False
+            AnswerFileDialog(dialog, fileName)
+            Assert.Equal("Sharing violation on path " & fileName, MessageShownBy(Sub() Click(form, "_saveAsMenuItem")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheShownFrameIsExportedAsARasterFile()
         Using form As Form1 = OpenForm(MakeGif())
             CType(GetField(form, "_thumbnailsListView"), ListView).Items(1).Selected = True

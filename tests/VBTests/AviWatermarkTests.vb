@@ -173,10 +173,17 @@ Public Class AviWatermarkTests
     End Sub
 
     <Fact>
-    Public Sub ApplyingWithNoWatermarkTickedAsksForOne()
+    Public Sub ApplyingWithNoWatermarkAndOpeningAnAviWithoutVideoShowTheirMessages()
         Using form As Form1 = OpenForm(MakeAvi())
             AnswerFileDialog(CType(GetField(form, "aviSaveFileDialog"), FileDialog), IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".avi"))
             Assert.Equal("Error. Cannot apply watermark. Please select at least one watermark.", MessageShownBy(Sub() Click(form, "applyMenuItem")))
+
+            Dim sound As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".avi")
+            Dim info As New ProcessStartInfo("ffmpeg", "-v error -f lavfi -i sine=duration=1 -c:a pcm_s16le """ & sound & """")
+            info.UseShellExecute = False
+            Process.Start(info).WaitForExit()
+            AnswerFileDialog(CType(GetField(form, "aviOpenFileDialog"), FileDialog), sound)
+            Assert.Equal("Sample error. Cannot open specified AVI file.", MessageShownBy(Sub() Click(form, "OpenToolStripMenuItem")))
         End Using
     End Sub
 

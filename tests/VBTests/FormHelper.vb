@@ -95,7 +95,7 @@ Friend Module FormHelper
         watcher.Start()
     End Sub
 
-    ' What the message box that shows while action runs says (the box is closed), or Nothing.
+    ' What the first message box that shows while action runs says (each box is closed), or Nothing.
     Function MessageShownBy(ByVal action As Action) As String
         Dim message As String = Nothing
         Using timer As New Timer()
@@ -103,7 +103,7 @@ Friend Module FormHelper
             AddHandler timer.Tick, Sub(sender, e)
                                        Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible)
                                        If box IsNot Nothing Then
-                                           message = CStr(GetField(box, "msgbox_text"))
+                                           message = If(message, CStr(GetField(box, "msgbox_text")))
                                            box.Close()
                                        End If
                                    End Sub

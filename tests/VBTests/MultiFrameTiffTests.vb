@@ -82,6 +82,11 @@ Public Class MultiFrameTiffTests
             List(form, "_thumbnailListViewSelectedFiles").Items(1).Selected = True
             Click(form, "_buttonRemove")
             Assert.Equal("ac", Names(List(form, "_thumbnailListViewSelectedFiles")))
+            For Each remaining As Integer In {1, 0}
+                List(form, "_thumbnailListViewSelectedFiles").Items(remaining).Selected = True
+                Click(form, "_buttonRemove")
+            Next
+            Assert.Equal("", Names(List(form, "_thumbnailListViewSelectedFiles")))
         End Using
     End Sub
 
