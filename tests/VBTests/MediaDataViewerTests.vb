@@ -108,6 +108,9 @@ Public Class MediaDataViewerTests
             CType(GetField(form, "_currentFrameTextBox"), TextBox).Text = "15"
             Click(form, "_loadFrameButton")
             Assert.Equal(15, ShownFrame(form))
+            CType(GetField(form, "_currentFrameTextBox"), TextBox).Text = "abc"
+            Assert.Equal("Cannot parse entered index value.", MessageShownBy(Sub() Click(form, "_loadFrameButton")))
+            Assert.Equal(15, ShownFrame(form))
             For Each stepping As KeyValuePair(Of String, Integer) In {New KeyValuePair(Of String, Integer)("_next10SecButton", 115),
                     New KeyValuePair(Of String, Integer)("_prev1FrameButton", 114), New KeyValuePair(Of String, Integer)("_prev10FramesButton", 104),
                     New KeyValuePair(Of String, Integer)("_prev10SecButton", 4), New KeyValuePair(Of String, Integer)("_next1FrameButton", 5),
@@ -125,16 +128,6 @@ Public Class MediaDataViewerTests
             Click(form, "_next1FrameButton")
             Assert.Equal(2, ShownFrame(form))
             Assert.Equal("2", TextOf(form, "_currentFrameTextBox"))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub AFrameNumberThatIsNoNumberIsRefusedWithAMessage()
-        Using form As Form1 = NewForm()
-            Open(form, "_autoMenuItem", MakeMovie(".mov"))
-            CType(GetField(form, "_currentFrameTextBox"), TextBox).Text = "abc"
-            Assert.Equal("Cannot parse entered index value.", MessageShownBy(Sub() Click(form, "_loadFrameButton")))
-            Assert.Equal(0, ShownFrame(form))
         End Using
     End Sub
 
