@@ -7,10 +7,8 @@ Public Class AviViewerTests
     ' a 440 Hz tone (8 kHz, 16-bit mono PCM). Frame n is coloured red (n Mod 32) * 8, green (n \ 32) * 8.
     Friend Shared Function MakeAvi(Optional ByVal codec As String = "mpeg4 -q:v 2 -g 25") As String
         Dim fileName As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".avi")
-        Dim info As New ProcessStartInfo("ffmpeg", "-v error -f lavfi -i ""color=c=black:s=64x48:r=10:d=12,geq=r='mod(N,32)*8':g='floor(N/32)*8':b=128"" " &
+        Run("ffmpeg", "-v error -f lavfi -i ""color=c=black:s=64x48:r=10:d=12,geq=r='mod(N,32)*8':g='floor(N/32)*8':b=128"" " &
             "-f lavfi -i ""sine=frequency=440:sample_rate=8000:duration=12"" -c:v " & codec & " -c:a pcm_s16le """ & fileName & """")
-        info.UseShellExecute = False
-        Process.Start(info).WaitForExit()
         Return fileName
     End Function
 

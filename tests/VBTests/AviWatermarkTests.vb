@@ -7,10 +7,8 @@ Public Class AviWatermarkTests
     ' Frame n is coloured red n * 8, green and blue 255.
     Private Shared Function MakeAvi() As String
         Dim fileName As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".avi")
-        Dim info As New ProcessStartInfo("ffmpeg", "-v error -f lavfi -i ""color=c=white:s=160x120:r=10:d=2,geq=r='N*8':g=255:b=255"" " &
+        Run("ffmpeg", "-v error -f lavfi -i ""color=c=white:s=160x120:r=10:d=2,geq=r='N*8':g=255:b=255"" " &
             "-f lavfi -i ""sine=frequency=440:sample_rate=8000:duration=2"" -c:v ffv1 -c:a pcm_s16le """ & fileName & """")
-        info.UseShellExecute = False
-        Process.Start(info).WaitForExit()
         Return fileName
     End Function
 
@@ -179,9 +177,7 @@ Public Class AviWatermarkTests
             Assert.Equal("Error. Cannot apply watermark. Please select at least one watermark.", MessageShownBy(Sub() Click(form, "applyMenuItem")))
 
             Dim sound As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".avi")
-            Dim info As New ProcessStartInfo("ffmpeg", "-v error -f lavfi -i sine=duration=1 -c:a pcm_s16le """ & sound & """")
-            info.UseShellExecute = False
-            Process.Start(info).WaitForExit()
+            Run("ffmpeg", "-v error -f lavfi -i sine=duration=1 -c:a pcm_s16le """ & sound & """")
             AnswerFileDialog(CType(GetField(form, "aviOpenFileDialog"), FileDialog), sound)
             Assert.Equal("Sample error. Cannot open specified AVI file.", MessageShownBy(Sub() Click(form, "OpenToolStripMenuItem")))
         End Using

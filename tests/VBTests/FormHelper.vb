@@ -123,6 +123,17 @@ Friend Module FormHelper
         Assert.True(condition())
     End Sub
 
+    ' Runs a command-line program: what it printed, or Nothing when it failed.
+    Function Run(ByVal program As String, ByVal arguments As String) As String
+        Dim info As New ProcessStartInfo(program, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Using process As Process = Diagnostics.Process.Start(info)
+            process.BeginErrorReadLine()
+            Dim output As String = process.StandardOutput.ReadToEnd()
+            process.WaitForExit()
+            Return If(process.ExitCode = 0, output, Nothing)
+        End Using
+    End Function
+
     ' A picture of one colour, saved where the test can load it.
     Function SolidImageFile(ByVal width As Integer, ByVal height As Integer, ByVal color As Color, ByVal extension As String) As String
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & extension)

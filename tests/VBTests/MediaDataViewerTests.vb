@@ -6,15 +6,6 @@ Public Class MediaDataViewerTests
 
     Private Shared ReadOnly Folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "MediaDataViewerTests")).FullName
 
-    Private Shared Function Run(ByVal program As String, ByVal arguments As String) As Integer
-        Dim info As New ProcessStartInfo(program, arguments)
-        info.UseShellExecute = False
-        Using process As Process = Diagnostics.Process.Start(info)
-            process.WaitForExit()
-            Return process.ExitCode
-        End Using
-    End Function
-
     ' A 12 s movie (64x48 at 10 fps or the rate given, titled "Sea" by "Ann", with a tone if asked):
     ' frame n is coloured red (n Mod 32) * 8, green (n \ 32) * 8. ".mov" is QuickTime (MPEG-4 video),
     ' ".wmv" Windows Media.

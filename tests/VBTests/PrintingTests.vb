@@ -68,18 +68,6 @@ Public Class PrintingTests
         CType(GetField(form, "printModeComboBox"), ComboBox).SelectedIndex = mode
     End Sub
 
-    Private Shared Function Run(ByVal tool As String, ByVal arguments As String) As String
-        Dim info As New ProcessStartInfo(tool, arguments)
-        info.UseShellExecute = False
-        info.RedirectStandardOutput = True
-        info.RedirectStandardError = True
-        Using process As Process = Process.Start(info)
-            Dim output As String = process.StandardOutput.ReadToEnd()
-            process.WaitForExit()
-            Return output
-        End Using
-    End Function
-
     ' Clicks Print and returns the PDF that the CUPS PDF printer writes into ~/PDF for the job.
     Private Shared Function PrintToPdf(ByVal form As Printing.Form1) As String
         Dim folder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
@@ -90,7 +78,7 @@ Public Class PrintingTests
         Do
             Threading.Thread.Sleep(250)
             For Each file As String In IO.Directory.GetFiles(folder, "*.pdf")
-                If Not before.Contains(file) AndAlso Run("pdfinfo", """" & file & """").Contains("Pages:") Then Return file
+                If Not before.Contains(file) AndAlso Run("pdfinfo", """" & file & """") IsNot Nothing Then Return file
             Next
         Loop Until DateTime.Now > deadline
         Throw New TimeoutException("No PDF came out of the printer.")

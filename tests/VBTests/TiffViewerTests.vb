@@ -74,15 +74,6 @@ Public Class TiffViewerTests
         Return If(color.B > color.R AndAlso color.B > color.G, "B", "-")
     End Function
 
-    Private Shared Function Run(ByVal program As String, ByVal arguments As String) As String
-        Dim start As New ProcessStartInfo(program, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using process As Process = Diagnostics.Process.Start(start)
-            Dim output As String = process.StandardOutput.ReadToEnd()
-            process.WaitForExit()
-            Return If(process.ExitCode = 0, output, Nothing)
-        End Using
-    End Function
-
     ' The number of the last job of the CUPS PDF printer (Mono names every job "Untitled").
     Private Shared Function LastPrintJob() As Integer
         Return Text.RegularExpressions.Regex.Matches(Run("lpstat", "-W all -o PDF"), "^PDF-(\d+)", Text.RegularExpressions.RegexOptions.Multiline).Cast(Of Text.RegularExpressions.Match)().Select(Function(m) CInt(m.Groups(1).Value)).DefaultIfEmpty(0).Max()

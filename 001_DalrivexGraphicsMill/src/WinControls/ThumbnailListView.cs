@@ -213,15 +213,8 @@ namespace Dalrivex.GraphicsMill.WinControls
 				DoDragDrop(SelectedIndices, DragDropEffects.Move);
 		}
 
-		protected override void OnDragEnter(DragEventArgs e)
-		{
-			base.OnDragEnter(e);
-			if (m_bUseDragToMove && e.Data.GetDataPresent(typeof(int[])))
-				e.Effect = DragDropEffects.Move;
-		}
-
 		/// <summary>
-		/// The insertion mark shows where the dragged items would go.
+		/// The dragged items are moved; the insertion mark shows where they would go.
 		/// </summary>
 		protected override void OnDragOver(DragEventArgs e)
 		{
