@@ -72,17 +72,27 @@ Public Class MainTests
     End Sub
 
     <Fact>
-    Public Sub WaddleSwaysTheStripes()
-        Using form As MainForm = OpenForm()
-            RunEffect(Of WaddlePropertyPage)(form, "MenuItemWaddle", Sub(page)
-                                                                         Slider(page, "TrackBarTextRadius").Value = 20
-                                                                         CType(GetField(page, "DirectionSelector1"), DirectionSelector).Direction = Direction.UpRight
-                                                                     End Sub)
-            ' Column 2 was all red; swayed along the up-right diagonal it shows blue at row 6 and red
-            ' at row 16 (along the up-left one, red and blue).
-            Assert.Equal(Blue.ToArgb(), PixelOf(Shown(form), 2, 6).ToArgb())
-            Assert.Equal(Red.ToArgb(), PixelOf(Shown(form), 2, 16).ToArgb())
-        End Using
+    Public Sub WaddleSwaysTheStripesTheWayEachArrowPoints()
+        Dim pictures As New List(Of String)
+        For Each arrow As Direction In {Direction.UpLeft, Direction.UpRight, Direction.DownLeft, Direction.DownRight}
+            Using form As MainForm = OpenForm()
+                RunEffect(Of WaddlePropertyPage)(form, "MenuItemWaddle", Sub(page)
+                                                                             Slider(page, "TrackBarTextRadius").Value = 20
+                                                                             CType(GetField(page, "DirectionSelector1"), DirectionSelector).Direction = arrow
+                                                                         End Sub)
+                If arrow = Direction.UpRight Then
+                    ' Column 2 was all red; swayed along the up-right diagonal it shows blue at row 6 and
+                    ' red at row 16.
+                    Assert.Equal(Blue.ToArgb(), PixelOf(Shown(form), 2, 6).ToArgb())
+                    Assert.Equal(Red.ToArgb(), PixelOf(Shown(form), 2, 16).ToArgb())
+                End If
+                Using copy As System.Drawing.Bitmap = Shown(form).ToGdiplusBitmap()
+                    pictures.Add(String.Join(",", Enumerable.Range(0, 40).Select(Function(y) copy.GetPixel(30, y).ToArgb())))
+                End Using
+            End Using
+        Next
+        ' Each arrow its own picture: opposite arrows sway the stripes opposite ways.
+        Assert.Equal(4, pictures.Distinct().Count())
     End Sub
 
     <Fact>

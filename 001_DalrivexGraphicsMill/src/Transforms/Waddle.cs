@@ -24,7 +24,8 @@ namespace Dalrivex.GraphicsMill.Transforms
 			double dy = (m_enuDirection == Direction.UpLeft || m_enuDirection == Direction.UpRight ? -1 : 1) * Math.Sqrt(0.5);
 			return Remap(source, source.Width, source.Height, delegate(int x, int y)
 			{
-				double shift = m_fltRadius * Math.Sin((x * dy - y * dx) / m_fltRadius);
+				// The lines are counted the same way for opposite arrows, so the sway runs the way the arrow points.
+				double shift = m_fltRadius * Math.Sin((x * dy - y * dx) * Math.Sign(dx) / m_fltRadius);
 				return new System.Drawing.PointF((float)(x - shift * dx), (float)(y - shift * dy));
 			}, InterpolationMode.Medium, null, progress);
 		}
