@@ -196,7 +196,9 @@ Public Class Form1
             ' The temp file holds unsaved changes, so it is copied in preference to the original.
             If Not IsNothing(Me._tempFileName) Then
                 IO.File.Copy(Me._tempFileName, fileName, True)
-            Else
+            ElseIf IO.Path.GetFullPath(Me._originalFileName) <> IO.Path.GetFullPath(fileName) Then
+                ' Copied onto itself, the open file would be emptied (Mono's File.Copy truncates the
+                ' target before it fails); it already holds the document.
                 IO.File.Copy(Me._originalFileName, fileName, True)
             End If
             ' The copy becomes the open document, so a later Save writes to it.

@@ -134,14 +134,18 @@ Public Class AnimatedGifTests
     End Sub
 
     <Fact>
-    Public Sub SavingAsTheOpenFileShowsTheError()
+    Public Sub SavingAsTheOpenFileKeepsItAndTheProgramWorking()
         Dim fileName As String = MakeGif()
+        Dim before() As Byte = IO.File.ReadAllBytes(fileName)
         Using form As Form1 = OpenForm(fileName)
             ' The user chooses the open file and confirms overwriting it.
             Dim dialog As SaveFileDialog = CType(GetField(form, "_saveFileDialog"), SaveFileDialog)
             dialog.OverwritePrompt = False
             AnswerFileDialog(dialog, fileName)
-            Assert.Equal("Sharing violation on path " & fileName, MessageShownBy(Sub() Click(form, "_saveAsMenuItem")))
+            Assert.Null(MessageShownBy(Sub() Click(form, "_saveAsMenuItem")))
+            Assert.Equal(before, IO.File.ReadAllBytes(fileName))
+            CType(GetField(form, "_thumbnailsListView"), ListView).Items(2).Selected = True
+            Assert.Equal(40, Shown(form).Width)
         End Using
     End Sub
 
