@@ -2,6 +2,7 @@ using System;
 using System.Drawing;
 using System.Globalization;
 using System.IO;
+using System.Linq;
 using System.Text;
 
 namespace CSharpTests
@@ -54,6 +55,16 @@ namespace CSharpTests
 		/// </summary>
 		public static string Write(int width, int height, params PsdTestLayer[] layers)
 		{
+			return Write(width, height, false, layers);
+		}
+
+		/// <summary>
+		/// With cmyk, a CMYK file whose colours are the inks 255 - R, 255 - G, 255 - B and no
+		/// black (PSD keeps 255 - ink: the bytes R, G, B, 255).
+		/// </summary>
+		public static string Write(int width, int height, bool cmyk, params PsdTestLayer[] layers)
+		{
+			int channelCount = cmyk ? 4 : 3;
 			MemoryStream info = new MemoryStream();
 			MemoryStream channels = new MemoryStream();
 			Int16(info, layers.Length);
@@ -62,8 +73,8 @@ namespace CSharpTests
 				Rectangle r = layer.Bounds;
 				foreach (int value in new int[] { r.Top, r.Left, r.Bottom, r.Right })
 					Int32(info, value);
-				Int16(info, 4);
-				foreach (int id in new int[] { -1, 0, 1, 2 })
+				Int16(info, channelCount + 1);
+				for (int id = -1; id < channelCount; id++)
 				{
 					Int16(info, id);
 					Int32(info, 2 + r.Width * r.Height);
@@ -78,7 +89,7 @@ namespace CSharpTests
 				Int32(info, 0);
 				Bytes(info, name);
 				Bytes(info, layer.Extra);
-				foreach (byte value in new byte[] { layer.Color.A, layer.Color.R, layer.Color.G, layer.Color.B })
+				foreach (byte value in new byte[] { layer.Color.A, layer.Color.R, layer.Color.G, layer.Color.B, 255 }.Take(channelCount + 1))
 				{
 					Int16(channels, 0);
 					for (int i = 0; i < r.Width * r.Height; i++)
@@ -93,11 +104,11 @@ namespace CSharpTests
 			Bytes(file, s_pLatin1.GetBytes("8BPS"));
 			Int16(file, 1);
 			Bytes(file, new byte[6]);
-			Int16(file, 3);
+			Int16(file, channelCount);
 			Int32(file, height);
 			Int32(file, width);
 			Int16(file, 8);
-			Int16(file, 3);
+			Int16(file, cmyk ? 4 : 3);
 			Int32(file, 0);
 			// Image resources: ResolutionInfo, 72 DPI.
 			Int32(file, 28);
@@ -115,7 +126,7 @@ namespace CSharpTests
 			Bytes(file, info.ToArray());
 			Int32(file, 0);
 			Int16(file, 0);
-			for (int channel = 0; channel < 3; channel++)
+			for (int channel = 0; channel < channelCount; channel++)
 				for (int y = 0; y < height; y++)
 					for (int x = 0; x < width; x++)
 					{
@@ -123,7 +134,7 @@ namespace CSharpTests
 						foreach (PsdTestLayer layer in layers)
 							if (!layer.Hidden && layer.Bounds.Contains(x, y))
 								color = layer.Color;
-						file.WriteByte(channel == 0 ? color.R : channel == 1 ? color.G : color.B);
+						file.WriteByte(channel == 0 ? color.R : channel == 1 ? color.G : channel == 2 ? color.B : (byte)255);
 					}
 
 			string path = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + ".psd");

@@ -7,10 +7,14 @@ Public Class AdvancedPsdViewerTests
     ' Form1 behind its licence check, with the sample PSD (PsdTestFile.Sample) opened through
     ' File > Open.
     Private Shared Function OpenSample(ByRef path As String) As Form1
+        path = PsdTestFile.Sample()
+        Return Open(path)
+    End Function
+
+    Private Shared Function Open(ByVal path As String) As Form1
         Dim form As Form1 = CreateBehindLicenceCheck(Of Form1)()
         CallMethod(form, "InitializeSample")
         form.Show()
-        path = PsdTestFile.Sample()
         AnswerFileDialog(CType(GetField(form, "openFileDialog"), FileDialog), path)
         Click(form, "OpenToolStripMenuItem")
         Return form
@@ -47,6 +51,22 @@ Public Class AdvancedPsdViewerTests
             Dim layers As TreeNode = document.Nodes(6)
             Assert.Equal(New String() {"1: Background", "2: Square", "3: Title", "4: </Layer group>"}, Texts(layers))
             Assert.Equal(New String() {"Layer left-top coordinates: (5, 5)", "Layer width: 10", "Layer height: 10", "Layer visible: False", "Layer type: Raster"}, Texts(layers.Nodes(1)))
+        End Using
+    End Sub
+
+    ' A CMYK file's layers get thumbnails in the colours that the viewer shows (the plain CMYK
+    ' to RGB conversion), a half-transparent layer laid over white.
+    <Fact>
+    Public Sub ACmykPsdsThumbnailsShowTheColoursOfTheViewer()
+        Dim background As New PsdTestLayer("Background", New Rectangle(0, 0, 80, 60), Color.Blue)
+        Dim glass As New PsdTestLayer("Glass", New Rectangle(0, 0, 80, 60), Color.FromArgb(128, Color.Red))
+        Using form As Form1 = Open(PsdTestFile.Write(80, 60, True, background, glass))
+            Dim images As ImageList = Thumbnails(form).LargeImageList
+            Thumbnails(form).Items(1).Selected = True
+            Dim shown As System.Drawing.Bitmap = CType(Viewer(form).GetType().GetProperty("DisplayBitmap", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Viewer(form)), System.Drawing.Bitmap)
+            Assert.Equal(Color.Blue.ToArgb(), shown.GetPixel(5, 5).ToArgb())
+            Assert.Equal(Color.Blue.ToArgb(), CType(images.Images(1), System.Drawing.Bitmap).GetPixel(45, 45).ToArgb())
+            Assert.Equal(Color.FromArgb(255, 127, 127).ToArgb(), CType(images.Images(2), System.Drawing.Bitmap).GetPixel(45, 45).ToArgb())
         End Using
     End Sub
 

@@ -89,7 +89,16 @@ namespace Dalrivex.GraphicsMill.Codecs
 					m_pImages = new ImageMagick.MagickImageCollection(m_pFile.Data, new ImageMagick.MagickReadSettings { Format = ImageMagick.MagickFormat.Psd });
 				}
 				ImageMagick.MagickImage image = (ImageMagick.MagickImage)m_pImages[layer.ImageIndex];
-				bitmap.SetPixels(image, image.ColorSpace == ImageMagick.ColorSpace.CMYK ? ColorSpace.Cmyk : ColorSpace.Rgb, true);
+				// A thumbnail is RGB, as resizing and drawing take RGB: CMYK inks are converted as
+				// the viewer converts them (without colour management), and the alpha is kept.
+				if (image.ColorSpace == ImageMagick.ColorSpace.CMYK && thumbnailWidth > 0)
+					using (ImageMagick.MagickImage rgb = (ImageMagick.MagickImage)image.Clone())
+					{
+						rgb.ColorSpace = ImageMagick.ColorSpace.sRGB;
+						bitmap.SetPixels(rgb, ColorSpace.Rgb, true);
+					}
+				else
+					bitmap.SetPixels(image, image.ColorSpace == ImageMagick.ColorSpace.CMYK ? ColorSpace.Cmyk : ColorSpace.Rgb, true);
 				if (m_pFile.HorizontalResolution > 0 && m_pFile.VerticalResolution > 0)
 					bitmap._GdiBitmap.SetResolution(m_pFile.HorizontalResolution, m_pFile.VerticalResolution);
 				ImageMagick.IColorProfile profile = image.GetColorProfile();
