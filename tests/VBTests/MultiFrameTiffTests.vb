@@ -60,6 +60,29 @@ Public Class MultiFrameTiffTests
         End Using
     End Sub
 
+    ' A CMYK JPEG's thumbnail has the colours that the library reads, as the page preview shows
+    ' them (libgdiplus swaps its red and blue).
+    <Fact>
+    Public Sub ACmykJpegsThumbnailHasTheColoursOfThePreview()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Dim fileName As String = IO.Path.Combine(folder, "cmyk.jpg")
+        ' As in the program, whose form comes first: GDI+ reads its fonts and the library loads
+        ' ImageMagick's native library before ImageMagick starts.
+        Dim font As Font = Control.DefaultFont
+        Dim preview As New Dalrivex.GraphicsMill.Bitmap()
+        Using image As New ImageMagick.MagickImage(New ImageMagick.MagickColor(5, 42, 184), 40, 20)
+            image.ColorSpace = ImageMagick.ColorSpace.CMYK
+            image.Write(fileName, ImageMagick.MagickFormat.Jpeg)
+        End Using
+        preview.Load(fileName)
+        preview.ColorManagement.ConvertToContinuous(Dalrivex.GraphicsMill.ColorSpace.Rgb)
+        Using form As Form1 = OpenForm(folder)
+            Dim thumbnail As System.Drawing.Bitmap = CType(List(form, "_thumbnailListViewFiles").LargeImageList.Images(0), System.Drawing.Bitmap)
+            Assert.Equal(PixelOf(preview, 20, 10).ToArgb(), thumbnail.GetPixel(50, 50).ToArgb())
+        End Using
+    End Sub
+
     <Fact>
     Public Sub PagesAreAddedByButtonMenuAndDrag()
         Using form As Form1 = OpenForm(PictureFolder())

@@ -310,7 +310,16 @@ namespace Dalrivex.GraphicsMill.WinControls
 			try
 			{
 				if (System.IO.File.Exists(path))
-					return Bitmap.LoadGdiBitmap(new System.IO.MemoryStream(System.IO.File.ReadAllBytes(path)));
+				{
+					// Read as the library's ImageReader reads (GDI+ misreads a CMYK file's inks),
+					// a CMYK picture converted as the viewer converts it.
+					byte[] data = System.IO.File.ReadAllBytes(path);
+					using (Bitmap bitmap = new Bitmap(Bitmap.LoadGdiBitmap(new System.IO.MemoryStream(data))))
+					{
+						bitmap.LoadColorSpace(data);
+						return bitmap.IsCmyk ? bitmap.ToRgbGdiBitmap(false) : Bitmap.CloneGdiBitmap(bitmap._GdiBitmap);
+					}
+				}
 			}
 			catch (System.Exception)
 			{
