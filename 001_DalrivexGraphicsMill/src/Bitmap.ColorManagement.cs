@@ -102,7 +102,8 @@ namespace Dalrivex.GraphicsMill
 
 		/// <summary>
 		/// A copy of the pixels for ImageMagick, in the bitmap's colour space; with the colour
-		/// profile if withProfile (GDI+ writes neither CMYK nor profiles).
+		/// profile and what else a file takes (SetFileSettings) if withProfile (GDI+ writes neither
+		/// CMYK nor profiles).
 		/// </summary>
 		internal ImageMagick.MagickImage ToMagickImage(bool withProfile)
 		{
@@ -115,9 +116,19 @@ namespace Dalrivex.GraphicsMill
 			CopyRows(format, pixels, mapping.Length, false);
 			ImageMagick.MagickImage image = new ImageMagick.MagickImage();
 			image.ReadPixels(pixels, new ImageMagick.PixelReadSettings((uint)Width, (uint)Height, ImageMagick.StorageType.Char, mapping));
-			if (withProfile && m_pColorProfile != null)
-				image.SetProfile(m_pColorProfile.MagickProfile);
+			if (withProfile)
+				SetFileSettings(image);
 			return image;
+		}
+
+		/// <summary>
+		/// What an image to be written takes from the bitmap: its resolution and its colour profile.
+		/// </summary>
+		internal void SetFileSettings(ImageMagick.MagickImage image)
+		{
+			image.Density = new ImageMagick.Density(HorizontalResolution, VerticalResolution, ImageMagick.DensityUnit.PixelsPerInch);
+			if (m_pColorProfile != null)
+				image.SetProfile(m_pColorProfile.MagickProfile);
 		}
 
 		/// <summary>

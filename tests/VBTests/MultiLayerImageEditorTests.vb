@@ -178,21 +178,26 @@ Public Class MultiLayerImageEditorTests
 
     <Fact>
     Public Sub RenderSavesTheLayersAtTheChosenResolution()
-        Dim fileName As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
         Using form As MainForm = OpenEditor()
             DrawRectangle(form, Color.Lime, 10, 10, 50, 50)
-            AnswerDialog(Of RenderForm)(Sub(dialog)
-                                            CType(GetField(dialog, "_widthTextBox"), TextBox).Text = "192"
-                                            AnswerFileDialog(CType(GetField(form, "_saveFileDialog"), FileDialog), fileName)
-                                        End Sub)
-            Command(form, "_renderMenuItem")
-        End Using
-        Using saved As New System.Drawing.Bitmap(fileName)
-            Assert.Equal(192, saved.HorizontalResolution, 0)
-            Assert.Equal(192, saved.VerticalResolution, 0)
-            Assert.Equal(New Size(800, 600), saved.Size)
-            Assert.Equal(Color.Lime.ToArgb(), saved.GetPixel(60, 60).ToArgb())
-            Assert.Equal(Color.White.ToArgb(), saved.GetPixel(150, 150).ToArgb())
+            For Each extension As String In {".png", ".jpg", ".tif", ".bmp"}
+                Dim fileName As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & extension)
+                AnswerDialog(Of RenderForm)(Sub(dialog)
+                                                CType(GetField(dialog, "_widthTextBox"), TextBox).Text = "192"
+                                                AnswerFileDialog(CType(GetField(form, "_saveFileDialog"), FileDialog), fileName)
+                                            End Sub)
+                Command(form, "_renderMenuItem")
+                ' Each file's header says the resolution (libgdiplus reads none from a BMP: ImageMagick reads it).
+                Using saved As New ImageMagick.MagickImage(fileName)
+                    Dim density As ImageMagick.Density = saved.Density.ChangeUnits(ImageMagick.DensityUnit.PixelsPerInch)
+                    Assert.Equal("192 x 192" & extension, Math.Round(density.X) & " x " & Math.Round(density.Y) & extension)
+                End Using
+                Using saved As New System.Drawing.Bitmap(fileName)
+                    Assert.Equal(New Size(800, 600), saved.Size)
+                    Dim lime As Color = saved.GetPixel(60, 60), white As Color = saved.GetPixel(150, 150)
+                    Assert.True(lime.R < 8 AndAlso lime.G > 247 AndAlso lime.B < 8 AndAlso white.R > 247 AndAlso white.B > 247, lime.ToString() & white.ToString())
+                End Using
+            Next
         End Using
     End Sub
 

@@ -53,6 +53,13 @@ namespace Dalrivex.GraphicsMill.Codecs
 						image.Write(encoded, (ImageMagick.MagickFormat)Enum.Parse(typeof(ImageMagick.MagickFormat), _Info.Name, true));
 				else
 					bitmap._GdiBitmap.Save(encoded, ImageFormatOf(MediaFormat));
+				if (MediaFormat == Codecs.MediaFormat.Bmp)
+				{
+					// libgdiplus writes 96 dpi: the header's pixels per metre (at 38 and 42) take the bitmap's.
+					encoded.Position = 38;
+					encoded.Write(BitConverter.GetBytes((int)Math.Round(bitmap.HorizontalResolution / 0.0254)), 0, 4);
+					encoded.Write(BitConverter.GetBytes((int)Math.Round(bitmap.VerticalResolution / 0.0254)), 0, 4);
+				}
 				if (MediaFormat != Codecs.MediaFormat.Png)
 				{
 					encoded.WriteTo(m_pStream);
@@ -62,9 +69,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 				// sRGB profile too, not as an sRGB chunk).
 				using (ImageMagick.MagickImage image = new ImageMagick.MagickImage(encoded.ToArray()))
 				{
-					image.Density = new ImageMagick.Density(bitmap._GdiBitmap.HorizontalResolution, bitmap._GdiBitmap.VerticalResolution, ImageMagick.DensityUnit.PixelsPerInch);
-					if (bitmap.ColorProfile != null)
-						image.SetProfile(bitmap.ColorProfile.MagickProfile);
+					bitmap.SetFileSettings(image);
 					image.Settings.SetDefine(ImageMagick.MagickFormat.Png, "preserve-iCCP", "true");
 					image.Write(m_pStream, ImageMagick.MagickFormat.Png);
 				}

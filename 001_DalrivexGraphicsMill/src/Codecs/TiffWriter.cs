@@ -82,8 +82,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 				page.ColorType = ColorType.Bilevel;
 			else if (bitmap.PixelFormat == PixelFormat.Format8bppGrayScale)
 				page.ColorType = ColorType.Grayscale;
-			if (bitmap.ColorProfile != null)
-				page.SetProfile(bitmap.ColorProfile.MagickProfile);
+			bitmap.SetFileSettings(page);
 			page.SetCompression(ToCompressionMethod(compression));
 			m_pPages.Add(page);
 		}
