@@ -122,11 +122,18 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
-		/// What an image to be written takes from the bitmap: its resolution and its colour profile.
+		/// What an image to be written takes from the bitmap: its resolution, its colour profile and,
+		/// for RGB pixels, an RGB colour type (ImageMagick writes grey-looking pixels as grey, which
+		/// an RGB profile doesn't fit).
 		/// </summary>
 		internal void SetFileSettings(ImageMagick.MagickImage image)
 		{
 			image.Density = new ImageMagick.Density(HorizontalResolution, VerticalResolution, ImageMagick.DensityUnit.PixelsPerInch);
+			if (ColorSpace == ColorSpace.Rgb && !IsIndexed)
+			{
+				image.Settings.ColorType = image.HasAlpha ? ImageMagick.ColorType.TrueColorAlpha : ImageMagick.ColorType.TrueColor;
+				image.Settings.SetDefine(ImageMagick.MagickFormat.Png, "color-type", image.HasAlpha && !image.IsOpaque ? "6" : "2");
+			}
 			if (m_pColorProfile != null)
 				image.SetProfile(m_pColorProfile.MagickProfile);
 		}

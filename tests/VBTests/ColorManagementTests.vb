@@ -127,7 +127,7 @@ Public Class ColorManagementTests
     Public Sub SaveWritesTheConvertedImageOnceThereIsOne()
         Using form As FormMain = NewForm()
             Assert.False(CType(GetField(form, "SaveToolStripMenuItem"), ToolStripItem).Enabled)
-            Open(form, SolidImageFile(40, 30, Color.FromArgb(200, 120, 40), ".png"))
+            Open(form, SolidImageFile(40, 30, Color.FromArgb(90, 90, 90), ".png"))
             Assert.True(CType(GetField(form, "saveToolStripButton"), ToolStripItem).Enabled)
             Choose(form, "colorSpaceToolStripComboBox", 1)
 
@@ -141,7 +141,7 @@ Public Class ColorManagementTests
             End Using
 
             ' RGB and grayscale files embed the converted image's profile too: sRGB, and then a grey
-            ' picture's own.
+            ' picture's own. The RGB files stay RGB although their pixels look grey.
             Dim gray As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".jpg")
             Using picture As New ImageMagick.MagickImage(New ImageMagick.MagickColor(90, 90, 90), 40, 30)
                 picture.ColorType = ImageMagick.ColorType.Grayscale
@@ -157,6 +157,9 @@ Public Class ColorManagementTests
                     Click(form, "SaveToolStripMenuItem")
                     Using saved As New Bitmap(path)
                         Assert.Equal(If(space = 0, "sRGB IEC61966-2.1", "Artifex Software sGray ICC Profile") & extension, saved.ColorProfile?.Description & extension)
+                    End Using
+                    Using file As New ImageMagick.MagickImage(path)
+                        Assert.Equal(If(space = 0, "sRGB", "Gray") & extension, file.ColorSpace.ToString() & extension)
                     End Using
                 Next
             Next

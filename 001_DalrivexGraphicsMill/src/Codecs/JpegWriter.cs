@@ -105,6 +105,9 @@ namespace Dalrivex.GraphicsMill.Codecs
 				throw new Exception("This writer holds one frame.");
 			using (ImageMagick.MagickImage image = bitmap.ToMagickImage(true))
 			{
+				// JPEG holds no alpha: ImageMagick writes grey-looking pixels as RGB only for true colour.
+				if (image.Settings.ColorType == ImageMagick.ColorType.TrueColorAlpha)
+					image.Settings.ColorType = ImageMagick.ColorType.TrueColor;
 				MetadataBlocks.SetProfiles(image, m_pExif, m_pIptc, m_strXmp);
 				// ImageMagick writes the EXIF orientation and resolution from the image's: the items'.
 				ImageMagick.IExifProfile exif = image.GetExifProfile();

@@ -70,7 +70,12 @@ namespace Dalrivex.GraphicsMill.Codecs
 			// ImageMagick writes all pages with the first page's settings: each keeps its own compression.
 			first.Settings.SetDefine(MagickFormat.Tiff, "preserve-compression", "true");
 			foreach (IMagickImage<byte> page in m_pPages)
+			{
 				page.Settings.Endian = Endian.LSB;
+				// The first page's colour type (SetFileSettings) would hold for all: kept where all have it.
+				if (page.Settings.ColorType != first.Settings.ColorType)
+					first.Settings.ColorType = ColorType.Undefined;
+			}
 			using (MemoryStream file = new MemoryStream())
 			{
 				m_pPages.Write(file, MagickFormat.Tiff);
