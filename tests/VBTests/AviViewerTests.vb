@@ -81,6 +81,20 @@ Public Class AviViewerTests
         Next
     End Sub
 
+    ' Frames 5 and 6 dropped: their chunks are empty and hold frame 4, as a player shows them.
+    <Fact>
+    Public Sub EmptyChunksShowTheFrameBeforeAndTheLaterFramesKeepTheirNumbers()
+        For Each codec As String In {"mpeg4 -q:v 2 -g 25", "libx264"}
+            Using form As Form1 = OpenForm(MakeAvi(codec & " -vf ""select='not(between(n,5,6))'"""))
+                Assert.Equal("120", TextOf(form, "frameCountLabel"))
+                For Each shown As Integer() In {New Integer() {5, 4}, New Integer() {6, 4}, New Integer() {7, 7}, New Integer() {119, 119}}
+                    CType(GetField(form, "_trackBar"), TrackBar).Value = shown(0)
+                    Assert.Equal(shown(1), ShownFrame(form))
+                Next
+            End Using
+        Next
+    End Sub
+
     <Fact>
     Public Sub TheShownFrameIsSavedAsAnImage()
         Using form As Form1 = OpenForm(MakeAvi())

@@ -91,7 +91,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 			try
 			{
 				CheckOpened();
-				bitmap._GdiBitmap = _DecodeFrame("-i \"" + m_pFile.FileName + "\" -vf trim=start_frame=" + frame._Index);
+				bitmap._GdiBitmap = _DecodeFrame("-i \"" + m_pFile.FileName + "\" -vf fps=" + m_pFile.Rate + "/" + m_pFile.Scale + ",trim=start_frame=" + frame._Index);
 			}
 			finally
 			{
@@ -103,7 +103,8 @@ namespace Dalrivex.GraphicsMill.Codecs
 		/// The first frame that ffmpeg gives of its input (the file, with a seek or a filter that
 		/// drops the frames before), as a BMP image. An AVI's frames are counted from the first (the
 		/// trim filter's start_frame), not sought by time: its B-frames come in decoding order and
-		/// without times.
+		/// without times. The fps filter before gives each chunk a frame: ffmpeg skips an empty chunk
+		/// (a dropped frame), which shows the frame before, as a player holds it.
 		/// </summary>
 		internal static System.Drawing.Bitmap _DecodeFrame(string input)
 		{
