@@ -129,6 +129,12 @@ Public Class MediaDataViewerTests
             Open(form, "_autoMenuItem", MakeMovie(".wmv", 25, True))
             CType(GetField(form, "_trackBar"), TrackBar).Value = 60
             Assert.Equal(60, ShownFrame(form))
+
+            ' Direct Show gives each frame once, numbered as the other readers number them.
+            Open(form, "_dsMenuItem", MakeMovie(".wmv", 25, True))
+            Click(form, "_next1FrameButton")
+            Click(form, "_next1FrameButton")
+            Assert.Equal(2, ShownFrame(form))
         End Using
     End Sub
 

@@ -45,7 +45,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 			{
 				CheckOpened();
 				StopDecoder();
-				ProcessStartInfo info = new ProcessStartInfo("ffmpeg", "-v error -i \"" + m_strFileName + "\" -an -f rawvideo -pix_fmt bgr24 -");
+				ProcessStartInfo info = new ProcessStartInfo("ffmpeg", "-v error -i \"" + m_strFileName + "\" -an -fps_mode passthrough -f rawvideo -pix_fmt bgr24 -");
 				info.UseShellExecute = false;
 				info.RedirectStandardOutput = true;
 				m_pDecoder = Process.Start(info);
