@@ -128,7 +128,8 @@ namespace Dalrivex.GraphicsMill
 		/// </summary>
 		internal void SetFileSettings(ImageMagick.MagickImage image)
 		{
-			image.Density = new ImageMagick.Density(HorizontalResolution, VerticalResolution, ImageMagick.DensityUnit.PixelsPerInch);
+			// Rounded: a PNG's pixels per metre read as 299.9994 dpi, which a JPEG would hold as 299.
+			image.Density = new ImageMagick.Density(Math.Round(HorizontalResolution, 2), Math.Round(VerticalResolution, 2), ImageMagick.DensityUnit.PixelsPerInch);
 			if (ColorSpace == ColorSpace.Rgb && !IsIndexed)
 			{
 				image.Settings.ColorType = image.HasAlpha ? ImageMagick.ColorType.TrueColorAlpha : ImageMagick.ColorType.TrueColor;

@@ -166,6 +166,26 @@ Public Class ColorManagementTests
         End Using
     End Sub
 
+    ' A PNG holds its resolution in pixels per metre (300 dpi reads as 299.9994): a JPEG, which holds
+    ' whole numbers, says 300.
+    <Fact>
+    Public Sub ASavedJpegKeepsTheResolutionOfAPng()
+        Dim png As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
+        Dim jpeg As String = IO.Path.ChangeExtension(png, ".jpg")
+        Using form As FormMain = NewForm()
+            Using picture As New ImageMagick.MagickImage(New ImageMagick.MagickColor(200, 120, 40), 40, 30)
+                picture.Density = New ImageMagick.Density(300, ImageMagick.DensityUnit.PixelsPerInch)
+                picture.Write(png)
+            End Using
+            Open(form, png)
+            AnswerFileDialog(CType(GetField(form, "saveFileDialog"), FileDialog), jpeg)
+            Click(form, "SaveToolStripMenuItem")
+        End Using
+        Using saved As New ImageMagick.MagickImage(jpeg)
+            Assert.Equal(300.0, saved.Density.X)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ProgressBarFollowsTheConversion()
         Using form As FormMain = NewForm()
