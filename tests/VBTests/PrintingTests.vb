@@ -137,14 +137,20 @@ Public Class PrintingTests
         End Using
     End Sub
 
+    ' Red, lime and blue pictures added to the list in that order.
+    Private Shared Function AddRedLimeBlue(ByVal form As Printing.Form1, ByVal folder As String) As String()
+        Dim pictures As String() = {Picture(folder, "a.png", Color.Red), Picture(folder, "b.png", Color.Lime), Picture(folder, "c.png", Color.Blue)}
+        For Each file As String In pictures
+            AddFile(form, file)
+        Next
+        Return pictures
+    End Function
+
     <Fact>
     Public Sub RemoveSelectedByButtonAndDeleteKeyThenRemoveAll()
         Dim folder As String = NewFolder()
         Using form As Printing.Form1 = OpenForm(folder)
-            Dim pictures As String() = {Picture(folder, "a.png", Color.Red), Picture(folder, "b.png", Color.Lime), Picture(folder, "c.png", Color.Blue)}
-            For Each file As String In pictures
-                AddFile(form, file)
-            Next
+            Dim pictures As String() = AddRedLimeBlue(form, folder)
             List(form).Items(1).Selected = True
             Click(form, "removeSelectedButton")
             Assert.Equal({pictures(0), pictures(2)}, Paths(form))
@@ -167,10 +173,7 @@ Public Class PrintingTests
     Public Sub DraggingAPictureMovesItWhereItIsDroppedAndPrintFollows()
         Dim folder As String = NewFolder()
         Using form As Printing.Form1 = OpenForm(folder)
-            Dim pictures As String() = {Picture(folder, "a.png", Color.Red), Picture(folder, "b.png", Color.Lime), Picture(folder, "c.png", Color.Blue)}
-            For Each file As String In pictures
-                AddFile(form, file)
-            Next
+            Dim pictures As String() = AddRedLimeBlue(form, folder)
             Dim view As ThumbnailListView = List(form)
             CType(view.Items(0), ListViewItem).Selected = True
             Dim target As Rectangle = CType(view.Items(2), ListViewItem).Bounds
