@@ -69,8 +69,9 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
-		/// Takes the embedded profile of a loaded image file, and the pixels of a CMYK file, which
-		/// GDI+ reads as RGB, through ImageMagick.
+		/// Takes the embedded profile of a loaded image file, the resolution where GDI+ gives none
+		/// (libgdiplus reads none from a BMP), and the pixels of a CMYK file, which GDI+ reads as RGB,
+		/// through ImageMagick.
 		/// </summary>
 		internal void LoadColorSpace(byte[] data)
 		{
@@ -82,6 +83,9 @@ namespace Dalrivex.GraphicsMill
 				{
 					header.Settings.SetDefine(ImageMagick.MagickFormat.Png, "preserve-iCCP", "true");
 					header.Ping(data);
+					ImageMagick.Density density = header.Density.ChangeUnits(ImageMagick.DensityUnit.PixelsPerInch);
+					if (!(HorizontalResolution > 0 && VerticalResolution > 0) && density.X > 0 && density.Y > 0)
+						m_pGdiBitmap.SetResolution((float)density.X, (float)density.Y);
 					ImageMagick.IColorProfile embedded = header.GetColorProfile();
 					if (embedded != null)
 						profile = new ColorProfile(embedded.ToByteArray());
@@ -128,7 +132,7 @@ namespace Dalrivex.GraphicsMill
 		/// </summary>
 		internal void SetFileSettings(ImageMagick.MagickImage image)
 		{
-			// Rounded: a PNG's pixels per metre read as 299.9994 dpi, which a JPEG would hold as 299.
+			// Rounded: a PNG's pixels per metre read as 299.9994 dpi.
 			image.Density = new ImageMagick.Density(Math.Round(HorizontalResolution, 2), Math.Round(VerticalResolution, 2), ImageMagick.DensityUnit.PixelsPerInch);
 			if (ColorSpace == ColorSpace.Rgb && !IsIndexed)
 			{
@@ -160,7 +164,7 @@ namespace Dalrivex.GraphicsMill
 			CopyRows(format, pixels, mapping.Length, true);
 		}
 
-		private void CopyRows(System.Drawing.Imaging.PixelFormat format, byte[] pixels, int bytesPerPixel, bool toBitmap)
+		internal void CopyRows(System.Drawing.Imaging.PixelFormat format, byte[] pixels, int bytesPerPixel, bool toBitmap)
 		{
 			System.Drawing.Rectangle bounds = new System.Drawing.Rectangle(0, 0, Width, Height);
 			System.Drawing.Imaging.BitmapData data = m_pGdiBitmap.LockBits(bounds, toBitmap ? ImageLockMode.WriteOnly : ImageLockMode.ReadOnly, format);
@@ -193,6 +197,23 @@ namespace Dalrivex.GraphicsMill
 			System.Drawing.Bitmap result = copy.m_pGdiBitmap;
 			copy.m_pGdiBitmap = null;
 			return result;
+		}
+
+		/// <summary>
+		/// A CMYK copy of RGB pixels, which it disposes, converted by formula as ToRgbGdiBitmap(false)
+		/// converts the other way; where alpha lets it through, the white of the paper shows.
+		/// </summary>
+		internal static System.Drawing.Bitmap ToCmykGdiBitmap(System.Drawing.Bitmap rgb)
+		{
+			Bitmap copy = new Bitmap(rgb);
+			using (ImageMagick.MagickImage image = copy.ToMagickImage(false))
+			{
+				image.BackgroundColor = ImageMagick.MagickColors.White;
+				image.Alpha(ImageMagick.AlphaOption.Remove);
+				image.ColorSpace = ImageMagick.ColorSpace.CMYK;
+				copy.SetPixels(image, ColorSpace.Cmyk, false);
+			}
+			return copy.m_pGdiBitmap;
 		}
 	}
 }

@@ -114,14 +114,18 @@ namespace Dalrivex.GraphicsMill
 			{
 				int shift = 8 * (m_pBitmap.IsCmyk ? 3 - index : index);
 				int[] pixels = Dalrivex.GraphicsMill.Transforms.BitmapTransform.GetPixels(m_pBitmap._GdiBitmap);
+				byte[] levels = new byte[pixels.Length];
 				for (int i = 0; i < pixels.Length; i++)
 				{
 					int value = (pixels[i] >> shift) & 0xFF;
 					if (m_pBitmap.IsCmyk)
 						value = 255 - value;
-					pixels[i] = unchecked((int)0xFF000000) | value << 16 | value << 8 | value;
+					levels[i] = (byte)value;
 				}
-				Bitmap result = new Bitmap(Dalrivex.GraphicsMill.Transforms.BitmapTransform.ToBitmap(pixels, m_pBitmap.Width, m_pBitmap.Height));
+				Bitmap result = new Bitmap(m_pBitmap.Width, m_pBitmap.Height, PixelFormat.Format8bppGrayScale);
+				result.CopyRows(System.Drawing.Imaging.PixelFormat.Format8bppIndexed, levels, 1, true);
+				if (m_pBitmap.HorizontalResolution > 0 && m_pBitmap.VerticalResolution > 0)
+					result._GdiBitmap.SetResolution(m_pBitmap.HorizontalResolution, m_pBitmap.VerticalResolution);
 				return result;
 			}
 			set

@@ -156,6 +156,69 @@ namespace CSharpTests
 				Assert.True(brighter.GetPixel(10, 250).G > plain.GetPixel(10, 250).G + 50);
 		}
 
+		/// <summary>
+		/// The picture uploaded to the page, under the page's name (the site renames a second upload
+		/// of a name): its id there.
+		/// </summary>
+		private string UploadAs(string page, byte[] data)
+		{
+			string name = Path.GetFileNameWithoutExtension(page) + ".jpg";
+			return ImageId(Upload("Demos/" + page, Page("Demos/" + page), name, data), name);
+		}
+
+		/// <summary>
+		/// A CMYK picture is resized and brightened as its colours show (its ink values read as
+		/// colours gave white and darker).
+		/// </summary>
+		[Fact]
+		public void ACmykUploadIsResizedAndBrightenedAsItsColoursShow()
+		{
+			using (System.Drawing.Bitmap resized = Picture(Get("Handlers/BitmapResizeHandler.ashx?imageId=" + UploadAs("Resize.aspx", m_pClient.GetByteArrayAsync("Gallery/CmykLake.jpg").Result) + "&preview=True&width=259&height=259&quality=High", "image/jpeg")))
+				Assert.True(resized.GetPixel(50, 5).G < 200, resized.GetPixel(50, 5).ToString());
+			string query = "Handlers/BitmapAdjustColorsHandler.ashx?imageId=" + UploadAs("AdjustColors.aspx", m_pClient.GetByteArrayAsync("Gallery/CmykLake.jpg").Result) + "&preview=True&thumbWidth=390&thumbHeight=390";
+			using (System.Drawing.Bitmap plain = Picture(Get(query, "image/jpeg")))
+			using (System.Drawing.Bitmap brighter = Picture(Get(query + "&brightness=0.3", "image/jpeg")))
+				Assert.True(brighter.GetPixel(10, 250).G > plain.GetPixel(10, 250).G + 50, plain.GetPixel(10, 250) + " " + brighter.GetPixel(10, 250));
+		}
+
+		/// <summary>
+		/// A palette PNG's download with brightness and contrast (libgdiplus gave no 32-bit copy of
+		/// its pixels).
+		/// </summary>
+		[Fact]
+		public void APalettePngIsDownloadedWithBrightnessAndContrast()
+		{
+			MemoryStream png = new MemoryStream();
+			using (System.Drawing.Bitmap picture = new System.Drawing.Bitmap(40, 30, System.Drawing.Imaging.PixelFormat.Format8bppIndexed))
+				picture.Save(png, System.Drawing.Imaging.ImageFormat.Png);
+			string id = ImageId(Upload("Demos/AdjustColors.aspx", Page("Demos/AdjustColors.aspx"), "Palette.png", png.ToArray()), "Palette.png");
+			using (System.Drawing.Bitmap adjusted = Picture(Get("Handlers/BitmapAdjustColorsHandler.ashx?imageId=" + id + "&preview=False&brightness=0.3&contrast=0.2&downloadToken=1", "application/octet-stream")))
+				Assert.Equal(System.Drawing.Color.FromArgb(66, 66, 66), adjusted.GetPixel(5, 5));
+		}
+
+		/// <summary>
+		/// A 300-dpi picture keeps its resolution through the pages' transforms, and a channel is
+		/// written as a grey picture.
+		/// </summary>
+		[Fact]
+		public void TransformsAndChannelsKeepTheResolutionOfAnUpload()
+		{
+			MemoryStream jpeg = new MemoryStream();
+			using (System.Drawing.Bitmap picture = new System.Drawing.Bitmap(40, 30, System.Drawing.Imaging.PixelFormat.Format24bppRgb))
+				picture.Save(jpeg, System.Drawing.Imaging.ImageFormat.Jpeg);
+			// The JFIF header's unit (dots per inch) and densities.
+			byte[] file = jpeg.ToArray();
+			file[13] = 1;
+			file[15] = file[17] = 300 & 0xFF;
+			file[14] = file[16] = 300 >> 8;
+			foreach (string query in new[] { "Resize.aspx|BitmapResizeHandler.ashx?preview=True&width=20&height=15&quality=High", "AdjustColors.aspx|BitmapAdjustColorsHandler.ashx?preview=True&thumbWidth=20&thumbHeight=15&brightness=0.3", "ChannelSplitter.aspx|PipelineExtractChannelHandler.ashx?preview=True&channel=2&thumbWidth=20&thumbHeight=15" })
+			{
+				string[] parts = query.Split('|');
+				using (System.Drawing.Bitmap result = Picture(Get("Handlers/" + parts[1] + "&imageId=" + UploadAs(parts[0], file), "image/jpeg")))
+					Assert.Equal(parts[0] + " 300 " + (parts[0].StartsWith("Channel") ? System.Drawing.Imaging.PixelFormat.Format8bppIndexed : System.Drawing.Imaging.PixelFormat.Format24bppRgb), parts[0] + " " + result.HorizontalResolution + " " + result.PixelFormat);
+			}
+		}
+
 		[Fact]
 		public void AutoContrastStretchesAllChannelsAlikeSoHuesStay()
 		{

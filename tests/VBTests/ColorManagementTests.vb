@@ -139,6 +139,14 @@ Public Class ColorManagementTests
                 Assert.Equal(FirstBytes(Viewer(form, "bitmapViewerDestination"), 4), FirstBytes(saved, 4))
                 Assert.Equal("U.S. Web Coated (SWOP) v2", saved.ColorProfile.Description)
             End Using
+            ' A PNG holds no CMYK: it has the colours shown, and no CMYK profile.
+            path = IO.Path.ChangeExtension(path, ".png")
+            AnswerFileDialog(CType(GetField(form, "saveFileDialog"), FileDialog), path)
+            Click(form, "SaveToolStripMenuItem")
+            Using saved As New Bitmap(path)
+                Assert.Equal(PixelOf(Viewer(form, "bitmapViewerDestination"), 5, 5), PixelOf(saved, 5, 5))
+                Assert.Null(saved.ColorProfile)
+            End Using
 
             ' RGB and grayscale files embed the converted image's profile too: sRGB, and then a grey
             ' picture's own. The RGB files stay RGB although their pixels look grey.
@@ -166,23 +174,28 @@ Public Class ColorManagementTests
         End Using
     End Sub
 
-    ' A PNG holds its resolution in pixels per metre (300 dpi reads as 299.9994): a JPEG, which holds
-    ' whole numbers, says 300.
+    ' A PNG holds its resolution in pixels per metre (300 dpi reads as 299.9994, 72 as 71.98), and
+    ' libgdiplus reads none from a BMP: a JPEG, which holds whole numbers, says the nearest.
     <Fact>
-    Public Sub ASavedJpegKeepsTheResolutionOfAPng()
-        Dim png As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
-        Dim jpeg As String = IO.Path.ChangeExtension(png, ".jpg")
+    Public Sub ASavedJpegKeepsTheResolutionOfAPngOrBmp()
         Using form As FormMain = NewForm()
-            Using picture As New ImageMagick.MagickImage(New ImageMagick.MagickColor(200, 120, 40), 40, 30)
-                picture.Density = New ImageMagick.Density(300, ImageMagick.DensityUnit.PixelsPerInch)
-                picture.Write(png)
-            End Using
-            Open(form, png)
-            AnswerFileDialog(CType(GetField(form, "saveFileDialog"), FileDialog), jpeg)
-            Click(form, "SaveToolStripMenuItem")
-        End Using
-        Using saved As New ImageMagick.MagickImage(jpeg)
-            Assert.Equal(300.0, saved.Density.X)
+            ' The file's type, its pixels per centimetre across and down, and the JPEG's dots per inch.
+            For Each resolution As String() In {New String() {".png", "118.11", "118.11", "300x300"}, New String() {".png", "28.34", "28.34", "72x72"},
+                                                New String() {".png", "37.8", "37.8", "96x96"}, New String() {".png", "28.35", "56.69", "72x144"},
+                                                New String() {".png", "47.24", "47.24", "120x120"}, New String() {".bmp", "59.06", "29.53", "150x75"}}
+                Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & resolution(0))
+                Dim jpeg As String = IO.Path.ChangeExtension(file, ".jpg")
+                Using picture As New ImageMagick.MagickImage(New ImageMagick.MagickColor(200, 120, 40), 40, 30)
+                    picture.Density = New ImageMagick.Density(CDbl(resolution(1)), CDbl(resolution(2)), ImageMagick.DensityUnit.PixelsPerCentimeter)
+                    picture.Write(file)
+                End Using
+                Open(form, file)
+                AnswerFileDialog(CType(GetField(form, "saveFileDialog"), FileDialog), jpeg)
+                Click(form, "SaveToolStripMenuItem")
+                Using saved As New ImageMagick.MagickImage(jpeg)
+                    Assert.Equal(resolution(3), saved.Density.X & "x" & saved.Density.Y)
+                End Using
+            Next
         End Using
     End Sub
 

@@ -188,6 +188,67 @@ Public Class MainTests
         End Using
     End Sub
 
+    ' The picture as the viewer shows it over white: a CMYK one converted by formula.
+    Private Shared Function Viewed(ByVal form As MainForm) As Color()
+        Using copy As Dalrivex.GraphicsMill.Bitmap = Shown(form).Clone()
+            copy.ColorManagement.ConvertToContinuous(Dalrivex.GraphicsMill.ColorSpace.Rgb, True, False)
+            Using view As System.Drawing.Bitmap = copy.ToGdiplusBitmap()
+                Return Enumerable.Range(0, view.Width * view.Height).Select(Function(i) view.GetPixel(i Mod view.Width, i \ view.Width)).Select(Function(c) Color.FromArgb((CInt(c.R) * c.A + 255 * (255 - c.A)) \ 255, (CInt(c.G) * c.A + 255 * (255 - c.A)) \ 255, (CInt(c.B) * c.A + 255 * (255 - c.A)) \ 255)).ToArray()
+            End Using
+        End Using
+    End Function
+
+    ' A sky of 90% cyan and 20% magenta: each effect gives on the CMYK picture what it gives on
+    ' its RGB view, as the viewer shows them.
+    <Fact>
+    Public Sub EffectsOnACmykPictureGiveWhatTheyGiveOnItsRgbView()
+        Dim rgb As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
+        Dim cmyk As String = IO.Path.ChangeExtension(rgb, ".jpg")
+        Using form As MainForm = OpenForm()
+            Using picture As New ImageMagick.MagickImage(New ImageMagick.MagickColor(24, 204, 255), 60, 40)
+                picture.Write(rgb)
+                picture.ColorSpace = ImageMagick.ColorSpace.CMYK
+                picture.Quality = 100
+                picture.Write(cmyk)
+            End Using
+            For Each effect As Action In {Sub() RunEffect(Of GlowPropertyPage)(form, "MenuItemGlow", Sub(page) Slider(page, "TrackBarTextSpread").Value = 5),
+                                          Sub() RunEffect(Of WavePropertyPage)(form, "MenuItemWave", Sub(page)
+                                                                                                         Slider(page, "TrackBarTextHorizontalAmplitude").Value = 4
+                                                                                                         CType(GetField(page, "CheckBoxEnlargeToFit"), CheckBox).Checked = True
+                                                                                                     End Sub),
+                                          Sub() RunEffect(Of PageCurlPropertyPage)(form, "MenuItemPageCurl", Sub(page) page.RadioButtonUpLeftHorizontal.Checked = True)}
+                Dim views As New List(Of Color())
+                For Each file As String In {rgb, cmyk}
+                    CallMethod(form, "OpenImage", file)
+                    effect()
+                    views.Add(Viewed(form))
+                Next
+                Assert.Equal(views(0).Length, views(1).Length)
+                For i As Integer = 0 To views(0).Length - 1
+                    Assert.InRange(Math.Abs(CInt(views(0)(i).R) - views(1)(i).R) + Math.Abs(CInt(views(0)(i).G) - views(1)(i).G) + Math.Abs(CInt(views(0)(i).B) - views(1)(i).B), 0, 6)
+                Next
+            Next
+        End Using
+    End Sub
+
+    ' An effect's result keeps the picture's resolution, which Save As writes.
+    <Fact>
+    Public Sub AnEffectKeepsTheResolutionThatSaveAsWrites()
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
+        Using form As MainForm = OpenForm()
+            Using picture As New ImageMagick.MagickImage(New ImageMagick.MagickColor(200, 120, 40), 60, 40)
+                picture.Density = New ImageMagick.Density(300, ImageMagick.DensityUnit.PixelsPerInch)
+                picture.Write(path)
+            End Using
+            CallMethod(form, "OpenImage", path)
+            RunEffect(Of WavePropertyPage)(form, "MenuItemWave", Sub(page) Slider(page, "TrackBarTextHorizontalAmplitude").Value = 4)
+            CallMethod(form, "SaveAs", IO.Path.ChangeExtension(path, ".jpg"))
+        End Using
+        Using saved As New ImageMagick.MagickImage(IO.Path.ChangeExtension(path, ".jpg"))
+            Assert.Equal(300.0, saved.Density.X)
+        End Using
+    End Sub
+
     ' A file that isn't a picture, then a format that the library doesn't write: each time a
     ' message box tells why, and the picture opened before stays, unsaved.
     <Fact>

@@ -139,6 +139,14 @@ Public Class MultiFrameTiffTests
             palette.Save(IO.Path.Combine(folder, "d.gif"), ImageFormat.Gif)
             bits.Save(IO.Path.Combine(folder, "e.png"), ImageFormat.Png)
         End Using
+        ' c.bmp a BMP of 150x75 dpi (5906x2953 pixels per metre), which libgdiplus reads as 0.
+        Using blue As New Bitmap(50, 30, PixelFormat.Format24bppRgb), file As New IO.MemoryStream()
+            blue.Save(file, ImageFormat.Bmp)
+            Dim bytes As Byte() = file.ToArray()
+            BitConverter.GetBytes(5906).CopyTo(bytes, 38)
+            BitConverter.GetBytes(2953).CopyTo(bytes, 42)
+            IO.File.WriteAllBytes(IO.Path.Combine(folder, "c.bmp"), bytes)
+        End Using
         Using form As Form1 = OpenForm(folder)
             AddPages(form, 0, 1, 2, 3, 4)
             Dim pages As ThumbnailListView = List(form, "_thumbnailListViewSelectedFiles")
@@ -157,6 +165,8 @@ Public Class MultiFrameTiffTests
                     widths &= tiff.Width & " "
                 Next
                 Assert.Equal("30 50 40 60 70 ", widths)
+                tiff.SelectActiveFrame(FrameDimension.Page, 1)
+                Assert.Equal("150x75", Math.Round(tiff.HorizontalResolution) & "x" & Math.Round(tiff.VerticalResolution))
             End Using
             ' Each page is compressed as its pixel format asks: JPEG, LZW, CCITT Group 4 (1 bit).
             Using tiff As New ImageMagick.MagickImageCollection(fileName)

@@ -61,4 +61,22 @@ Public Class MultithreadingTests
         End Using
     End Sub
 
+    ' A GIF's palette pixels: contrast spreads their colours as it spreads a 24-bit picture's.
+    <Fact>
+    Public Sub SliderRunsContrastOnAGifToo()
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".gif")
+        Using picture As New System.Drawing.Bitmap(40, 30)
+            Using g As Graphics = Graphics.FromImage(picture)
+                g.Clear(Color.FromArgb(102, 153, 204))
+            End Using
+            picture.Save(path, Imaging.ImageFormat.Gif)
+        End Using
+        Using form As Multithreading.MainForm = OpenForm(path)
+            Dim before As Color = Shown(form)
+            CType(GetField(form, "TrackBarValue"), TrackBar).Value = 50
+            PumpUntil(Function() Contrast(form).Completed)
+            Assert.True(Shown(form).R < before.R AndAlso Shown(form).B > before.B, before.ToString() & " " & Shown(form).ToString())
+        End Using
+    End Sub
+
 End Class

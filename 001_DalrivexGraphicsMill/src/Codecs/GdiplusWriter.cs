@@ -43,6 +43,13 @@ namespace Dalrivex.GraphicsMill.Codecs
 		{
 			if (_WrittenFrameCount > 0)
 				throw new Exception("This writer holds one frame.");
+			// Only JPEG and TIFF hold CMYK: the others are written from the RGB copy that the viewer shows.
+			if (bitmap.IsCmyk && MediaFormat != Codecs.MediaFormat.Jpeg && MediaFormat != Codecs.MediaFormat.Tiff)
+			{
+				using (Bitmap rgb = new Bitmap(bitmap.ToGdiplusBitmap()))
+					_SaveFrame(frame, rgb);
+				return;
+			}
 
 			// Encoded in memory first: GDI+ seeks in what it writes, and not every stream can. GDI+
 			// holds no CMYK: ImageMagick writes those pixels, with their profile.

@@ -108,6 +108,8 @@ namespace Dalrivex.GraphicsMill.Codecs
 				// JPEG holds no alpha: ImageMagick writes grey-looking pixels as RGB only for true colour.
 				if (image.Settings.ColorType == ImageMagick.ColorType.TrueColorAlpha)
 					image.Settings.ColorType = ImageMagick.ColorType.TrueColor;
+				// A JPEG holds whole dots per inch, which ImageMagick would cut off: the nearest.
+				image.Density = new ImageMagick.Density(System.Math.Round(image.Density.X), System.Math.Round(image.Density.Y), image.Density.Units);
 				MetadataBlocks.SetProfiles(image, m_pExif, m_pIptc, m_strXmp);
 				// ImageMagick writes the EXIF orientation and resolution from the image's: the items'.
 				ImageMagick.IExifProfile exif = image.GetExifProfile();

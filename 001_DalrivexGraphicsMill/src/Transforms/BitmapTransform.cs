@@ -74,10 +74,13 @@ namespace Dalrivex.GraphicsMill.Transforms
 
 			Run run = new Run();
 			System.Drawing.Bitmap input;
+			bool cmyk;
 			source.Lock();
 			try
 			{
-				input = Bitmap.CloneGdiBitmap(source._GdiBitmap);
+				// The effects read ARGB values: a CMYK bitmap is transformed as its RGB view.
+				cmyk = source.IsCmyk;
+				input = cmyk ? source.ToRgbGdiBitmap(false) : Bitmap.CloneGdiBitmap(source._GdiBitmap);
 			}
 			finally
 			{
@@ -87,7 +90,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 			if (m_enuSynchronizationMode == SynchronizationMode.Sync)
 			{
 				m_pRun = run;
-				System.Exception error = Work(run, input, result);
+				System.Exception error = Work(run, input, result, cmyk);
 				m_pRun = null;
 				if (error == null)
 					result.OnChanged(new BitmapChangedEventArgs());
@@ -101,7 +104,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 				m_pRun = run;
 				run.Thread = new Thread(delegate()
 				{
-					System.Exception error = Work(run, input, result);
+					System.Exception error = Work(run, input, result, cmyk);
 					Post(run.Context, delegate
 					{
 						if (m_pRun == run)
@@ -133,7 +136,11 @@ namespace Dalrivex.GraphicsMill.Transforms
 				m_pRun = null;
 		}
 
-		private System.Exception Work(Run run, System.Drawing.Bitmap input, Bitmap result)
+		/// <summary>
+		/// Stores the transformed input in result, at the input's resolution, and back in CMYK if
+		/// the input is the RGB view of a CMYK bitmap.
+		/// </summary>
+		private System.Exception Work(Run run, System.Drawing.Bitmap input, Bitmap result, bool cmyk)
 		{
 			try
 			{
@@ -141,6 +148,10 @@ namespace Dalrivex.GraphicsMill.Transforms
 				{
 					ReportProgress(run, current, maximum);
 				});
+				if (input.HorizontalResolution > 0 && input.VerticalResolution > 0)
+					output.SetResolution(input.HorizontalResolution, input.VerticalResolution);
+				if (cmyk)
+					output = Bitmap.ToCmykGdiBitmap(output);
 				lock (run)
 				{
 					if (run.Aborted)
@@ -152,6 +163,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 					try
 					{
 						result._GdiBitmap = output;
+						result.IsCmyk = cmyk;
 					}
 					finally
 					{
@@ -227,7 +239,8 @@ namespace Dalrivex.GraphicsMill.Transforms
 				? System.Drawing.Imaging.PixelFormat.Format24bppRgb : System.Drawing.Imaging.PixelFormat.Format32bppArgb;
 			int bytesPerPixel = format == System.Drawing.Imaging.PixelFormat.Format24bppRgb ? 3 : 4;
 			System.Drawing.Rectangle bounds = new System.Drawing.Rectangle(0, 0, source.Width, source.Height);
-			System.Drawing.Bitmap result = source.Clone(bounds, format);
+			// libgdiplus clones an indexed bitmap as indexed, whatever format is asked for.
+			System.Drawing.Bitmap result = bytesPerPixel == 3 ? source.Clone(bounds, format) : ToBitmap(GetPixels(source), source.Width, source.Height);
 			System.Drawing.Imaging.BitmapData data = result.LockBits(bounds, ImageLockMode.ReadWrite, format);
 			try
 			{
