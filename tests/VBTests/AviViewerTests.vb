@@ -95,6 +95,21 @@ Public Class AviViewerTests
         Next
     End Sub
 
+    ' 30 MJPEG frames whose first two or last two are dropped (their chunks empty), as capture
+    ' programs write them: the first ones show the first frame, the last ones the last frame.
+    <Fact>
+    Public Sub EmptyChunksFirstShowTheFirstFrameAndEmptyChunksLastTheLastFrame()
+        For Each empty As Integer() In {New Integer() {0, 1}, New Integer() {28, 29}}
+            Using form As Form1 = OpenForm(EmptyVideoChunks(MakeAvi("mjpeg -q:v 2 -t 3"), empty))
+                Assert.Equal("30", TextOf(form, "frameCountLabel"))
+                For index As Integer = 0 To 29
+                    Assert.Null(MessageShownBy(Sub() CType(GetField(form, "_trackBar"), TrackBar).Value = index))
+                    Assert.Equal(If(empty(0) = 0, Math.Max(index, 2), Math.Min(index, 27)), ShownFrame(form))
+                Next
+            End Using
+        Next
+    End Sub
+
     <Fact>
     Public Sub TheShownFrameIsSavedAsAnImage()
         Using form As Form1 = OpenForm(MakeAvi())

@@ -170,6 +170,20 @@ Public Class AviWatermarkTests
         End Using
     End Sub
 
+    ' 30 MJPEG frames whose last two are dropped (their chunks empty), as capture programs write them.
+    <Fact>
+    Public Sub ApplyingWritesEveryFrameOfAnAviWhoseLastChunksAreEmpty()
+        Dim fileName As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".avi")
+        Using form As Form1 = OpenForm(EmptyVideoChunks(AviViewerTests.MakeAvi("mjpeg -q:v 2 -t 3"), 28, 29))
+            Check(form, "drawTextWatermarkCheckBox")
+            AnswerFileDialog(CType(GetField(form, "aviSaveFileDialog"), FileDialog), fileName)
+            Assert.Null(MessageShownBy(Sub() Click(form, "applyMenuItem")))
+        End Using
+        Using reader As New Dalrivex.GraphicsMill.Codecs.AviReader(fileName)
+            Assert.Equal(30, reader.FrameCount)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ApplyingWithNoWatermarkAndOpeningAnAviWithoutVideoShowTheirMessages()
         Using form As Form1 = OpenForm(MakeAvi())

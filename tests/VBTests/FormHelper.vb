@@ -134,6 +134,31 @@ Friend Module FormHelper
         End Using
     End Function
 
+    ' Empties the given video chunks (00dc, counted from 0) of an AVI that ffmpeg wrote, as capture
+    ' programs write dropped frames: the chunk's size, and its idx1 entry's, become 0 and its data a
+    ' JUNK chunk. ffmpeg's idx1 lists the movi chunks in order. Returns the file's name.
+    Function EmptyVideoChunks(ByVal fileName As String, ByVal ParamArray chunks() As Integer) As String
+        Dim avi() As Byte = IO.File.ReadAllBytes(fileName)
+        Dim ids As String = Text.Encoding.ASCII.GetString(avi)
+        Dim at As Integer = ids.IndexOf("movi", StringComparison.Ordinal) + 4, entry As Integer = ids.LastIndexOf("idx1", StringComparison.Ordinal) + 8, video As Integer = 0
+        Do Until ids.Substring(at, 4) = "idx1"
+            Dim size As Integer = BitConverter.ToInt32(avi, at + 4)
+            If ids.Substring(at, 4) = "00dc" Then
+                If chunks.Contains(video) Then
+                    BitConverter.GetBytes(0).CopyTo(avi, at + 4)
+                    BitConverter.GetBytes(0).CopyTo(avi, entry + 12)
+                    Text.Encoding.ASCII.GetBytes("JUNK").CopyTo(avi, at + 8)
+                    BitConverter.GetBytes(size - 8).CopyTo(avi, at + 12)
+                End If
+                video += 1
+            End If
+            at += 8 + size + (size And 1)
+            entry += 16
+        Loop
+        IO.File.WriteAllBytes(fileName, avi)
+        Return fileName
+    End Function
+
     ' A picture of one colour, saved where the test can load it.
     Function SolidImageFile(ByVal width As Integer, ByVal height As Integer, ByVal color As Color, ByVal extension As String) As String
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & extension)

@@ -24,6 +24,10 @@ namespace Dalrivex.GraphicsMill.Codecs
 		public int CompressorHandler;
 		public int Quality;
 		public int FrameCount;
+		/// <summary>
+		/// The video chunks before the first that holds a frame (frames dropped at the start).
+		/// </summary>
+		public int EmptyChunksFirst;
 		public readonly List<AviAudioTrack> AudioTracks = new List<AviAudioTrack>();
 
 		/// <summary>
@@ -141,7 +145,11 @@ namespace Dalrivex.GraphicsMill.Codecs
 					if (!int.TryParse(id.Substring(0, 2), out number) || number >= m_pStreams.Count)
 						break;
 					if (number == m_intVideoStream && (id.EndsWith("dc") || id.EndsWith("db")))
+					{
+						if (size == 0 && EmptyChunksFirst == FrameCount)
+							EmptyChunksFirst++;
 						FrameCount++;
+					}
 					else if (m_pStreams[number] != null && id.EndsWith("wb"))
 						m_pStreams[number].AddChunk(offset, size);
 					break;

@@ -91,7 +91,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 			try
 			{
 				CheckOpened();
-				bitmap._GdiBitmap = _DecodeFrame("-i \"" + m_pFile.FileName + "\" -vf fps=" + m_pFile.Rate + "/" + m_pFile.Scale + ",trim=start_frame=" + frame._Index);
+				bitmap._GdiBitmap = _DecodeFrame("-i \"" + m_pFile.FileName + "\" -vf fps=" + m_pFile.Rate + "/" + m_pFile.Scale + ",tpad=stop_mode=clone:stop=-1,trim=start_frame=" + System.Math.Max(0, frame._Index - m_pFile.EmptyChunksFirst));
 			}
 			finally
 			{
@@ -104,7 +104,9 @@ namespace Dalrivex.GraphicsMill.Codecs
 		/// drops the frames before), as a BMP image. An AVI's frames are counted from the first (the
 		/// trim filter's start_frame), not sought by time: its B-frames come in decoding order and
 		/// without times. The fps filter before gives each chunk a frame: ffmpeg skips an empty chunk
-		/// (a dropped frame), which shows the frame before, as a player holds it.
+		/// (a dropped frame), which shows the frame before, as a player holds it. The fps filter
+		/// starts at the first frame, which the empty chunks before show (the count starts after
+		/// them), and stops after the last, which tpad repeats for the empty chunks after.
 		/// </summary>
 		internal static System.Drawing.Bitmap _DecodeFrame(string input)
 		{
