@@ -77,6 +77,26 @@ namespace CSharpTests
 			Assert.Equal(3, rows.Distinct().Count());
 		}
 
+		/// <summary>
+		/// A crop copies a CMYK bitmap's inks; the other transforms work on its RGB view, which holds
+		/// this rich grey as black ink.
+		/// </summary>
+		[Fact]
+		public void ACropKeepsTheInksOfACmykBitmap()
+		{
+			Dalrivex.GraphicsMill.Bitmap bitmap = Solid(8, 6, Color.White);
+			bitmap.ColorManagement.ConvertToContinuous(ColorSpace.Cmyk);
+			BitmapData data = bitmap.LockBits();
+			System.Runtime.InteropServices.Marshal.Copy(new byte[] { 128, 100, 99, 60 }, 0, data.Scan0 + 2 * data.Stride + 8, 4);
+			bitmap.UnlockBits(data);
+			bitmap.Transforms.Crop(2, 2, 4, 3);
+			byte[] inks = new byte[4];
+			data = bitmap.LockBits();
+			System.Runtime.InteropServices.Marshal.Copy(data.Scan0, inks, 0, 4);
+			bitmap.UnlockBits(data);
+			Assert.Equal(new byte[] { 128, 100, 99, 60 }, inks);
+		}
+
 		[Fact]
 		public void AnEmptySourceIsRefused()
 		{

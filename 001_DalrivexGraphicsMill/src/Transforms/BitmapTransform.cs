@@ -78,8 +78,9 @@ namespace Dalrivex.GraphicsMill.Transforms
 			source.Lock();
 			try
 			{
-				// The effects read ARGB values: a CMYK bitmap is transformed as its RGB view.
-				cmyk = source.IsCmyk;
+				// The effects read ARGB values: a CMYK bitmap is transformed as its RGB view; a crop
+				// copies the inks as they are.
+				cmyk = source.IsCmyk && !(this is Crop);
 				input = cmyk ? source.ToRgbGdiBitmap(false) : Bitmap.CloneGdiBitmap(source._GdiBitmap);
 			}
 			finally
@@ -163,7 +164,6 @@ namespace Dalrivex.GraphicsMill.Transforms
 					try
 					{
 						result._GdiBitmap = output;
-						result.IsCmyk = cmyk;
 					}
 					finally
 					{
