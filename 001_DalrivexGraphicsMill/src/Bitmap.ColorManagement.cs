@@ -206,13 +206,8 @@ namespace Dalrivex.GraphicsMill
 		internal static System.Drawing.Bitmap ToCmykGdiBitmap(System.Drawing.Bitmap rgb)
 		{
 			Bitmap copy = new Bitmap(rgb);
-			using (ImageMagick.MagickImage image = copy.ToMagickImage(false))
-			{
-				image.BackgroundColor = ImageMagick.MagickColors.White;
-				image.Alpha(ImageMagick.AlphaOption.Remove);
-				image.ColorSpace = ImageMagick.ColorSpace.CMYK;
-				copy.SetPixels(image, ColorSpace.Cmyk, false);
-			}
+			copy.Channels.DiscardAlpha(RgbColor.White);
+			copy.ColorManagement.ConvertToContinuous(ColorSpace.Cmyk);
 			return copy.m_pGdiBitmap;
 		}
 	}

@@ -147,13 +147,21 @@ namespace CSharpTests
 			}
 		}
 
+		/// <summary>
+		/// Adjust Colors' preview of the picture with brightness 0.3 is brighter than without.
+		/// </summary>
+		private void AssertBrightened(string id)
+		{
+			string query = "Handlers/BitmapAdjustColorsHandler.ashx?imageId=" + id + "&preview=True&thumbWidth=390&thumbHeight=390";
+			using (System.Drawing.Bitmap plain = Picture(Get(query, "image/jpeg")))
+			using (System.Drawing.Bitmap brighter = Picture(Get(query + "&brightness=0.3", "image/jpeg")))
+				Assert.True(brighter.GetPixel(10, 250).G > plain.GetPixel(10, 250).G + 50, plain.GetPixel(10, 250) + " " + brighter.GetPixel(10, 250));
+		}
+
 		[Fact]
 		public void AdjustColorsBrightens()
 		{
-			string query = "Handlers/BitmapAdjustColorsHandler.ashx?imageId=" + ImageId(Page("Demos/AdjustColors.aspx"), "Lake.jpg") + "&preview=True&thumbWidth=390&thumbHeight=390";
-			using (System.Drawing.Bitmap plain = Picture(Get(query, "image/jpeg")))
-			using (System.Drawing.Bitmap brighter = Picture(Get(query + "&brightness=0.3", "image/jpeg")))
-				Assert.True(brighter.GetPixel(10, 250).G > plain.GetPixel(10, 250).G + 50);
+			AssertBrightened(ImageId(Page("Demos/AdjustColors.aspx"), "Lake.jpg"));
 		}
 
 		/// <summary>
@@ -175,10 +183,7 @@ namespace CSharpTests
 		{
 			using (System.Drawing.Bitmap resized = Picture(Get("Handlers/BitmapResizeHandler.ashx?imageId=" + UploadAs("Resize.aspx", m_pClient.GetByteArrayAsync("Gallery/CmykLake.jpg").Result) + "&preview=True&width=259&height=259&quality=High", "image/jpeg")))
 				Assert.True(resized.GetPixel(50, 5).G < 200, resized.GetPixel(50, 5).ToString());
-			string query = "Handlers/BitmapAdjustColorsHandler.ashx?imageId=" + UploadAs("AdjustColors.aspx", m_pClient.GetByteArrayAsync("Gallery/CmykLake.jpg").Result) + "&preview=True&thumbWidth=390&thumbHeight=390";
-			using (System.Drawing.Bitmap plain = Picture(Get(query, "image/jpeg")))
-			using (System.Drawing.Bitmap brighter = Picture(Get(query + "&brightness=0.3", "image/jpeg")))
-				Assert.True(brighter.GetPixel(10, 250).G > plain.GetPixel(10, 250).G + 50, plain.GetPixel(10, 250) + " " + brighter.GetPixel(10, 250));
+			AssertBrightened(UploadAs("AdjustColors.aspx", m_pClient.GetByteArrayAsync("Gallery/CmykLake.jpg").Result));
 		}
 
 		/// <summary>

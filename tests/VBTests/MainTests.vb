@@ -191,9 +191,10 @@ Public Class MainTests
     ' The picture as the viewer shows it over white: a CMYK one converted by formula.
     Private Shared Function Viewed(ByVal form As MainForm) As Color()
         Using copy As Dalrivex.GraphicsMill.Bitmap = Shown(form).Clone()
-            copy.ColorManagement.ConvertToContinuous(Dalrivex.GraphicsMill.ColorSpace.Rgb, True, False)
+            If copy.HasAlpha Then copy.Channels.DiscardAlpha(Dalrivex.GraphicsMill.RgbColor.White)
+            copy.ColorManagement.ConvertToContinuous(Dalrivex.GraphicsMill.ColorSpace.Rgb)
             Using view As System.Drawing.Bitmap = copy.ToGdiplusBitmap()
-                Return Enumerable.Range(0, view.Width * view.Height).Select(Function(i) view.GetPixel(i Mod view.Width, i \ view.Width)).Select(Function(c) Color.FromArgb((CInt(c.R) * c.A + 255 * (255 - c.A)) \ 255, (CInt(c.G) * c.A + 255 * (255 - c.A)) \ 255, (CInt(c.B) * c.A + 255 * (255 - c.A)) \ 255)).ToArray()
+                Return Enumerable.Range(0, view.Width * view.Height).Select(Function(i) view.GetPixel(i Mod view.Width, i \ view.Width)).ToArray()
             End Using
         End Using
     End Function
@@ -256,17 +257,9 @@ Public Class MainTests
         Dim notPicture As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
         IO.File.WriteAllText(notPicture, "not a picture")
         Dim xyz As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xyz")
-        Dim messages As New List(Of String)
-        Dim box As Func(Of Form) = Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
         Using form As MainForm = OpenForm()
-            For Each action As Action In {Sub() CallMethod(form, "OpenImage", notPicture), Sub() CallMethod(form, "SaveAs", xyz)}
-                WhenShown(box, Sub()
-                                   messages.Add(CStr(GetField(box(), "msgbox_text")))
-                                   box().Close()
-                               End Sub)
-                action()
-            Next
-            Assert.Equal({"The media data is corrupted.", "The media format is not supported."}, messages)
+            Assert.Equal("The media data is corrupted.", MessageShownBy(Sub() CallMethod(form, "OpenImage", notPicture)))
+            Assert.Equal("The media format is not supported.", MessageShownBy(Sub() CallMethod(form, "SaveAs", xyz)))
             Assert.Equal(60, Shown(form).Width)
             Assert.Equal(Red.ToArgb(), PixelOf(Shown(form), 2, 20).ToArgb())
             Assert.False(IO.File.Exists(xyz))
