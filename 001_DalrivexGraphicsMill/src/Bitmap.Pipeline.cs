@@ -78,13 +78,16 @@ namespace Dalrivex.GraphicsMill
 		}
 
 		/// <summary>
-		/// Puts 32-bit pixels back into a bitmap as stored (CMYK bytes stay CMYK).
+		/// Puts 32-bit pixels back into a bitmap as stored (CMYK bytes stay CMYK), at its resolution.
 		/// </summary>
 		internal static void _SetRawPixels(Bitmap bitmap, int[] pixels)
 		{
 			bool cmyk = bitmap.m_blnCmyk;
 			ColorProfile profile = bitmap.m_pColorProfile;
-			bitmap._GdiBitmap = Dalrivex.GraphicsMill.Transforms.BitmapTransform.ToBitmap(pixels, bitmap.Width, bitmap.Height);
+			System.Drawing.Bitmap result = Dalrivex.GraphicsMill.Transforms.BitmapTransform.ToBitmap(pixels, bitmap.Width, bitmap.Height);
+			if (bitmap.HorizontalResolution > 0 && bitmap.VerticalResolution > 0)
+				result.SetResolution(bitmap.HorizontalResolution, bitmap.VerticalResolution);
+			bitmap._GdiBitmap = result;
 			bitmap.m_blnCmyk = cmyk;
 			bitmap.m_pColorProfile = profile;
 		}

@@ -224,6 +224,26 @@ namespace CSharpTests
 			}
 		}
 
+		/// <summary>
+		/// A 300-dpi CMYK picture keeps its resolution where something is drawn onto it: Combine the
+		/// Bitmap way, and the CMYK watermark's download.
+		/// </summary>
+		[Fact]
+		public void DrawingOnACmykUploadKeepsItsResolution()
+		{
+			byte[] lake = m_pClient.GetByteArrayAsync("Gallery/CmykLake.jpg").Result;
+			// A JFIF header after the start of image: 300 dots per inch across and down.
+			byte[] file = lake.Take(2).Concat(new byte[] { 0xFF, 0xE0, 0, 16, 0x4A, 0x46, 0x49, 0x46, 0, 1, 1, 1, 1, 44, 1, 44, 0, 0 }).Concat(lake.Skip(2)).ToArray();
+			foreach (string query in new[] { "CombineImages.aspx|BitmapCombineHandler.ashx?bgCenterX=512&bgCenterY=384&bgWidth=1024&bgHeight=768&fgCenterX=100&fgCenterY=100&fgWidth=120&fgHeight=80&fgAngle=0", "Watermarking.aspx?pipeline=true&colorSpace=cmyk|PipelineCmykWatermarkHandler.ashx?thumbWidth=400&thumbHeight=400&fontFamily=DejaVu%20Sans&fontSize=Big&isBold=true&isItalic=false&isUnderlined=false&fontColor=ff0000&watermarkText=Mill" })
+			{
+				string[] parts = query.Split('|');
+				string path = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + ".jpg");
+				File.WriteAllBytes(path, Get("Handlers/" + parts[1] + "&preview=False&downloadToken=1&imageId=" + UploadAs(parts[0], file), "application/octet-stream"));
+				using (Dalrivex.GraphicsMill.Bitmap result = new Dalrivex.GraphicsMill.Bitmap(path))
+					Assert.Equal(parts[0] + " 300 Format32bppCmyk", parts[0] + " " + result.HorizontalResolution + " " + result.PixelFormat);
+			}
+		}
+
 		[Fact]
 		public void AutoContrastStretchesAllChannelsAlikeSoHuesStay()
 		{
@@ -284,8 +304,10 @@ namespace CSharpTests
 				System.Drawing.Color sun = red.GetPixel(90, 20);
 				Assert.True(sun.R > 200 && Math.Abs(sun.R - sun.B) < 10, sun.ToString());
 			}
-			string[] files = ZipEntries(Get("Handlers/PipelineExtractChannelHandler.ashx?imageId=" + id + "&preview=False&channel=2&channel=0&downloadToken=1", "application/zip"));
-			Assert.Equal(new[] { "Lake.jpg", "Lake.ChannelRed.jpeg", "Lake.ChannelBlue.jpeg" }, files);
+			// The page's link, after a postback that keeps the picture (an upload that it refuses).
+			string answer = Upload("Demos/ChannelSplitter.aspx", html, "Notes.txt", new byte[] { 0x41 });
+			string link = WebUtility.HtmlDecode(Regex.Match(answer, "href=\"\\.\\./(Handlers/[^\"]*)\">Download channels").Groups[1].Value);
+			Assert.Equal(new[] { "Lake.jpg", "Lake.ChannelRed.jpeg", "Lake.ChannelGreen.jpeg", "Lake.ChannelBlue.jpeg" }, ZipEntries(Get(link, "application/zip")));
 		}
 
 		[Theory]

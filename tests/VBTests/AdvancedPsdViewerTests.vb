@@ -55,9 +55,10 @@ Public Class AdvancedPsdViewerTests
     End Sub
 
     ' A CMYK file's layers get thumbnails in the colours that the viewer shows (the plain CMYK
-    ' to RGB conversion), a half-transparent layer laid over white.
+    ' to RGB conversion), a half-transparent layer laid over white; Save Frame writes a layer as
+    ' PNG in those colours.
     <Fact>
-    Public Sub ACmykPsdsThumbnailsShowTheColoursOfTheViewer()
+    Public Sub ACmykPsdsThumbnailsAndSavedFramesShowTheColoursOfTheViewer()
         Dim background As New PsdTestLayer("Background", New Rectangle(0, 0, 80, 60), Color.Blue)
         Dim glass As New PsdTestLayer("Glass", New Rectangle(0, 0, 80, 60), Color.FromArgb(128, Color.Red))
         Using form As Form1 = Open(PsdTestFile.Write(80, 60, True, background, glass))
@@ -67,6 +68,12 @@ Public Class AdvancedPsdViewerTests
             Assert.Equal(Color.Blue.ToArgb(), shown.GetPixel(5, 5).ToArgb())
             Assert.Equal(Color.Blue.ToArgb(), CType(images.Images(1), System.Drawing.Bitmap).GetPixel(45, 45).ToArgb())
             Assert.Equal(Color.FromArgb(255, 127, 127).ToArgb(), CType(images.Images(2), System.Drawing.Bitmap).GetPixel(45, 45).ToArgb())
+            Dim fileName As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".png")
+            AnswerFileDialog(CType(GetField(form, "saveFileDialog"), FileDialog), fileName)
+            Click(form, "SaveFrameToolStripMenuItem")
+            Using saved As New System.Drawing.Bitmap(fileName)
+                Assert.Equal(Color.Blue.ToArgb(), saved.GetPixel(5, 5).ToArgb())
+            End Using
         End Using
     End Sub
 

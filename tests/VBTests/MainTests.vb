@@ -250,6 +250,23 @@ Public Class MainTests
         End Using
     End Sub
 
+    ' Save As writes a CMYK picture as PNG in the colours that the viewer shows.
+    <Fact>
+    Public Sub SaveAsWritesACmykPictureAsPngInTheColoursShown()
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".jpg")
+        Using form As MainForm = OpenForm()
+            Using picture As New ImageMagick.MagickImage(New ImageMagick.MagickColor(24, 204, 255), 60, 40)
+                picture.ColorSpace = ImageMagick.ColorSpace.CMYK
+                picture.Write(path)
+            End Using
+            CallMethod(form, "OpenImage", path)
+            CallMethod(form, "SaveAs", IO.Path.ChangeExtension(path, ".png"))
+            Using saved As New System.Drawing.Bitmap(IO.Path.ChangeExtension(path, ".png"))
+                Assert.Equal(Viewed(form)(0).ToArgb(), saved.GetPixel(0, 0).ToArgb())
+            End Using
+        End Using
+    End Sub
+
     ' A file that isn't a picture, then a format that the library doesn't write: each time a
     ' message box tells why, and the picture opened before stays, unsaved.
     <Fact>

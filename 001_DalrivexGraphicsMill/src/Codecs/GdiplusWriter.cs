@@ -43,10 +43,11 @@ namespace Dalrivex.GraphicsMill.Codecs
 		{
 			if (_WrittenFrameCount > 0)
 				throw new Exception("This writer holds one frame.");
-			// Only JPEG and TIFF hold CMYK: the others are written from the RGB copy that the viewer shows.
+			// Only JPEG and TIFF hold CMYK: the others are written from the RGB copy that the viewer shows,
+			// converted through the profiles when the bitmap's colour management is on.
 			if (bitmap.IsCmyk && MediaFormat != Codecs.MediaFormat.Jpeg && MediaFormat != Codecs.MediaFormat.Tiff)
 			{
-				using (Bitmap rgb = new Bitmap(bitmap.ToGdiplusBitmap()))
+				using (Bitmap rgb = new Bitmap(bitmap.ToRgbGdiBitmap(bitmap.ColorManagement.ColorManagementEnabled)))
 					_SaveFrame(frame, rgb);
 				return;
 			}

@@ -69,6 +69,18 @@ namespace GraphicsMillSamples.Demos
         }
 
         /// <summary>
+        /// After a postback that keeps the picture, its channels are read again for the download link.
+        /// </summary>
+        protected void Page_PreRender(object sender, EventArgs e)
+        {
+            if (ImageChannels.Count == 0)
+            {
+                ImageId = ((Main)Page.Master).ImageId;
+                ExtractChannels();
+            }
+        }
+
+        /// <summary>
         /// This even handler get's called when the selected image changed
         /// </summary>
         private void SelectedItemChanged(object sender, EventArgs e)
