@@ -155,8 +155,7 @@ namespace Dalrivex.GraphicsMill
 				: mapping.Length == 3 ? System.Drawing.Imaging.PixelFormat.Format24bppRgb : System.Drawing.Imaging.PixelFormat.Format8bppIndexed;
 			byte[] pixels = image.GetPixels().ToByteArray(mapping);
 			System.Drawing.Bitmap result = new System.Drawing.Bitmap((int)image.Width, (int)image.Height, format);
-			if (m_pGdiBitmap != null && m_pGdiBitmap.HorizontalResolution > 0 && m_pGdiBitmap.VerticalResolution > 0)
-				result.SetResolution(m_pGdiBitmap.HorizontalResolution, m_pGdiBitmap.VerticalResolution);
+			CopyResolution(m_pGdiBitmap, result);
 			_GdiBitmap = result;
 			if (colorSpace == ColorSpace.GrayScale)
 				SetGrayPalette(m_pGdiBitmap);

@@ -85,8 +85,7 @@ namespace Dalrivex.GraphicsMill
 			bool cmyk = bitmap.m_blnCmyk;
 			ColorProfile profile = bitmap.m_pColorProfile;
 			System.Drawing.Bitmap result = Dalrivex.GraphicsMill.Transforms.BitmapTransform.ToBitmap(pixels, bitmap.Width, bitmap.Height);
-			if (bitmap.HorizontalResolution > 0 && bitmap.VerticalResolution > 0)
-				result.SetResolution(bitmap.HorizontalResolution, bitmap.VerticalResolution);
+			Bitmap.CopyResolution(bitmap._GdiBitmap, result);
 			bitmap._GdiBitmap = result;
 			bitmap.m_blnCmyk = cmyk;
 			bitmap.m_pColorProfile = profile;
@@ -127,8 +126,7 @@ namespace Dalrivex.GraphicsMill
 				}
 				Bitmap result = new Bitmap(m_pBitmap.Width, m_pBitmap.Height, PixelFormat.Format8bppGrayScale);
 				result.CopyRows(System.Drawing.Imaging.PixelFormat.Format8bppIndexed, levels, 1, true);
-				if (m_pBitmap.HorizontalResolution > 0 && m_pBitmap.VerticalResolution > 0)
-					result._GdiBitmap.SetResolution(m_pBitmap.HorizontalResolution, m_pBitmap.VerticalResolution);
+				Bitmap.CopyResolution(m_pBitmap._GdiBitmap, result._GdiBitmap);
 				return result;
 			}
 			set

@@ -121,9 +121,17 @@ namespace Dalrivex.GraphicsMill
 		{
 			System.Drawing.Rectangle bounds = new System.Drawing.Rectangle(0, 0, source.Width, source.Height);
 			System.Drawing.Bitmap result = System.Drawing.Image.GetPixelFormatSize(source.PixelFormat) < 8 ? CopyBits(source) : source.Clone(bounds, source.PixelFormat);
-			if (source.HorizontalResolution > 0 && source.VerticalResolution > 0)
-				result.SetResolution(source.HorizontalResolution, source.VerticalResolution);
+			CopyResolution(source, result);
 			return result;
+		}
+
+		/// <summary>
+		/// Gives target the resolution of source, where source has one.
+		/// </summary>
+		internal static void CopyResolution(System.Drawing.Image source, System.Drawing.Bitmap target)
+		{
+			if (source != null && source.HorizontalResolution > 0 && source.VerticalResolution > 0)
+				target.SetResolution(source.HorizontalResolution, source.VerticalResolution);
 		}
 
 		/// <summary>

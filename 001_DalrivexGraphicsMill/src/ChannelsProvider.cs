@@ -27,8 +27,7 @@ namespace Dalrivex.GraphicsMill
 				if (source == null)
 					throw new Exception("The bitmap is empty.");
 				System.Drawing.Bitmap result = new System.Drawing.Bitmap(source.Width, source.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb);
-				if (source.HorizontalResolution > 0 && source.VerticalResolution > 0)
-					result.SetResolution(source.HorizontalResolution, source.VerticalResolution);
+				Bitmap.CopyResolution(source, result);
 				using (Graphics g = Graphics.FromImage(result))
 				{
 					g.Clear(background.ToGdiplusColor());

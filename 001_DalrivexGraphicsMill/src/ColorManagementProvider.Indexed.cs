@@ -113,8 +113,7 @@ namespace Dalrivex.GraphicsMill
 					Marshal.Copy(row, 0, (IntPtr)((long)indexed.Scan0 + (long)y * indexed.Stride), row.Length);
 				}
 				result.UnlockBits(indexed);
-				if (source.HorizontalResolution > 0 && source.VerticalResolution > 0)
-					result.SetResolution(source.HorizontalResolution, source.VerticalResolution);
+				Bitmap.CopyResolution(source, result);
 				m_pBitmap._GdiBitmap = result;
 			}
 			finally

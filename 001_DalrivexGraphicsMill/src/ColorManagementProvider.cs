@@ -54,8 +54,7 @@ namespace Dalrivex.GraphicsMill
 		internal static System.Drawing.Bitmap Redraw(System.Drawing.Bitmap source, int width, int height, System.Drawing.Imaging.PixelFormat format)
 		{
 			System.Drawing.Bitmap result = new System.Drawing.Bitmap(width, height, format);
-			if (source.HorizontalResolution > 0 && source.VerticalResolution > 0)
-				result.SetResolution(source.HorizontalResolution, source.VerticalResolution);
+			Bitmap.CopyResolution(source, result);
 			using (Graphics g = Graphics.FromImage(result))
 			{
 				bool sameSize = width == source.Width && height == source.Height;
@@ -92,8 +91,7 @@ namespace Dalrivex.GraphicsMill
 				}
 				argb.UnlockBits(input);
 				result.UnlockBits(output);
-				if (source.HorizontalResolution > 0 && source.VerticalResolution > 0)
-					result.SetResolution(source.HorizontalResolution, source.VerticalResolution);
+				Bitmap.CopyResolution(source, result);
 			}
 			return result;
 		}

@@ -149,8 +149,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 				{
 					ReportProgress(run, current, maximum);
 				});
-				if (input.HorizontalResolution > 0 && input.VerticalResolution > 0)
-					output.SetResolution(input.HorizontalResolution, input.VerticalResolution);
+				Bitmap.CopyResolution(input, output);
 				if (cmyk)
 					output = Bitmap.ToCmykGdiBitmap(output);
 				lock (run)

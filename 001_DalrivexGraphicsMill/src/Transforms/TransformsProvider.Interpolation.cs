@@ -33,8 +33,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 				using (System.Drawing.Bitmap argb = Dalrivex.GraphicsMill.Transforms.Resize.Resample(source, new Size(width, height), interpolationMode == InterpolationMode.Low ? ImageMagick.FilterType.Point
 					: interpolationMode == InterpolationMode.Medium ? ImageMagick.FilterType.Triangle : ImageMagick.FilterType.Catrom))
 					result = argb.Clone(new Rectangle(0, 0, width, height), format);
-				if (source.HorizontalResolution > 0 && source.VerticalResolution > 0)
-					result.SetResolution(source.HorizontalResolution, source.VerticalResolution);
+				Bitmap.CopyResolution(source, result);
 				m_pBitmap._GdiBitmap = result;
 			}
 			finally
