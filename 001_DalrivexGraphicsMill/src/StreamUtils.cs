@@ -105,8 +105,10 @@ namespace Dalrivex.GraphicsMill
                                               uintBytesToCopy - uintProccessedBytesTotalNumber,
                                               (uint)intBlockSize
                                           );
-                // The loop below advances by the full requested length on every pass.
-                pSrcStream.Read(pByteBuffer, 0, intBytesToCopy);
+                // The loop below advances by the number of bytes actually read on every pass.
+                intBytesToCopy = pSrcStream.Read(pByteBuffer, 0, intBytesToCopy);
+                if (intBytesToCopy == 0)
+                    break;
                 
                 for (
                         intProcessedBytesNumber = 0;
