@@ -63,7 +63,9 @@ namespace Dalrivex.GraphicsMill {
 
                 while (ui_bytes_copied < uintBytesToCopy) {
                     int_buffer_size = (int)Math.Min(uintBytesToCopy - ui_bytes_copied, (uint)cint_buffer);
-                    pSrcStream.Read(ui_buffer, 0, int_buffer_size);
+                    int_buffer_size = pSrcStream.Read(ui_buffer, 0, int_buffer_size);
+                    if (int_buffer_size <= 0)
+                        break;
 
                     for (int_bytes_iter = 0; int_bytes_iter < int_buffer_size; int_bytes_iter++) {
                         pDestBuffer[ui_bytes_copied] = ui_buffer[int_bytes_iter];
