@@ -115,7 +115,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 
             base.OnExportEncoderOptions(options);
 
-            MessageBox.Show("Encoded by " + _encodedBy);
+            System.Diagnostics.Debug.WriteLine("Encoded by " + _encodedBy);
 
         }
 
