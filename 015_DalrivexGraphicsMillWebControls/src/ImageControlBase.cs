@@ -155,6 +155,7 @@ namespace Dalrivex.GraphicsMill.WebControls
             // control has no server form.
             this._formClientID = this.GetFormClientID();
             this._isPageLoaded = true;
+            base.OnLoad(e);
         }
 
         /// <summary>
