@@ -98,9 +98,10 @@ namespace Dalrivex.GraphicsMill
 				do
 				{
 					int intCurrentBufferSize = (int)System.Math.Min(uintBytesToCopy - uintArrayOffset, intBufferSize);
-					// The return value is ignored; a short read leaves the rest of this chunk
-					// holding the previous chunk's bytes.
-					pSrcStream.Read(pBuffer, 0, intCurrentBufferSize);
+					// Only the bytes actually read are copied; stops early at end of stream.
+					intCurrentBufferSize = pSrcStream.Read(pBuffer, 0, intCurrentBufferSize);
+					if (intCurrentBufferSize <= 0)
+						break;
 
 					int intBufferIndex = 0;
 					while (intBufferIndex < intCurrentBufferSize)
