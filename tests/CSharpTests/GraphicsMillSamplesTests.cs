@@ -128,23 +128,45 @@ namespace CSharpTests
 				Assert.Equal(220, preview.Width);
 		}
 
+		/// <summary>
+		/// The pixels of the bottom-right quarter of the preview that the watermark text changes.
+		/// </summary>
+		private System.Collections.Generic.HashSet<System.Drawing.Point> WatermarkedPixels(string page, string handler, string picture)
+		{
+			string query = "Handlers/" + handler + "?imageId=" + ImageId(Page("Demos/" + page), picture) + "&thumbWidth=400&thumbHeight=400&fontFamily=DejaVu%20Sans&fontSize=Big&isBold=true&isItalic=false&isUnderlined=false&fontColor=ff0000";
+			System.Collections.Generic.HashSet<System.Drawing.Point> changed = new System.Collections.Generic.HashSet<System.Drawing.Point>();
+			using (System.Drawing.Bitmap plain = Picture(Get(query + "&preview=True&watermarkText=%20", "image/jpeg")))
+			using (System.Drawing.Bitmap marked = Picture(Get(query + "&preview=True&watermarkText=Mill", "image/jpeg")))
+			{
+				for (int y = marked.Height * 3 / 4; y < marked.Height; y++)
+					for (int x = marked.Width / 2; x < marked.Width; x++)
+						if (Math.Abs(marked.GetPixel(x, y).R - plain.GetPixel(x, y).R) > 60)
+							changed.Add(new System.Drawing.Point(x, y));
+			}
+			return changed;
+		}
+
 		[Theory]
 		[InlineData("Watermarking.aspx", "BitmapWatermarkHandler.ashx", "Lake.jpg")]
 		[InlineData("Watermarking.aspx?pipeline=true", "PipelineWatermarkHandler.ashx", "Lake.jpg")]
 		[InlineData("Watermarking.aspx?pipeline=true&colorSpace=cmyk", "PipelineCmykWatermarkHandler.ashx", "CmykLake.jpg")]
 		public void WatermarkWritesTheTextInTheCorner(string page, string handler, string picture)
 		{
-			string query = "Handlers/" + handler + "?imageId=" + ImageId(Page("Demos/" + page), picture) + "&thumbWidth=400&thumbHeight=400&fontFamily=DejaVu%20Sans&fontSize=Big&isBold=true&isItalic=false&isUnderlined=false&fontColor=ff0000";
-			using (System.Drawing.Bitmap plain = Picture(Get(query + "&preview=True&watermarkText=%20", "image/jpeg")))
-			using (System.Drawing.Bitmap marked = Picture(Get(query + "&preview=True&watermarkText=Mill", "image/jpeg")))
-			{
-				int changed = 0;
-				for (int y = marked.Height * 3 / 4; y < marked.Height; y++)
-					for (int x = marked.Width / 2; x < marked.Width; x++)
-						if (Math.Abs(marked.GetPixel(x, y).R - plain.GetPixel(x, y).R) > 60)
-							changed++;
-				Assert.True(changed > 20, changed + " pixels changed");
-			}
+			int changed = WatermarkedPixels(page, handler, picture).Count;
+			Assert.True(changed > 20, changed + " pixels changed");
+		}
+
+		/// <summary>
+		/// The CMYK watermark colours the letters, as the RGB one does (it had coloured the box
+		/// around them and left the letters see-through).
+		/// </summary>
+		[Fact]
+		public void TheCmykWatermarkColoursTheLettersAsTheRgbOneDoes()
+		{
+			System.Collections.Generic.HashSet<System.Drawing.Point> rgb = WatermarkedPixels("Watermarking.aspx?pipeline=true", "PipelineWatermarkHandler.ashx", "Lake.jpg");
+			System.Collections.Generic.HashSet<System.Drawing.Point> cmyk = WatermarkedPixels("Watermarking.aspx?pipeline=true&colorSpace=cmyk", "PipelineCmykWatermarkHandler.ashx", "CmykLake.jpg");
+			int both = cmyk.Count(rgb.Contains);
+			Assert.True(both > cmyk.Count / 2, both + " of " + cmyk.Count + " pixels as in RGB");
 		}
 
 		/// <summary>

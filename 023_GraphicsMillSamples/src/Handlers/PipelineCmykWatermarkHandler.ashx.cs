@@ -15,7 +15,7 @@ namespace GraphicsMillSamples.Handlers
     {        
         #region Code snippet
         /// <summary>
-        /// Text is drawn black on white and converted to grayscale. The grey levels then become the
+        /// Text is drawn white on black and converted to grayscale. The grey levels then become the
         /// alpha channel of a bitmap filled with the text colour.
         /// </summary>
         protected override void Watermark(string filename, Stream outputStream, WriterSettings writerSettings, string text, TextSettings textSettings)
@@ -27,11 +27,11 @@ namespace GraphicsMillSamples.Handlers
             // pixel for pixel.
             var textSize = Graphics.MeasureString(text, font);
             
-            using (var mask = new Bitmap(textSize.Width, textSize.Height, PixelFormat.Format24bppRgb, RgbColor.White))
+            using (var mask = new Bitmap(textSize.Width, textSize.Height, PixelFormat.Format24bppRgb, RgbColor.Black))
             {
                 using (var maskGraphics = mask.GetGraphics())
                 {
-                    var textBrush = new SolidBrush(RgbColor.Black); // black
+                    var textBrush = new SolidBrush(RgbColor.White); // white
                     maskGraphics.DrawString(text, font, textBrush, new System.Drawing.Point(0, 0));
                 }
 
