@@ -98,6 +98,14 @@ namespace CSharpTests
 		}
 
 		[Fact]
+		public void AnUploadNamedWithAnAmpersandIsShown()
+		{
+			string html = Upload("Demos/Resize.aspx", Page("Demos/Resize.aspx"), "Rock&Roll.jpg", m_pClient.GetByteArrayAsync("Gallery/Lake.jpg").Result);
+			using (System.Drawing.Bitmap preview = Picture(Get("Handlers/BitmapResizeHandler.ashx?imageId=" + ImageId(html, "Rock&amp;Roll.jpg") + "&preview=True&width=259&height=259&quality=High", "image/jpeg")))
+				Assert.Equal(259, preview.Width);
+		}
+
+		[Fact]
 		public void ResizeGivesThePreviewInsideItsBoxAndTheSizesAsZip()
 		{
 			string id = ImageId(Page("Demos/Resize.aspx?pipeline=true"), "Lake.jpg");

@@ -175,9 +175,9 @@ namespace GraphicsMillSamples.Tools
 
             var item = new GalleryItem
                            {
-                               Id = file.Attributes["id"].InnerXml,
-                               Name = file.Attributes["filename"].InnerXml,
-                               Path = HttpContext.Current.Server.MapPath(file.Attributes["path"].InnerXml)
+                               Id = file.Attributes["id"].Value,
+                               Name = file.Attributes["filename"].Value,
+                               Path = HttpContext.Current.Server.MapPath(file.Attributes["path"].Value)
                            };
 
             return item;
