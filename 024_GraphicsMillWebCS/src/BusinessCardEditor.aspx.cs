@@ -144,6 +144,8 @@ namespace GraphicsMillWebCS
                         layerBitmap.Draw(outputBitmap, layer.Left, layer.Top, 0, 0, CombineMode.Copy, 1f, InterpolationMode.HighSpeed);
                     }                    
                 }
+
+                layer.Dispose();
             }
 
             layerBitmap.Dispose();
