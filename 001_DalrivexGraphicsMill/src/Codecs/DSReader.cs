@@ -116,6 +116,10 @@ namespace Dalrivex.GraphicsMill.Codecs
 			{
 				// It ended between the two calls.
 			}
+			catch (System.InvalidOperationException)
+			{
+				// Mono's way of saying the same.
+			}
 			m_pDecoder.Dispose();
 			m_pDecoder = null;
 			m_abtFrame = null;
