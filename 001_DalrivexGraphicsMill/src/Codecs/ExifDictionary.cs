@@ -333,18 +333,18 @@ namespace Dalrivex.GraphicsMill.Codecs
 		{
 			switch (type)
 			{
-				case 2:
+				case ASCII:
 					return typeof(string);
-				case 3:
-				case 4:
+				case SHORT:
+				case LONG:
 				case 13:
 					return typeof(long);
-				case 5:
+				case RATIONAL:
 					return typeof(UnsignedRational);
 				case 8:
 				case 9:
 					return typeof(int);
-				case 10:
+				case SRATIONAL:
 					return typeof(Rational);
 				case 11:
 					return typeof(float);
