@@ -40,7 +40,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 		/// </summary>
 		public static List<TiffEntry> ReadDirectory(byte[] tiff, int offset, out int next)
 		{
-			bool little = tiff[0] == (byte)'I';
+			bool little = tiff[0] == 'I';
 			List<TiffEntry> entries = new List<TiffEntry>();
 			int count = ReadInt(tiff, offset, 2, little);
 			for (int i = 0; i < count; i++)
