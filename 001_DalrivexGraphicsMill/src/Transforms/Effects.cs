@@ -298,8 +298,8 @@ namespace Dalrivex.GraphicsMill.Transforms
 
 		internal override System.Drawing.Bitmap Apply(System.Drawing.Bitmap source, Action<int, int> progress)
 		{
-			float a = m_intAmount / 100f;
-			return Convolve(source, new float[] { -a / 8, -a / 8, -a / 8, -a / 8, 1 + a, -a / 8, -a / 8, -a / 8, -a / 8 }, 0, progress);
+			float amount = m_intAmount / 100f;
+			return Convolve(source, new float[] { -amount / 8, -amount / 8, -amount / 8, -amount / 8, 1 + amount, -amount / 8, -amount / 8, -amount / 8, -amount / 8 }, 0, progress);
 		}
 	}
 
