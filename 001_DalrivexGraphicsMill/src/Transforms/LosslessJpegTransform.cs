@@ -67,7 +67,7 @@ namespace Dalrivex.GraphicsMill.Transforms
 			MemoryStream copy = new MemoryStream();
 			stream.CopyTo(copy);
 			byte[] data = copy.ToArray();
-			if (data.Length < 2 || data[0] != 0xFF || data[1] != 0xD8)
+			if (data.Length < 2 || data[0] != 0xFF || data[1] != (int)JPEG_MARKER.SOI)
 				throw new MediaUnsupportedException();
 			jpeg_decompress_struct info = ReadHeader(data);
 			int maxH = 1;
@@ -213,10 +213,10 @@ namespace Dalrivex.GraphicsMill.Transforms
 		private static int[][] ReadQuantizationTables(byte[] data)
 		{
 			int[][] tables = new int[4][];
-			for (int position = 2; position + 4 <= data.Length && data[position] == 0xFF && data[position + 1] != 0xDA; position += 2 + (data[position + 2] << 8 | data[position + 3]))
+			for (int position = 2; position + 4 <= data.Length && data[position] == 0xFF && data[position + 1] != (int)JPEG_MARKER.SOS; position += 2 + (data[position + 2] << 8 | data[position + 3]))
 			{
 				int end = position + 2 + (data[position + 2] << 8 | data[position + 3]);
-				for (int i = position + 4; data[position + 1] == 0xDB && i < end; )
+				for (int i = position + 4; data[position + 1] == (int)JPEG_MARKER.DQT && i < end; )
 				{
 					bool wide = data[i] >> 4 != 0;
 					int[] table = tables[data[i++] & 3] = new int[64];
