@@ -331,8 +331,8 @@ namespace Dalrivex.GraphicsMill.WebControls
                 // Numbers are parsed with the invariant format, and bool.Parse takes "true" or
                 // "false" in any case. Enum names are character-code decoded like strings and
                 // matched ignoring case.
-                Type type2 = parameter.ParameterType;
-                if (type2.IsArray)
+                Type parameterType = parameter.ParameterType;
+                if (parameterType.IsArray)
                 {
                     string tempstring = methodArgs[i];
                     // Array arguments arrive wrapped in one character on each side, with
@@ -340,42 +340,42 @@ namespace Dalrivex.GraphicsMill.WebControls
                     // first and last characters are dropped without checking what they are.
                     string[] tempstringarray = tempstring.Substring(1, tempstring.Length - 2).Split(',');
 
-                    if (type2.Equals(typeof(byte[])))
+                    if (parameterType.Equals(typeof(byte[])))
                     {
                         byte[] temparray = new byte[tempstringarray.Length];
                         for (int j = 0; j < tempstringarray.Length; j++)
                             temparray[j] = byte.Parse(tempstringarray[j], nfi);
                         args[i] = temparray;
                     }
-                    else if (type2.Equals(typeof(int[])))
+                    else if (parameterType.Equals(typeof(int[])))
                     {
                         int[] temparray = new int[tempstringarray.Length];
                         for (int j = 0; j < tempstringarray.Length; j++)
                             temparray[j] = int.Parse(tempstringarray[j], nfi);
                         args[i] = temparray;
                     }
-                    else if (type2.Equals(typeof(float[])))
+                    else if (parameterType.Equals(typeof(float[])))
                     {
                         float[] temparray = new float[tempstringarray.Length];
                         for (int j = 0; j < tempstringarray.Length; j++)
                             temparray[j] = float.Parse(tempstringarray[j], nfi);
                         args[i] = temparray;
                     }
-                    else if (type2.Equals(typeof(double[])))
+                    else if (parameterType.Equals(typeof(double[])))
                     {
                         double[] temparray = new double[tempstringarray.Length];
                         for (int j = 0; j < tempstringarray.Length; j++)
                             temparray[j] = double.Parse(tempstringarray[j], nfi);
                         args[i] = temparray;
                     }
-                    else if (type2.Equals(typeof(bool[])))
+                    else if (parameterType.Equals(typeof(bool[])))
                     {
                         bool[] temparray = new bool[tempstringarray.Length];
                         for (int j = 0; j < tempstringarray.Length; j++)
                             temparray[j] = bool.Parse(tempstringarray[j]);
                         args[i] = temparray;
                     }
-                    else if (type2.Equals(typeof(string[])))
+                    else if (parameterType.Equals(typeof(string[])))
                     {
                         string[] temparray = new string[tempstringarray.Length];
                         for (int j = 0; j < tempstringarray.Length; j++)
@@ -387,35 +387,35 @@ namespace Dalrivex.GraphicsMill.WebControls
                             String.Format(
                             new System.Globalization.CultureInfo("en-us", true),
                             StringResources.GetString("TypeNotSupportedForMarshalling"),
-                            type2.FullName + "[]"
+                            parameterType.FullName + "[]"
                             )
                             );
                 }
                 else
-                    if (type2.Equals(typeof(byte)))
+                    if (parameterType.Equals(typeof(byte)))
                         args[i] = byte.Parse(methodArgs[i], nfi);
                     else
-                        if (type2.Equals(typeof(int)))
+                        if (parameterType.Equals(typeof(int)))
                             args[i] = int.Parse(methodArgs[i], nfi);
                         else
-                            if (type2.Equals(typeof(float)))
+                            if (parameterType.Equals(typeof(float)))
                                 args[i] = float.Parse(methodArgs[i], nfi);
                             else
-                                if (type2.Equals(typeof(double)))
+                                if (parameterType.Equals(typeof(double)))
                                     args[i] = double.Parse(methodArgs[i], nfi);
                                 else
-                                    if (type2.Equals(typeof(bool)))
+                                    if (parameterType.Equals(typeof(bool)))
                                         args[i] = bool.Parse(methodArgs[i]);
                                     else
-                                        if (type2.Equals(typeof(string)))
+                                        if (parameterType.Equals(typeof(string)))
                                             args[i] = DecodeRemoteScriptingString(methodArgs[i]);
                                         else
-                                            if (type2.IsEnum)
-                                                args[i] = Enum.Parse(type2, DecodeRemoteScriptingString(methodArgs[i]), true);
+                                            if (parameterType.IsEnum)
+                                                args[i] = Enum.Parse(parameterType, DecodeRemoteScriptingString(methodArgs[i]), true);
                                             else
-                                                if (type2.IsClass)
-                                                    if (type2.Equals(typeof(Color)) || type2.Equals(typeof(RgbColor)) ||
-type2.Equals(typeof(CmykColor)) || type2.Equals(typeof(GrayScaleColor)))
+                                                if (parameterType.IsClass)
+                                                    if (parameterType.Equals(typeof(Color)) || parameterType.Equals(typeof(RgbColor)) ||
+parameterType.Equals(typeof(CmykColor)) || parameterType.Equals(typeof(GrayScaleColor)))
                                                     {
                                                         try
                                                         {
@@ -436,7 +436,7 @@ type2.Equals(typeof(CmykColor)) || type2.Equals(typeof(GrayScaleColor)))
                                                             switch (colorType)
                                                             {
                                                                 case "RgbColor":
-                                                                    if(type2.Equals(typeof(Color)) || type2.Equals(typeof(RgbColor)))
+                                                                    if(parameterType.Equals(typeof(Color)) || parameterType.Equals(typeof(RgbColor)))
                                                                         args[i] = Color.FromArgb(
                                                                             byte.Parse(coordinates[0], nfi),
                                                                             byte.Parse(coordinates[1], nfi),
@@ -447,7 +447,7 @@ type2.Equals(typeof(CmykColor)) || type2.Equals(typeof(GrayScaleColor)))
                                                                         throw new ArgumentException(StringResources.GetString("IncorrectParameterType"));
                                                                     break;
                                                                 case "CmykColor":
-                                                                    if (type2.Equals(typeof(Color)) || type2.Equals(typeof(CmykColor)))
+                                                                    if (parameterType.Equals(typeof(Color)) || parameterType.Equals(typeof(CmykColor)))
                                                                         args[i] = Color.FromAcmyk(
                                                                             byte.Parse(coordinates[0], nfi),
                                                                             byte.Parse(coordinates[1], nfi),
@@ -459,7 +459,7 @@ type2.Equals(typeof(CmykColor)) || type2.Equals(typeof(GrayScaleColor)))
                                                                         throw new ArgumentException(StringResources.GetString("IncorrectParameterType"));
                                                                     break;
                                                                 case "GrayScaleColor":
-                                                                    if (type2.Equals(typeof(Color)) || type2.Equals(typeof(GrayScaleColor)))
+                                                                    if (parameterType.Equals(typeof(Color)) || parameterType.Equals(typeof(GrayScaleColor)))
                                                                         args[i] = Color.FromAGrayScale(
                                                                             byte.Parse(coordinates[0], nfi),
                                                                             byte.Parse(coordinates[1], nfi)
@@ -484,7 +484,7 @@ type2.Equals(typeof(CmykColor)) || type2.Equals(typeof(GrayScaleColor)))
                                                         String.Format(
                                                         new System.Globalization.CultureInfo("en-us", true),
                                                         StringResources.GetString("TypeNotSupportedForMarshalling"),
-                                                        type2.FullName
+                                                        parameterType.FullName
                                                         )
                                                         );
                                                 else
@@ -492,7 +492,7 @@ type2.Equals(typeof(CmykColor)) || type2.Equals(typeof(GrayScaleColor)))
                                                         String.Format(
                                                         new System.Globalization.CultureInfo("en-us", true),
                                                         StringResources.GetString("TypeNotSupportedForMarshalling"),
-                                                        type2.FullName
+                                                        parameterType.FullName
                                                         )
                                                         );
             }
