@@ -15,48 +15,48 @@ namespace Dalrivex.GraphicsMill.Codecs
     {
       unsafe
       {
-        ImagingFramework.StripesTransition* objPtr1 = (ImagingFramework.StripesTransition*) 0;
-        bool flag1 = false;
+        ImagingFramework.StripesTransition* transition = (ImagingFramework.StripesTransition*) 0;
+        bool succeeded = false;
         try
         {
           // Allocates 28 bytes of native memory for the transition object; a null result falls
           // through to the "Unable to commit memory." exception below.
-          ImagingFramework.StripesTransition* pr1 = (ImagingFramework.StripesTransition*) Module1.@new(28U);
-          bool flag2 = false;
+          ImagingFramework.StripesTransition* memory = (ImagingFramework.StripesTransition*) Module1.@new(28U);
+          bool constructed = false;
           try
           {
-            if (pr1 != null)
+            if (memory != null)
             {
-              objPtr1 = Module1.pg(pr1);
-              flag2 = true;
+              transition = Module1.pg(memory);
+              constructed = true;
             }
             else
-              objPtr1 = (ImagingFramework.StripesTransition*) 0;
-            flag2 = true;
+              transition = (ImagingFramework.StripesTransition*) 0;
+            constructed = true;
           }
           finally
           {
             // Frees the raw allocation only if construction did not reach the end of the try, so a
             // failing initialiser cannot leak it.
-            if (!flag2)
-              Module1.delete((void*) pr1);
+            if (!constructed)
+              Module1.delete((void*) memory);
           }
           // Assigned before the null check so that the cleanup in the finally block sees whatever
           // pointer exists.
-          this.m_pInternalTransition = (ImagingFramework.AviTransition*) objPtr1;
-          if (objPtr1 == null)
+          this.m_pInternalTransition = (ImagingFramework.AviTransition*) transition;
+          if (transition == null)
             throw new UnexpectedException("Unable to commit memory.");
           // Set through the validating setters, so an undefined mode or a stripe count of zero or
           // less throws here and triggers the cleanup.
           this._Mode = mode;
           this._StripeCount = stripeCount;
-          flag1 = true;
+          succeeded = true;
         }
         finally
         {
           // Any failure after allocation tears the object down through qd, leaving no half-built
           // native transition.
-          if (!flag1)
+          if (!succeeded)
             this.qd();
         }
       }
@@ -69,36 +69,36 @@ namespace Dalrivex.GraphicsMill.Codecs
     {
       unsafe
       {
-        ImagingFramework.StripesTransition* objPtr1 = (ImagingFramework.StripesTransition*) 0;
-        bool flag1 = false;
+        ImagingFramework.StripesTransition* transition = (ImagingFramework.StripesTransition*) 0;
+        bool succeeded = false;
         try
         {
-          ImagingFramework.StripesTransition* pr1 = (ImagingFramework.StripesTransition*) Module1.@new(28U);
-          bool flag2 = false;
+          ImagingFramework.StripesTransition* memory = (ImagingFramework.StripesTransition*) Module1.@new(28U);
+          bool constructed = false;
           try
           {
-            if (pr1 != null)
+            if (memory != null)
             {
-              objPtr1 = Module1.pg(pr1);
-              flag2 = true;
+              transition = Module1.pg(memory);
+              constructed = true;
             }
             else
-              objPtr1 = (ImagingFramework.StripesTransition*) 0;
-            flag2 = true;
+              transition = (ImagingFramework.StripesTransition*) 0;
+            constructed = true;
           }
           finally
           {
-            if (!flag2)
-              Module1.delete((void*) pr1);
+            if (!constructed)
+              Module1.delete((void*) memory);
           }
-          this.m_pInternalTransition = (ImagingFramework.AviTransition*) objPtr1;
-          if (objPtr1 == null)
+          this.m_pInternalTransition = (ImagingFramework.AviTransition*) transition;
+          if (transition == null)
             throw new UnexpectedException("Unable to commit memory.");
-          flag1 = true;
+          succeeded = true;
         }
         finally
         {
-          if (!flag1)
+          if (!succeeded)
             this.qd();
         }
       }
