@@ -168,9 +168,8 @@ namespace Dalrivex.GraphicsMill.Codecs
       get
       {
         // The native flag is 1 for HorizontalIn; any other value reads back as HorizontalOut.
-        int num = Module1.pf(
-          (ImagingFramework.StripesTransition*) this.m_pInternalTransition) == 1 ? 0 : 1;
-        return (AviStripesTransitionMode) num;
+        return Module1.pf(
+          (ImagingFramework.StripesTransition*) this.m_pInternalTransition) == 1 ? AviStripesTransitionMode.HorizontalIn : AviStripesTransitionMode.HorizontalOut;
       }
       set
       {
