@@ -33,7 +33,7 @@ namespace Dalrivex.GraphicsMill.Codecs
         throw new ArgumentNullException(nameof (writer));
       // Repeated calls reuse one handle, so a single ReturnEvent releases it.
       if (!this.m_objPinnedHandle.IsAllocated)
-        this.m_objPinnedHandle = GCHandle.Alloc((object) this);
+        this.m_objPinnedHandle = GCHandle.Alloc(this);
       this.m_pAviWriter = writer;
       return ((IntPtr) this.m_objPinnedHandle).ToPointer();
     }
@@ -45,16 +45,16 @@ namespace Dalrivex.GraphicsMill.Codecs
     {
       if (this.m_objPinnedHandle.IsAllocated)
         this.m_objPinnedHandle.Free();
-      this.m_pAviWriter = (AviWriter) null;
+      this.m_pAviWriter = null;
     }
 
     public event AviDrawTransitionEventHandler DrawTransition
     {
       [MethodImpl(MethodImplOptions.Synchronized)] add {
-        this.DrawTransitionEvent = (AviDrawTransitionEventHandler) Delegate.Combine((Delegate) this.DrawTransitionEvent, (Delegate) value);
+        this.DrawTransitionEvent = (AviDrawTransitionEventHandler) Delegate.Combine(this.DrawTransitionEvent, value);
       }
       [MethodImpl(MethodImplOptions.Synchronized)] remove {
-        this.DrawTransitionEvent = (AviDrawTransitionEventHandler) Delegate.Remove((Delegate) this.DrawTransitionEvent, (Delegate) value);
+        this.DrawTransitionEvent = (AviDrawTransitionEventHandler) Delegate.Remove(this.DrawTransitionEvent, value);
       }
     }
 

@@ -10,7 +10,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 		public AviEncoderOptions()
 		{
 			// The proxy wraps this instance and records the AVI format on it.
-			EncoderOptionsProxy proxy = new EncoderOptionsProxy((EncoderOptions)this);
+			EncoderOptionsProxy proxy = new EncoderOptionsProxy(this);
 			m_pProxy = proxy;
 			proxy._MediaFormat = MediaFormat.Avi;
 		}

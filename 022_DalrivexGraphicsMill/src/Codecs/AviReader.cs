@@ -299,7 +299,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 
     protected internal sealed override IFrame OnFrameLoad(int index)
     {
-      return (IFrame) new AviFrame((FormatReader) this, index);
+      return new AviFrame(this, index);
     }
 
     protected internal sealed override void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)

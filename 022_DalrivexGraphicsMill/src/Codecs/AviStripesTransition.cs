@@ -173,7 +173,7 @@ namespace Dalrivex.GraphicsMill.Codecs
       }
       set
       {
-        Validator.ValidateEnum("mode", typeof (AviStripesTransitionMode), (object) value);
+        Validator.ValidateEnum("mode", typeof (AviStripesTransitionMode), value);
         unsafe
         {
           // Stores 1 for HorizontalIn and 0 otherwise, the inverse of the enum's numeric values.
