@@ -141,8 +141,7 @@ internal static unsafe ImagingFramework.AviCompressor** CopyCompressorsBackward(
 /// here.
 /// </summary>
 internal static unsafe void OnTransitionCallback(ImagingFramework.CallbackTransition* pTransition, uint uintFrameIndex, uint uintInterFramesTotal, void* pTag) {
-  void* pvoid = pTag;
-  GCHandle gcHandle = GCHandle.FromIntPtr(new IntPtr(pvoid));
+  GCHandle gcHandle = GCHandle.FromIntPtr(new IntPtr(pTag));
   ((Dalrivex.GraphicsMill.Codecs.AviCustomTransition) gcHandle.Target).OnDrawTransition(pTransition, uintFrameIndex, uintInterFramesTotal);
 }
 
@@ -165,8 +164,7 @@ internal static unsafe ImagingFramework.BitmapData* DetachBitmap(ImagingFramewor
 }
 
 internal static unsafe void OnWatermarkCallback(uint uintFrameIndex, int bInterFrame, ImagingFramework.BitmapData* pFrameBitmap, void* pTag) {
-  void* pvoid = pTag;
-  GCHandle gcHandle = GCHandle.FromIntPtr(new IntPtr(pvoid));
+  GCHandle gcHandle = GCHandle.FromIntPtr(new IntPtr(pTag));
   ((Dalrivex.GraphicsMill.Codecs.AviWatermark) gcHandle.Target).OnDrawWatermark(uintFrameIndex, bInterFrame, pFrameBitmap);
 }
 }
