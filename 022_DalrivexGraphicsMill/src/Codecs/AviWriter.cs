@@ -1243,15 +1243,15 @@ namespace Dalrivex.GraphicsMill.Codecs
     {
       if(frame != null)
       {
-        AviCustomTransition comTransition = frame._Transition as AviCustomTransition;
+        AviCustomTransition customTransition = frame._Transition as AviCustomTransition;
         
-        if(comTransition != null)
+        if(customTransition != null)
         {
           // The handle is released before the native callback is cleared; both steps happen here
           // and nothing else runs between them.
-          comTransition.ReturnEvent();
+          customTransition.ReturnEvent();
 
-          Module1.AviFrame_ImportTransition((ImagingFramework.CallbackTransition*)comTransition._InternalTransition, 0);
+          Module1.AviFrame_ImportTransition((ImagingFramework.CallbackTransition*)customTransition._InternalTransition, 0);
         }
       }
     }
