@@ -205,10 +205,10 @@ namespace Dalrivex.GraphicsMill.Codecs
         // Integer division truncates, and a rate of 0 gives 0 rather than a division error.
         this.CheckOpened();
         int framesPerSecond = this._FramesPerSecond;
-        int num = 0;
+        int duration = 0;
         if (framesPerSecond != 0)
-          num = this.m_pProxy._FrameCount * 100 / framesPerSecond;
-        return num;
+          duration = this.m_pProxy._FrameCount * 100 / framesPerSecond;
+        return duration;
       }
     }
 
