@@ -23,8 +23,8 @@ namespace Dalrivex.GraphicsMill.Codecs
   ]
   public sealed partial class AviWatermark : LockableObject
   {
-    private AviDrawWatermarkEventHandler setDrawingWatermark;
-    private AviDrawWatermarkEventHandler setDrawnWatermark;
+    private AviDrawWatermarkEventHandler m_pDrawingWatermarkHandler;
+    private AviDrawWatermarkEventHandler m_pDrawnWatermarkHandler;
 
     private bool m_bBitmapVisible;
     private Point m_objBitmapOffset;
@@ -55,9 +55,9 @@ namespace Dalrivex.GraphicsMill.Codecs
     {
       try
       {
-        setDrawingWatermark = null;
+        m_pDrawingWatermarkHandler = null;
 
-        setDrawnWatermark = null;
+        m_pDrawnWatermarkHandler = null;
 
         _BitmapVisible = false;
 
@@ -1102,12 +1102,12 @@ namespace Dalrivex.GraphicsMill.Codecs
       [MethodImpl(MethodImplOptions.Synchronized)]
       add
       {
-        this.setDrawingWatermark = (AviDrawWatermarkEventHandler) Delegate.Combine(this.setDrawingWatermark, value);
+        this.m_pDrawingWatermarkHandler = (AviDrawWatermarkEventHandler) Delegate.Combine(this.m_pDrawingWatermarkHandler, value);
       }
       [MethodImpl(MethodImplOptions.Synchronized)]
       remove
       {
-        this.setDrawingWatermark = (AviDrawWatermarkEventHandler) Delegate.Remove(this.setDrawingWatermark, value);
+        this.m_pDrawingWatermarkHandler = (AviDrawWatermarkEventHandler) Delegate.Remove(this.m_pDrawingWatermarkHandler, value);
       }
     }
     [SpecialName]
@@ -1115,7 +1115,7 @@ namespace Dalrivex.GraphicsMill.Codecs
     {
       // Copies the delegate to a local first, so a handler removed on another thread between the
       // null check and the call cannot cause a NullReferenceException.
-      AviDrawWatermarkEventHandler handler = this.setDrawingWatermark;
+      AviDrawWatermarkEventHandler handler = this.m_pDrawingWatermarkHandler;
 
       if(handler != null)
       {
@@ -1144,19 +1144,19 @@ namespace Dalrivex.GraphicsMill.Codecs
       [MethodImpl(MethodImplOptions.Synchronized)]
       add
       {
-        this.setDrawnWatermark = (AviDrawWatermarkEventHandler) Delegate.Combine(this.setDrawnWatermark, value);
+        this.m_pDrawnWatermarkHandler = (AviDrawWatermarkEventHandler) Delegate.Combine(this.m_pDrawnWatermarkHandler, value);
       }
       [MethodImpl(MethodImplOptions.Synchronized)]
       remove
       {
-        this.setDrawnWatermark = (AviDrawWatermarkEventHandler) Delegate.Remove(this.setDrawnWatermark, value);
+        this.m_pDrawnWatermarkHandler = (AviDrawWatermarkEventHandler) Delegate.Remove(this.m_pDrawnWatermarkHandler, value);
       }
     }
     [SpecialName]
     protected void raise_DrawnWatermark(Object sender, AviDrawWatermarkEventArgs e)
     {
       // Same local copy as above, for the same reason.
-      AviDrawWatermarkEventHandler handler = this.setDrawnWatermark;
+      AviDrawWatermarkEventHandler handler = this.m_pDrawnWatermarkHandler;
 
       if(handler != null)
       {
