@@ -27,7 +27,7 @@ Public Class Form1
         'Add any initialization after the InitializeComponent() call.
         InitializeSample()
 
-        _openFileDialog.Filter = FormatManager.GetFormatDescription(7L) & "|" & FormatManager.GetFilterString(7L)
+        _openFileDialog.Filter = FormatManager.GetFormatDescription(MediaFormat.Gif) & "|" & FormatManager.GetFilterString(MediaFormat.Gif)
 
         ' This puts the menus into the no-document state; the viewer exists by now, so the full
         ' reset runs.
@@ -402,7 +402,7 @@ Public Class Form1
 
     Private Sub _saveAsMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _saveAsMenuItem.Click
         ' The save dialog is shared with Save Frame As, so its filter is set again each time.
-        Me._saveFileDialog.Filter = FormatManager.GetFormatDescription(7L) & "|" & FormatManager.GetFilterString(7L)
+        Me._saveFileDialog.Filter = FormatManager.GetFormatDescription(MediaFormat.Gif) & "|" & FormatManager.GetFilterString(MediaFormat.Gif)
         If Me._saveFileDialog.ShowDialog() = DialogResult.OK Then
             Me.SaveGifAs(Me._saveFileDialog.FileName)
             Me._saveMenuItem.Enabled = False
