@@ -228,12 +228,12 @@ Public Class Form1
     End Function
 
     Private Sub CreateThumbnails()
-        Dim dates As String()
+        Dim frameNames As String()
         Dim bitmaps() As Bitmap
         Try
             Me.ClearPreviewList()
 
-            Me._gifManager.GetFramesThumbnails(bitmaps, dates)
+            Me._gifManager.GetFramesThumbnails(bitmaps, frameNames)
 
             Dim i As Integer
             For i = 0 To bitmaps.Length - 1
@@ -241,7 +241,7 @@ Public Class Form1
                 Me._thumbnailsImageList.Images.Add(bitmaps(i).ToGdiplusBitmap)
                 ' The image index i matches the ImageList position only because both lists were
                 ' cleared together above.
-                Me._thumbnailsListView.Items.Add(New ListViewItem(String.Format("{0}: {1}", i, dates(i)), i))
+                Me._thumbnailsListView.Items.Add(New ListViewItem(String.Format("{0}: {1}", i, frameNames(i)), i))
 
             Next
 
