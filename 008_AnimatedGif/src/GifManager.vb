@@ -156,17 +156,17 @@ Public Class GifManager
     Public Sub GetFramesThumbnails(ByRef thumbnails As Bitmap(), ByRef layersNames As String())
         AlerIfNotOpened()
 
-        Dim lastFrame As Integer = _gifReader.FrameCount
+        Dim framesCount As Integer = _gifReader.FrameCount
 
         ' With FrameCount 0, both arrays become empty and the loop below does nothing.
-        ReDim thumbnails(lastFrame - 1)    ' Index a zero-based array
-        ReDim layersNames(lastFrame - 1)
+        ReDim thumbnails(framesCount - 1)    ' Index a zero-based array
+        ReDim layersNames(framesCount - 1)
 
         ' Prepare pen
         Dim borderPen As New Dalrivex.GraphicsMill.Drawing.Pen(RgbColor.Black, 1)
         borderPen.Alignment = System.Drawing.Drawing2D.PenAlignment.Inset
 
-        For frameIndex As Integer = 0 To lastFrame - 1
+        For frameIndex As Integer = 0 To framesCount - 1
             Dim sourceFrame As GifFrame = CType(_gifReader.LoadFrame(frameIndex), GifFrame)
 
             layersNames(frameIndex) = sourceFrame.Name
