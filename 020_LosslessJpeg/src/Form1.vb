@@ -267,7 +267,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub bitmap_Changed(ByVal sender As Object, ByVal e As BitmapChangedEventArgs)
         'Checks the change parameter
-        If Not (e.Change.Equals(CType(48, Dalrivex.GraphicsMill.BitmapChange)) Or e.Change.Equals(CType(47, Dalrivex.GraphicsMill.BitmapChange))) Then
+        If Not (e.Change.Equals(Dalrivex.GraphicsMill.BitmapChange.Redo) Or e.Change.Equals(Dalrivex.GraphicsMill.BitmapChange.Undo)) Then
             While _eventsBitmap.Count > _actionsBitmap
                 _eventsBitmap.RemoveAt(_eventsBitmap.Count - 1)
                 ' The index is taken after the shorter list has lost its entry, so it points at
