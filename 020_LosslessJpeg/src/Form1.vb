@@ -344,7 +344,7 @@ Partial Public Class Form1
         ' again. The flag keeps them from parsing again.
         If Not _isExceptionOccured Then
             ' Character 13 is Enter.
-            If e.KeyChar = Convert.ToChar(13) Then
+            If e.KeyChar = Convert.ToChar(Keys.Enter) Then
                 Try
                     ' Parse combo box zoom text and set viewer zoom 
                     ParseComboBoxZoomText()
