@@ -689,10 +689,10 @@ Public Class mainForm
 
         ' Enter (13) moves focus back to the list. The commit then happens in the LostFocus
         ' handler.
-        If (e.KeyChar = Convert.ToChar(13)) Then
+        If (e.KeyChar = Convert.ToChar(Keys.Enter)) Then
             lvi.Focused = True
             metaListView.Focus()
-        ElseIf (e.KeyChar = Convert.ToChar(27)) Then
+        ElseIf (e.KeyChar = Convert.ToChar(Keys.Escape)) Then
             ' Cancelling editing
             txtValue.Text = lvi.SubItems(2).Text
             metaListView.Focus()
