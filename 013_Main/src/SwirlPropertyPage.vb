@@ -69,7 +69,7 @@ Partial Public Class SwirlPropertyPage
         End If
     End Sub
 
-    Private Sub textBoxHeight_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxCenterY.TextChanged
+    Private Sub textBoxCenterY_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxCenterY.TextChanged
         If Not (_bitmap Is Nothing) Then
             Dim nfi As New System.Globalization.NumberFormatInfo
             Dim previousValue As Integer = centerY
