@@ -32,19 +32,19 @@ Partial Public Class SwirlPropertyPage
 
     Public ReadOnly Property Transform() As Dalrivex.GraphicsMill.Transforms.BitmapTransform Implements ITransformPropertyPage.Transform
         Get
-            Dim ir As Dalrivex.GraphicsMill.Transforms.InterpolationMode
+            Dim interpolation As Dalrivex.GraphicsMill.Transforms.InterpolationMode
             If RadioButtonLow.Checked Then
-                ir = Transforms.InterpolationMode.NearestNeighbor
+                interpolation = Transforms.InterpolationMode.NearestNeighbor
             ElseIf RadioButtonHigh.Checked Then
-                ir = Transforms.InterpolationMode.Bicubic
+                interpolation = Transforms.InterpolationMode.Bicubic
             Else
                 ' Medium, the default, and any state with neither Low nor High checked give
                 ' bilinear.
-                ir = Transforms.InterpolationMode.Bilinear
+                interpolation = Transforms.InterpolationMode.Bilinear
             End If
 
             ' Strength is the slider value, 0 to 100 with a default of 10.
-            Return New Dalrivex.GraphicsMill.Transforms.Swirl(centerX, centerY, CSng(Me.TrackBarTextScale.Value), Dalrivex.GraphicsMill.RgbColor.White, ir)
+            Return New Dalrivex.GraphicsMill.Transforms.Swirl(centerX, centerY, CSng(Me.TrackBarTextScale.Value), Dalrivex.GraphicsMill.RgbColor.White, interpolation)
         End Get
     End Property
 
