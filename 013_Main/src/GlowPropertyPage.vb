@@ -27,7 +27,7 @@ Public Class GlowPropertyPage
         Get
             ' Built anew on every read from the current slider values, so intensity stays within 1
             ' to 10 and spread within 1 to 100 pixels.
-            Return New Dalrivex.GraphicsMill.Transforms.Glow(CType(Dalrivex.GraphicsMill.RgbColor.Blue, Dalrivex.GraphicsMill.Color), CSng(Me.TrackBarTextIntensity.Value), CSng(Me.TrackBarTextSpread.Value), True)
+            Return New Dalrivex.GraphicsMill.Transforms.Glow(Dalrivex.GraphicsMill.RgbColor.Blue, CSng(Me.TrackBarTextIntensity.Value), CSng(Me.TrackBarTextSpread.Value), True)
         End Get
     End Property
 
