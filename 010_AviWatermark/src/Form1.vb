@@ -218,7 +218,7 @@ Public Class Form1
         Try
             ' Each update starts from a fresh copy of the clean frame, so watermarks from earlier
             ' settings never pile up.
-            _previewImage = CType(_cleanFrameImage.Clone(), Bitmap)
+            _previewImage = _cleanFrameImage.Clone()
 
             UpdateImageWatermarkPreview()
             UpdateTextWatermarkPreview()
