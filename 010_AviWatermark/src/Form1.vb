@@ -451,8 +451,7 @@ Public Class Form1
     Private Function GetEnumFromComboBox(ByVal enumType As Type, ByVal comboBox As ComboBox) As Object
         ' Parsing the item text works because the combo holds exactly the names from
         ' Enum.GetNames. A Nothing SelectedItem would throw.
-        Dim result As Object = System.Enum.Parse(enumType, comboBox.SelectedItem.ToString())
-        Return result
+        Return System.Enum.Parse(enumType, comboBox.SelectedItem.ToString())
     End Function
 
     ''' <summary>
@@ -499,8 +498,7 @@ Public Class Form1
         Try
             result = ParseOffset(xTextBox, yTextBox)
         Catch
-            Dim defaultOffset As New Point(0, 0)
-            result = defaultOffset
+            result = New Point(0, 0)
         End Try
 
         Return result
