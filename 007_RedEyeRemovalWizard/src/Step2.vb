@@ -61,10 +61,10 @@ Public Class Step2
 
         ' The smaller of the two ratios fits the whole face rectangle in the viewer, e.g. a
         ' 400x300 viewer and a 200x50 rectangle give 2 and 6, so zoom 2.
-        Dim zoom1 As Single = CSng(_context.BitmapViewer.Width) / CSng(_context.RectangleRubberband.Rectangle.Width)
-        Dim zoom2 As Single = CSng(_context.BitmapViewer.Height) / CSng(_context.RectangleRubberband.Rectangle.Height)
+        Dim zoomX As Single = CSng(_context.BitmapViewer.Width) / CSng(_context.RectangleRubberband.Rectangle.Width)
+        Dim zoomY As Single = CSng(_context.BitmapViewer.Height) / CSng(_context.RectangleRubberband.Rectangle.Height)
 
-        _context.BitmapViewer.Zoom = Math.Min(zoom1, zoom2)
+        _context.BitmapViewer.Zoom = Math.Min(zoomX, zoomY)
         ' The rectangle corner is in bitmap pixels and the scroll position is in zoomed pixels,
         ' e.g. X 150 at zoom 2 scrolls to 300.
         _context.BitmapViewer.ScrollingPosition = New System.Drawing.Point( _
