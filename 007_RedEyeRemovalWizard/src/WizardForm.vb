@@ -109,17 +109,17 @@ Partial Public Class WizardForm
 			Throw New ApplicationException("Internal sample error. (0)")
 		End If
 
-		Dim w As IWizardStep
+		Dim wizardStep As IWizardStep
 
 		' The outgoing step is deactivated before it is removed. The panel is empty only on
 		' the first switch.
 		If _slotPanel.Controls.Count = 1 Then
-			w = CType(_slotPanel.Controls(0), IWizardStep)
-			w.DeactivateStep()
+			wizardStep = CType(_slotPanel.Controls(0), IWizardStep)
+			wizardStep.DeactivateStep()
 			_slotPanel.Controls.Clear()
 		End If
 
-		w = CType(_stepForms(_index), IWizardStep)
+		wizardStep = CType(_stepForms(_index), IWizardStep)
 
 		_slotPanel.Controls.Add(_stepForms(_index))
 		_stepForms(_index).Dock = DockStyle.Fill
@@ -127,7 +127,7 @@ Partial Public Class WizardForm
 		_slotPanel.Invalidate()
 
 		' Activation runs only after the control is in the panel and docked.
-		w.ActivateStep()
+		wizardStep.ActivateStep()
 	End Sub
 
 	Private Sub _backButton_Click(sender As Object, e As EventArgs) Handles _backButton.Click
