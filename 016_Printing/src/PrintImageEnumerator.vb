@@ -40,16 +40,16 @@ Public Class PrintImageEnumerator
                 End Try
             Loop While IsNothing(img)
 
-            Dim psph As New Dalrivex.GraphicsMill.WinControls.PrintPlaceholder()
-            psph.Size = _placeholderSize
-            psph.Image = img
+            Dim placeholder As New Dalrivex.GraphicsMill.WinControls.PrintPlaceholder()
+            placeholder.Size = _placeholderSize
+            placeholder.Image = img
 
             If _useFilenameAsFooter And Not IsNothing(item) Then
                 ' The footer is the item's first text column.
-                psph.Footer = item.GetText(0)
+                placeholder.Footer = item.GetText(0)
             End If
 
-            Return psph
+            Return placeholder
         End Get
     End Property
 
