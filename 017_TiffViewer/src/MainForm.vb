@@ -311,9 +311,9 @@ Public Class MainForm
 				PrepareComponents(False)
 				' An empty bitmap is put in place before the old one is disposed, so the viewer
 				' never holds a disposed bitmap.
-				Dim b As Bitmap = bitmapViewerMainView.Bitmap
+				Dim oldBitmap As Bitmap = bitmapViewerMainView.Bitmap
 				bitmapViewerMainView.Bitmap = New Bitmap()
-				If Not IsNothing(b) Then b.Dispose()
+				If Not IsNothing(oldBitmap) Then oldBitmap.Dispose()
 			End Try
 
 		End If
