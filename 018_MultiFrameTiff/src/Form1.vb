@@ -299,9 +299,9 @@ Public Class Form1
 
         ' Centres three buttons and two gaps in the pane; for 384, 104 and 8 this is (384 - 312 -
         ' 16) / 2 = 28.
-        Dim leftUpOutIndent2 As Integer = CInt((_groupBoxSelectedFiles.Width - 3 * upDownBtnWidth - 2 * lIndent) / 2)
+        Dim leftUpOutIndent As Integer = CInt((_groupBoxSelectedFiles.Width - 3 * upDownBtnWidth - 2 * lIndent) / 2)
 
-        _buttonUp.Left = leftUpOutIndent2
+        _buttonUp.Left = leftUpOutIndent
         _buttonDown.Left = _buttonUp.Right + lIndent
         _buttonSave.Left = _buttonDown.Right + lIndent
 
