@@ -45,7 +45,7 @@ Partial Public Class MainForm
 		End If
 	End Sub
 
-	Private Sub TrackBarRadius_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBarValue.ValueChanged
+	Private Sub TrackBarValue_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBarValue.ValueChanged
 		UpdatePreview(False)
 	End Sub
 
