@@ -118,7 +118,7 @@ Public Class TiffViewer
         Dim reader As New TiffReader(filePath)
         Dim loadedFrame As IFrame = reader.LoadFrame(index)
         loadedFrame.GetBitmap(BitmapViewer1.Bitmap)
-        CType(loadedFrame, IDisposable).Dispose()
+        loadedFrame.Dispose()
         reader.Dispose()
     End Sub
 
