@@ -48,15 +48,15 @@ Public Class RedEyeRemoval
 
             ' The starting face square's side is a fifth of the width, capped at the height and
             ' never below 1. For 800x600 that is min(160, 600) = 160.
-            Dim offset As Integer = CInt(Math.Max(1, Math.Min(BitmapViewer1.Bitmap.Width / 5, CDbl(BitmapViewer1.Bitmap.Height))))
+            Dim faceSize As Integer = CInt(Math.Max(1, Math.Min(BitmapViewer1.Bitmap.Width / 5, CDbl(BitmapViewer1.Bitmap.Height))))
 
             ' The square is centred horizontally and sits a fifth of the way down. For 800x600 it
             ' starts at (400 - 80, 120) = (320, 120).
             Dim rectangleLocation As Point = New Point(CInt(BitmapViewer1.Bitmap.Width / 2), CInt(BitmapViewer1.Bitmap.Height / 5))
 
-            rectangleLocation.X -= CInt(offset / 2)
+            rectangleLocation.X -= CInt(faceSize / 2)
 
-            RectangleRubberband1.Rectangle = New Rectangle(rectangleLocation, New Size(offset, offset))
+            RectangleRubberband1.Rectangle = New Rectangle(rectangleLocation, New Size(faceSize, faceSize))
         End If
     End Sub
 
