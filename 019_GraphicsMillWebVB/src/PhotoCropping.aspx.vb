@@ -65,8 +65,8 @@ Public Class PhotoCropping
     ''' <summary>
     ''' Called from client script. Crops the bitmap held by the viewer.
     ''' </summary>
-    <RemoteScriptingMethod()> Public Sub Crop(ByVal top As Integer, ByVal left As Integer, ByVal width As Integer, ByVal height As Integer)
-        BitmapViewer1.Bitmap.Transforms.Crop(top, left, width, height)
+    <RemoteScriptingMethod()> Public Sub Crop(ByVal left As Integer, ByVal top As Integer, ByVal width As Integer, ByVal height As Integer)
+        BitmapViewer1.Bitmap.Transforms.Crop(left, top, width, height)
     End Sub
 
 End Class
