@@ -78,18 +78,18 @@ Public Class BusinessCardEditor
                     Dim currentTextFrame As AdvancedPsdTextFrame = CType(frame, AdvancedPsdTextFrame)
 
                     'Calculating text top coordinate
-                    Dim newCoord As Single = currentTextFrame.Top
+                    Dim textTop As Single = currentTextFrame.Top
 
                     ' The black box is measured on the template's own text, not the typed value.
                     ' Subtracting its top from the layer top turns the glyphs' top edge into a
                     ' drawing origin, so each line stays at the same height whatever is typed.
-                    Dim bb As System.Drawing.RectangleF = currentTextFrame.Font.GetBlackBox(currentTextFrame.Text.Trim())
-                    newCoord = newCoord - bb.Top
+                    Dim blackBox As System.Drawing.RectangleF = currentTextFrame.Font.GetBlackBox(currentTextFrame.Text.Trim())
+                    textTop = textTop - blackBox.Top
 
                     Dim g As Dalrivex.GraphicsMill.Drawing.GdiGraphics = resultBitmap.GetGdiGraphics()
                     ' The template's pixels for this layer are never drawn, so an empty field
                     ' leaves the area blank.
-                    g.DrawString(CType(updatedLayers(frame.Name), String), currentTextFrame.Font, currentTextFrame.TextBrush, currentTextFrame.Left, newCoord)
+                    g.DrawString(CType(updatedLayers(frame.Name), String), currentTextFrame.Font, currentTextFrame.TextBrush, currentTextFrame.Left, textTop)
                     g.Dispose()
                 ElseIf isLayerUpdated Then
                     'Bitmap layers
