@@ -41,7 +41,7 @@ namespace GraphicsMillWebCS
 							gdiFont.Underline = true;
 							gdiFont.Bold = true;
 							gdiFont.HorizontalAlignment = HorizontalAlignment.Center;
-							SolidBrush br = new SolidBrush((Color)RgbColor.Red);
+							SolidBrush br = new SolidBrush(RgbColor.Red);
 
 							g.DrawString("Dalrivex Graphics Mill", gdiFont, br, 150, 0);
 							// The font is not in a using block, so it is released here by hand.
