@@ -58,27 +58,27 @@ namespace GraphicsMillWebCS
 							gplus.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias;
 
 							// Define pen 
-							System.Drawing.Pen pen1 = new System.Drawing.Pen(System.Drawing.Color.Red, 3);
+							System.Drawing.Pen pen = new System.Drawing.Pen(System.Drawing.Color.Red, 3);
 							// Define brush 
-							System.Drawing.SolidBrush br1 = new System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(15, 221, 221, 255));
+							System.Drawing.SolidBrush brush = new System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(15, 221, 221, 255));
 
 							// Draw Rectangle with red boundary  
-							gplus.FillRectangle(br1, 10, 10, 100, 60);
+							gplus.FillRectangle(brush, 10, 10, 100, 60);
 							// The outline is drawn after the fill so it stays on top. The fill's
 							// alpha of 15 leaves it almost transparent.
-							gplus.DrawRectangle(pen1, 10, 10, 100, 60);
+							gplus.DrawRectangle(pen, 10, 10, 100, 60);
 
 							// Draw ellipse judt to show GDI+ overlap 
-							br1.Color = System.Drawing.Color.FromArgb(200, System.Drawing.Color.Yellow);
+							brush.Color = System.Drawing.Color.FromArgb(200, System.Drawing.Color.Yellow);
 							// The ellipse spans x 60-160 and y 40-120, overlapping the rectangle's
 							// lower right corner (x 10-110, y 10-70). Its alpha of 200 lets the
 							// rectangle show faintly through.
-							gplus.FillEllipse(br1, 60, 40, 100, 80);
+							gplus.FillEllipse(brush, 60, 40, 100, 80);
 
 							// Set green dotted pen 
-							pen1.Color = System.Drawing.Color.FromArgb(100, System.Drawing.Color.Green);
-							pen1.DashStyle = System.Drawing.Drawing2D.DashStyle.Dot;
-							pen1.Width = 2;
+							pen.Color = System.Drawing.Color.FromArgb(100, System.Drawing.Color.Green);
+							pen.DashStyle = System.Drawing.Drawing2D.DashStyle.Dot;
+							pen.Width = 2;
 							// Define Polygon 
 							System.Drawing.Point[] polygon = new System.Drawing.Point[] {
 																new System.Drawing.Point(20,30), 
@@ -86,10 +86,10 @@ namespace GraphicsMillWebCS
 																new System.Drawing.Point(180,30),
 																new System.Drawing.Point(80,140)};
 							// Draw Triangle  
-							gplus.DrawPolygon(pen1, polygon);
+							gplus.DrawPolygon(pen, polygon);
 
-							pen1.Dispose();
-							br1.Dispose();
+							pen.Dispose();
+							brush.Dispose();
 						}
 						break;
 
