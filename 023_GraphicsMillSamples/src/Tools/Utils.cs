@@ -69,9 +69,9 @@ namespace GraphicsMillSamples.Tools
          }
       }
 
-      private static void ValidateFileSize( HttpPostedFile filename, FileSizeFilter fileSize )
+      private static void ValidateFileSize( HttpPostedFile file, FileSizeFilter fileSize )
       {
-         if( fileSize == FileSizeFilter.Small && filename.ContentLength > _maxFileSize )
+         if( fileSize == FileSizeFilter.Small && file.ContentLength > _maxFileSize )
          {
             // For example the default 2097152 bytes is reported as 2 MB; integer division rounds
             // down any remainder.
