@@ -134,7 +134,7 @@ namespace GraphicsMillSamples.Handlers
             }
         }
     
-        protected abstract void Watermark(string fillename, Stream outputStream, WriterSettings writerSettings, string text, TextSettings textSettings);
+        protected abstract void Watermark(string filename, Stream outputStream, WriterSettings writerSettings, string text, TextSettings textSettings);
 
         private void ConvertCmykToRgb(ImageReader reader, ImageWriter writer)
         {
