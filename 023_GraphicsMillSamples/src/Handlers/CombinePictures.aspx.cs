@@ -43,7 +43,7 @@ namespace GraphicsMillSamples.Handlers
 
             using (var imageReader = ImageReader.Create(image.Path))
             {
-                using (var imageReader2 = ImageReader.Create(topImage))
+                using (var topImageReader = ImageReader.Create(topImage))
                 {
                     // The client sends sizes in its on-screen coordinates; this scales them to
                     // real image pixels. For example, an overlay 100 wide on a 400-wide preview of
