@@ -49,8 +49,8 @@ namespace GraphicsMillSamples.Handlers
                     // real image pixels. For example, an overlay 100 wide on a 400-wide preview of
                     // an 800-pixel image becomes 200. A zero background width or height yields
                     // infinity or NaN.
-                    topImageRect.Width = topImageRect.Width / (double)backgroundImageRect.Width * (double)imageReader.Width;
-                    topImageRect.Height = topImageRect.Height / (double)backgroundImageRect.Height * (double)imageReader.Height;
+                    topImageRect.Width = topImageRect.Width / backgroundImageRect.Width * imageReader.Width;
+                    topImageRect.Height = topImageRect.Height / backgroundImageRect.Height * imageReader.Height;
                 }
             }
 
