@@ -125,8 +125,8 @@ namespace GraphicsMillSamples.Demos
 
          // Places the foreground near the top-right corner of the background, 20 units in from
          // both edges; the vertical offset uses the image width, not its height.
-         float centerX = ( float )background.Rectangle.CenterX + background.Width / 2 - image.Width / 2 - 20;
-         float centerY = ( float )background.Rectangle.CenterY - background.Height / 2 + image.Width / 2 + 20;
+         float centerX = background.Rectangle.CenterX + background.Width / 2 - image.Width / 2 - 20;
+         float centerY = background.Rectangle.CenterY - background.Height / 2 + image.Width / 2 + 20;
 
          image.Rectangle = new Dalrivex.GraphicsMill.AjaxControls.VectorObjects.Math.RotatedRectangleF( centerX, centerY, image.Width, image.Height, 0 );
       }
