@@ -51,11 +51,11 @@ namespace GraphicsMillSamples.Handlers
 
                                         // The halves of the background size use integer division
                                         // when the reader dimensions are integers.
-                                        var backgroundSheetSheetX = (int)Math.Round((backgroundImageReader.Width / 2) - (offsetXPixels) - (combiner.TopImageParams.Width / 2));
-                                        var backgroundSheetSheetY = (int)Math.Round((backgroundImageReader.Height / 2) - (offsetYPixels) - (combiner.TopImageParams.Height / 2));
+                                        var topImageX = (int)Math.Round((backgroundImageReader.Width / 2) - (offsetXPixels) - (combiner.TopImageParams.Width / 2));
+                                        var topImageY = (int)Math.Round((backgroundImageReader.Height / 2) - (offsetYPixels) - (combiner.TopImageParams.Height / 2));
 
-                                        ((Combiner)sender).X = backgroundSheetSheetX;
-                                        ((Combiner)sender).Y = backgroundSheetSheetY;
+                                        ((Combiner)sender).X = topImageX;
+                                        ((Combiner)sender).Y = topImageY;
                                     };
 
                                     Pipeline.Run(backgroundImageReader + combinerTransform + resultImageWriter);
