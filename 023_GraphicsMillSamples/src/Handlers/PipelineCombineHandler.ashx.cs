@@ -38,21 +38,21 @@ namespace GraphicsMillSamples.Handlers
                                     // rotated top image size is known.
                                     combinerTransform.OnInit += (sender, e) =>
                                     {
-                                        var combiner = e as CombinerOnInitEventArgs;
+                                        var initArgs = e as CombinerOnInitEventArgs;
 
                                         // For example, a rect width of 400 with centres at 200 and
                                         // 150 gives 0.125. On a 1600 px image that is 200 px, so X
                                         // = 800 - 200 - topWidth / 2.
                                         var offsetWidthPixel = (backgroundImageRect.CenterX - topImageRect.CenterX) / backgroundImageRect.Width;
-                                        var offsetXPixels = combiner.ImageParams.Width * offsetWidthPixel;
+                                        var offsetXPixels = initArgs.ImageParams.Width * offsetWidthPixel;
 
                                         var offsetHeightPixel = (backgroundImageRect.CenterY - topImageRect.CenterY) / backgroundImageRect.Height;
                                         var offsetYPixels = backgroundImageReader.Height * offsetHeightPixel;
 
                                         // The halves of the background size use integer division
                                         // when the reader dimensions are integers.
-                                        var topImageX = (int)Math.Round((backgroundImageReader.Width / 2) - (offsetXPixels) - (combiner.TopImageParams.Width / 2));
-                                        var topImageY = (int)Math.Round((backgroundImageReader.Height / 2) - (offsetYPixels) - (combiner.TopImageParams.Height / 2));
+                                        var topImageX = (int)Math.Round((backgroundImageReader.Width / 2) - (offsetXPixels) - (initArgs.TopImageParams.Width / 2));
+                                        var topImageY = (int)Math.Round((backgroundImageReader.Height / 2) - (offsetYPixels) - (initArgs.TopImageParams.Height / 2));
 
                                         ((Combiner)sender).X = topImageX;
                                         ((Combiner)sender).Y = topImageY;
