@@ -43,11 +43,11 @@ namespace GraphicsMillSamples.Handlers
                                         // For example, a rect width of 400 with centres at 200 and
                                         // 150 gives 0.125. On a 1600 px image that is 200 px, so X
                                         // = 800 - 200 - topWidth / 2.
-                                        var offsetWidthPixel = (backgroundImageRect.CenterX - topImageRect.CenterX) / backgroundImageRect.Width;
-                                        var offsetXPixels = initArgs.ImageParams.Width * offsetWidthPixel;
+                                        var relativeOffsetX = (backgroundImageRect.CenterX - topImageRect.CenterX) / backgroundImageRect.Width;
+                                        var offsetXPixels = initArgs.ImageParams.Width * relativeOffsetX;
 
-                                        var offsetHeightPixel = (backgroundImageRect.CenterY - topImageRect.CenterY) / backgroundImageRect.Height;
-                                        var offsetYPixels = backgroundImageReader.Height * offsetHeightPixel;
+                                        var relativeOffsetY = (backgroundImageRect.CenterY - topImageRect.CenterY) / backgroundImageRect.Height;
+                                        var offsetYPixels = backgroundImageReader.Height * relativeOffsetY;
 
                                         // The halves of the background size use integer division
                                         // when the reader dimensions are integers.
