@@ -61,12 +61,12 @@ namespace GraphicsMillSamples.Handlers
                 ExtractChannels(imageItem.Path, imageChannels);
 
                 // The source image goes into the archive first, ahead of the channel files.
-                List<string> through = new List<string> {imageItem.Path};
-                through.AddRange(imageChannels.Select(x => x.ImagePath).ToList());
+                List<string> archiveFiles = new List<string> {imageItem.Path};
+                archiveFiles.AddRange(imageChannels.Select(x => x.ImagePath).ToList());
 
-                PutToResponse(this._response, through, string.Format("{0}.ExtractChannels.zip", imageItem.Name), _request.QueryString["downloadToken"]);
+                PutToResponse(this._response, archiveFiles, string.Format("{0}.ExtractChannels.zip", imageItem.Name), _request.QueryString["downloadToken"]);
 
-                foreach (var path in through)
+                foreach (var path in archiveFiles)
                 {
                     // Full paths are compared case-insensitively so the gallery source is never
                     // deleted, only the temporary channel files.
