@@ -121,11 +121,11 @@ namespace GraphicsMillSamples.Demos
                     foreach (var key in exifDictionary.Keys)
                     {
                         // Tags are shown as hexadecimal IDs.
-                        string tagValue = string.Format("{0:X}", key);
-                        string tagKey = exifDictionary.GetKeyDescription(key);
+                        string tagId = string.Format("{0:X}", key);
+                        string tagName = exifDictionary.GetKeyDescription(key);
                         // Long values are cut down to 50 characters so the table stays readable.
                         string tagData = exifDictionary.GetItemString(key).ShrinkString(50);
-                        AddExifIptcDataRow(tagValue, tagKey, tagData);
+                        AddExifIptcDataRow(tagId, tagName, tagData);
                     }
                 }
             }
@@ -146,10 +146,10 @@ namespace GraphicsMillSamples.Demos
                     IptcDictionary iptcDictionary = imageReader.Iptc;
                     foreach (var key in iptcDictionary.Keys)
                     {
-                        var tagValue = string.Format("{0:X}", key);
-                        var tagKey = iptcDictionary.GetKeyDescription(key);
+                        var tagId = string.Format("{0:X}", key);
+                        var tagName = iptcDictionary.GetKeyDescription(key);
                         var tagData = iptcDictionary.GetItemString(key).ShrinkString(50);
-                        AddExifIptcDataRow(tagValue, tagKey, tagData);
+                        AddExifIptcDataRow(tagId, tagName, tagData);
                     }
                 }
             }
