@@ -65,14 +65,14 @@ namespace GraphicsMillSamples.Demos
         {
             var image = Gallery.Get(ImageId);
 
-            var parametres = new Dictionary<string, string>
+            var parameters = new Dictionary<string, string>
                                  {
                                      {"width", ThumbnailSize.Width.ToString()},
                                      {"height", ThumbnailSize.Height.ToString()}
                                  };
             // The initial picture comes from the resize handler; colour changes are previewed
             // through Handler.
-            adjustingImage.ImageUrl = Utils.MakeImageUrl("~/Handlers/BitmapResizeHandler.ashx", image.Id, true, parametres);   
+            adjustingImage.ImageUrl = Utils.MakeImageUrl("~/Handlers/BitmapResizeHandler.ashx", image.Id, true, parameters);   
         }
     }
 }

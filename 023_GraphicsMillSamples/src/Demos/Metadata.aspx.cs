@@ -63,14 +63,14 @@ namespace GraphicsMillSamples.Demos
 			var image = Gallery.Get(ImageId);
 
 			string handler = "~/Handlers/BitmapMetadataThumbnailHandler.ashx";
-			var parametres = new Dictionary<string, string>
+			var parameters = new Dictionary<string, string>
 			                 	{
 			                 		{"thumbWidth", "160"},
 			                 		{"thumbHeight", "120"}
 			                 	};
 			// The thumbnail handler is asked for a 160 x 120 preview of the embedded EXIF
 			// thumbnail.
-			Thumbnail.ImageUrl = Utils.MakeImageUrl(handler, image.Id, true, parametres);
+			Thumbnail.ImageUrl = Utils.MakeImageUrl(handler, image.Id, true, parameters);
 
 			ExtractImageProperties(image.Path);
 			ExtractExifData(image.Path);
