@@ -47,10 +47,10 @@ namespace GraphicsMillSamples.Handlers
                     {
                         // The placeholder is copied byte for byte without resizing, whatever size
                         // was requested.
-                        using (var st = new FileStream(context.Server.MapPath("~/Images/NoThumbnail.jpg"), 
+                        using (var placeholderStream = new FileStream(context.Server.MapPath("~/Images/NoThumbnail.jpg"), 
                             FileMode.Open, FileAccess.Read, FileShare.Read))
                         {
-                            st.CopyTo(outputStream);
+                            placeholderStream.CopyTo(outputStream);
                         }
                     }
                 });
