@@ -52,7 +52,7 @@ Public Class TiffViewer
     ''' This second Init handler runs on every request, including remote LoadFrame calls, which also
     ''' need the path.
     ''' </summary>
-    Private Sub Page_Init2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Init
+    Private Sub TiffViewer_Init(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Init
         filePath = Server.MapPath("TestImages/Fax.tif")
     End Sub
 
