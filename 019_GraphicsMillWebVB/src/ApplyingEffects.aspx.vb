@@ -84,8 +84,7 @@ Public Class ApplyingEffects
     End Sub
 
     Private Sub DropDownListNavigator_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DropDownListNavigator.SelectedIndexChanged
-        Dim value As String = Me.DropDownListNavigator.SelectedValue
-        Select Case value
+        Select Case Me.DropDownListNavigator.SelectedValue
             Case "Pan"
                 ' The viewer refers to its navigator by control ID, not by object.
                 BitmapViewer1.Navigator = Me.PanNavigator1.ID
@@ -103,8 +102,7 @@ Public Class ApplyingEffects
     End Sub
 
     Private Sub DropDownListRubberband_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DropDownListRubberband.SelectedIndexChanged
-        Dim value As String = Me.DropDownListRubberband.SelectedValue
-        Select Case value
+        Select Case Me.DropDownListRubberband.SelectedValue
             Case "Rectangle"
                 BitmapViewer1.Rubberband = Me.RectangleRubberband1.ID
             Case Else
@@ -115,9 +113,7 @@ Public Class ApplyingEffects
 
     Private Sub DropDownListColorSpace_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DropDownListColorSpace.SelectedIndexChanged
 
-        Dim value As String = Me.DropDownListColorSpace.SelectedValue
-
-        Select Case value
+        Select Case Me.DropDownListColorSpace.SelectedValue
             Case "RGB"
                 BitmapViewer1.Bitmap.ColorManagement.ConvertToContinuous(ColorSpace.Rgb)
 
@@ -143,9 +139,7 @@ Public Class ApplyingEffects
 
     Private Sub DropDownListTransform_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DropDownListTransform.SelectedIndexChanged
 
-        Dim value As String = Me.DropDownListTransform.SelectedValue
-
-        Select Case value
+        Select Case Me.DropDownListTransform.SelectedValue
             Case "Blur"
                 BitmapViewer1.Bitmap.Transforms.Blur(4.0F)
 
