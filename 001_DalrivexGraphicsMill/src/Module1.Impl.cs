@@ -52,25 +52,25 @@ internal static unsafe int memmove_s(void* dest, uint destSize, void* src, uint 
 /// <summary>
 /// A new stripes transition: ten stripes coming in (mode 1).
 /// </summary>
-internal static unsafe ImagingFramework.StripesTransition* pg(ImagingFramework.StripesTransition* p) {
+internal static unsafe ImagingFramework.StripesTransition* StripesTransition_Construct(ImagingFramework.StripesTransition* p) {
   p->mode = 1;
   p->stripeCount = 10u;
   return p;
 }
 
-internal static unsafe int pf(ImagingFramework.StripesTransition* p) {
+internal static unsafe int StripesTransition_GetMode(ImagingFramework.StripesTransition* p) {
   return p->mode;
 }
 
-internal static unsafe void pe(ImagingFramework.StripesTransition* p, int mode) {
+internal static unsafe void StripesTransition_SetMode(ImagingFramework.StripesTransition* p, int mode) {
   p->mode = mode;
 }
 
-internal static unsafe uint pd(ImagingFramework.StripesTransition* p) {
+internal static unsafe uint StripesTransition_GetStripeCount(ImagingFramework.StripesTransition* p) {
   return p->stripeCount;
 }
 
-internal static unsafe void pc(ImagingFramework.StripesTransition* p, uint stripeCount) {
+internal static unsafe void StripesTransition_SetStripeCount(ImagingFramework.StripesTransition* p, uint stripeCount) {
   p->stripeCount = stripeCount;
 }
 

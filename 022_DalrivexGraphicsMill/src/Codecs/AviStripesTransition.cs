@@ -27,7 +27,7 @@ namespace Dalrivex.GraphicsMill.Codecs
           {
             if (memory != null)
             {
-              transition = Module1.pg(memory);
+              transition = Module1.StripesTransition_Construct(memory);
               constructed = true;
             }
             else
@@ -79,7 +79,7 @@ namespace Dalrivex.GraphicsMill.Codecs
           {
             if (memory != null)
             {
-              transition = Module1.pg(memory);
+              transition = Module1.StripesTransition_Construct(memory);
               constructed = true;
             }
             else
@@ -168,7 +168,7 @@ namespace Dalrivex.GraphicsMill.Codecs
       get
       {
         // The native flag is 1 for HorizontalIn; any other value reads back as HorizontalOut.
-        return Module1.pf(
+        return Module1.StripesTransition_GetMode(
           (ImagingFramework.StripesTransition*) this.m_pInternalTransition) == 1 ? AviStripesTransitionMode.HorizontalIn : AviStripesTransitionMode.HorizontalOut;
       }
       set
@@ -177,7 +177,7 @@ namespace Dalrivex.GraphicsMill.Codecs
         unsafe
         {
           // Stores 1 for HorizontalIn and 0 otherwise, the inverse of the enum's numeric values.
-          Module1.pe(
+          Module1.StripesTransition_SetMode(
             (ImagingFramework.StripesTransition*) this.m_pInternalTransition,
             value == AviStripesTransitionMode.HorizontalIn ? 1 : 0);
         }
@@ -190,7 +190,7 @@ namespace Dalrivex.GraphicsMill.Codecs
       {
         unsafe
         {
-          return (int) Module1.pd(
+          return (int) Module1.StripesTransition_GetStripeCount(
             (ImagingFramework.StripesTransition*) this.m_pInternalTransition);
         }
       }
@@ -202,7 +202,7 @@ namespace Dalrivex.GraphicsMill.Codecs
           throw new ArgumentNullException("stripeCount");
         unsafe
         {
-          Module1.pc(
+          Module1.StripesTransition_SetStripeCount(
             (ImagingFramework.StripesTransition*) this.m_pInternalTransition,
             (uint) value);
         }
