@@ -21,7 +21,7 @@ namespace Dalrivex.GraphicsMill.Codecs
 		/// <summary>
 		/// Tears down a transition whose construction failed.
 		/// </summary>
-		internal void qd()
+		internal void TearDown()
 		{
 			Dispose();
 		}

@@ -54,10 +54,10 @@ namespace Dalrivex.GraphicsMill.Codecs
         }
         finally
         {
-          // Any failure after allocation tears the object down through qd, leaving no half-built
+          // Any failure after allocation tears the object down, leaving no half-built
           // native transition.
           if (!succeeded)
-            this.qd();
+            this.TearDown();
         }
       }
     }
@@ -99,7 +99,7 @@ namespace Dalrivex.GraphicsMill.Codecs
         finally
         {
           if (!succeeded)
-            this.qd();
+            this.TearDown();
         }
       }
     }
