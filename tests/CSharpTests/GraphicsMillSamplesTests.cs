@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using System.Diagnostics;
 using System.IO;
 using System.IO.Compression;
@@ -139,10 +140,10 @@ namespace CSharpTests
 		/// <summary>
 		/// The pixels of the bottom-right quarter of the preview that the watermark text changes.
 		/// </summary>
-		private System.Collections.Generic.HashSet<System.Drawing.Point> WatermarkedPixels(string page, string handler, string picture)
+		private HashSet<System.Drawing.Point> WatermarkedPixels(string page, string handler, string picture)
 		{
 			string query = "Handlers/" + handler + "?imageId=" + ImageId(Page("Demos/" + page), picture) + "&thumbWidth=400&thumbHeight=400&fontFamily=DejaVu%20Sans&fontSize=Big&isBold=true&isItalic=false&isUnderlined=false&fontColor=ff0000";
-			System.Collections.Generic.HashSet<System.Drawing.Point> changed = new System.Collections.Generic.HashSet<System.Drawing.Point>();
+			HashSet<System.Drawing.Point> changed = new HashSet<System.Drawing.Point>();
 			using (System.Drawing.Bitmap plain = Picture(Get(query + "&preview=True&watermarkText=%20", "image/jpeg")))
 			using (System.Drawing.Bitmap marked = Picture(Get(query + "&preview=True&watermarkText=Mill", "image/jpeg")))
 			{
@@ -171,8 +172,8 @@ namespace CSharpTests
 		[Fact]
 		public void TheCmykWatermarkColoursTheLettersAsTheRgbOneDoes()
 		{
-			System.Collections.Generic.HashSet<System.Drawing.Point> rgb = WatermarkedPixels("Watermarking.aspx?pipeline=true", "PipelineWatermarkHandler.ashx", "Lake.jpg");
-			System.Collections.Generic.HashSet<System.Drawing.Point> cmyk = WatermarkedPixels("Watermarking.aspx?pipeline=true&colorSpace=cmyk", "PipelineCmykWatermarkHandler.ashx", "CmykLake.jpg");
+			HashSet<System.Drawing.Point> rgb = WatermarkedPixels("Watermarking.aspx?pipeline=true", "PipelineWatermarkHandler.ashx", "Lake.jpg");
+			HashSet<System.Drawing.Point> cmyk = WatermarkedPixels("Watermarking.aspx?pipeline=true&colorSpace=cmyk", "PipelineCmykWatermarkHandler.ashx", "CmykLake.jpg");
 			int both = cmyk.Count(rgb.Contains);
 			Assert.True(both > cmyk.Count / 2, both + " of " + cmyk.Count + " pixels as in RGB");
 		}
