@@ -92,7 +92,7 @@ Public Class Form1
             ' user's file and Save still writes to it.
             If Not isTempFile Then
                 Me._originalFileName = fileName
-                Me._tempFileName = Nothing
+                Me.DeleteTempFile()
             Else
                 ' The previous temp file is dropped once the new one has opened, so only one temp
                 ' file is kept.
@@ -238,7 +238,13 @@ Public Class Form1
             Dim i As Integer
             For i = 0 To bitmaps.Length - 1
 
-                Me._thumbnailsImageList.Images.Add(bitmaps(i).ToGdiplusBitmap)
+                Dim gdiBitmap As System.Drawing.Image = bitmaps(i).ToGdiplusBitmap
+                Me._thumbnailsImageList.Images.Add(gdiBitmap)
+                bitmaps(i).Dispose()
+                ' Once the list's handle exists, Add keeps its own copy of the image.
+                If Me._thumbnailsImageList.HandleCreated Then
+                    gdiBitmap.Dispose()
+                End If
                 ' The image index i matches the ImageList position only because both lists were
                 ' cleared together above.
                 Me._thumbnailsListView.Items.Add(New ListViewItem(String.Format("{0}: {1}", i, frameNames(i)), i))
@@ -441,6 +447,7 @@ Public Class Form1
                     Me.OpenGif(tempFilename, True, False)
                     Me._saveMenuItem.Enabled = True
                 Else
+                    IO.File.Delete(tempFilename)
                     Me.OpenGif(Me._originalFileName, False, False)
                 End If
             End If
