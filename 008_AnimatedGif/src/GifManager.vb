@@ -86,6 +86,7 @@ Public Class GifManager
         ' Load current frame
         Dim gifCurrentFrame As GifFrame = CType(_gifReader.LoadFrame(_frameIndex), GifFrame)
 
+        Try
         Select Case key
             Case "Width"
                 info = gifCurrentFrame.Width.ToString
@@ -110,6 +111,9 @@ Public Class GifManager
             Case Else
                 Throw New ArgumentException("Internal sample application error. Unknown key has been specified.", "key")
         End Select
+        Finally
+            gifCurrentFrame.Dispose()
+        End Try
 
         Return info
     End Function
@@ -187,7 +191,8 @@ Public Class GifManager
                 ' background.
                 sourceBitmap.Channels.DiscardAlpha(RgbColor.White)
 
-                sourceBitmap.Transforms.Resize(_thumbnailSize.Width, _thumbnailSize.Height, Dalrivex.GraphicsMill.Transforms.InterpolationMode.HighQuality)
+                Dim scale As Double = System.Math.Min(_thumbnailSize.Width / sourceBitmap.Width, _thumbnailSize.Height / sourceBitmap.Height)
+                sourceBitmap.Transforms.Resize(System.Math.Max(1, CInt(sourceBitmap.Width * scale)), System.Math.Max(1, CInt(sourceBitmap.Height * scale)), Dalrivex.GraphicsMill.Transforms.InterpolationMode.HighQuality)
 
                 Dim g As Dalrivex.GraphicsMill.Drawing.GdiGraphics = sourceBitmap.GetGdiGraphics()
                 Try
@@ -210,6 +215,7 @@ Public Class GifManager
                 If Not IsNothing(sourceBitmap) Then
                     sourceBitmap.Dispose()
                 End If
+                sourceFrame.Dispose()
             End Try
         Next
     End Sub

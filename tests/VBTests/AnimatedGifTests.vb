@@ -66,6 +66,10 @@ Public Class AnimatedGifTests
         Using form As Form1 = OpenForm(MakeGif())
             Assert.Equal(3, CType(GetField(form, "_thumbnailsListView"), ListView).Items.Count)
             Assert.Equal(3, CType(GetField(form, "_thumbnailsImageList"), ImageList).Images.Count)
+            ' Frame 0 (20 x 10) keeps its proportions: 90 x 45 in the middle of its 90 x 90 thumbnail.
+            Dim thumbnail As System.Drawing.Bitmap = CType(CType(GetField(form, "_thumbnailsImageList"), ImageList).Images(0), System.Drawing.Bitmap)
+            Assert.Equal(System.Drawing.Color.White.ToArgb(), thumbnail.GetPixel(45, 10).ToArgb())
+            Assert.Equal(System.Drawing.Color.Red.ToArgb(), thumbnail.GetPixel(45, 45).ToArgb())
             Assert.Equal(3, CType(GetField(form, "_layersRootNode"), TreeNode).Nodes.Count)
             Assert.Contains("Width", CType(GetField(form, "_infoTreeView"), TreeView).Nodes(0).Nodes(0).Text)
             Assert.Equal(20, Shown(form).Width)
