@@ -72,7 +72,7 @@ Public Class ResizeOptionsFrame
             Try
                 ' Convert.ToInt32 rounds to the nearest integer, with halves going to the even
                 ' number.
-                h = Convert.ToInt32(_width / _proportion)
+                h = Math.Max(1, Convert.ToInt32(_width / _proportion))
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
@@ -98,7 +98,7 @@ Public Class ResizeOptionsFrame
         If _proportionsCheckBox.Checked Then
             Dim w As Integer = _width
             Try
-                w = Convert.ToInt32(_height * _proportion)
+                w = Math.Max(1, Convert.ToInt32(_height * _proportion))
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
