@@ -52,6 +52,7 @@ Public Class NewAreaForm
 		Dim widthValue As Integer
 		Try
 			widthValue = Convert.ToInt32(_widthTextBox.Text)
+			If widthValue < 0 Then Throw New ArgumentOutOfRangeException("WidthValue")
 			_width = widthValue
 		Catch ex As Exception
 			_widthTextBox.Text = _width.ToString()
@@ -62,6 +63,7 @@ Public Class NewAreaForm
 		Dim heightValue As Integer
 		Try
 			heightValue = Convert.ToInt32(_heightTextBox.Text)
+			If heightValue < 0 Then Throw New ArgumentOutOfRangeException("HeightValue")
 			_height = heightValue
 		Catch ex As Exception
 			_heightTextBox.Text = _height.ToString()
