@@ -51,6 +51,7 @@ Public Class PenSettingsForm
         Dim width As Integer
         Try
             width = Convert.ToInt32(_penWidthTextBox.Text)
+            If width < 0 Then Throw New ArgumentOutOfRangeException("PenWidth")
             _penWidth = width
         Catch ex As Exception
             ' Text that fails to parse, including an empty box, snaps back to the last accepted

@@ -77,6 +77,10 @@ Public Class MultiLayerImageEditorTests
     <Fact>
     Public Sub LineRectangleAndEllipseAreDrawnWithTheChosenPenAndBrush()
         Using form As MainForm = OpenEditor()
+            ' A negative width typed into the box is not taken: the pen keeps its width.
+            AnswerDialog(Of PenSettingsForm)(Sub(dialog) CType(GetField(dialog, "_penWidthTextBox"), TextBox).Text = "-5")
+            Command(form, "_lineMenuItem")
+            Assert.Equal(1, CInt(GetField(form, "_penWidth")))
             AnswerDialog(Of PenSettingsForm)(Sub(dialog)
                                                  CType(GetField(dialog, "_penWidthTextBox"), TextBox).Text = "5"
                                                  dialog.PenColor = Color.Red
