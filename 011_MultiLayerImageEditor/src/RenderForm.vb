@@ -35,6 +35,9 @@ Public Class RenderForm
         Dim newWidth As Single
         Try
             newWidth = Convert.ToSingle(_widthTextBox.Text)
+            If (newWidth < 0) Then
+                Throw New ArgumentOutOfRangeException("WidthValue")
+            End If
             _width = newWidth
         Catch ex As Exception
             ' Empty or non-numeric text reverts to the last accepted value. Parsing follows the
