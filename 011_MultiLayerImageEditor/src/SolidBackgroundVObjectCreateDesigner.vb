@@ -67,6 +67,7 @@ Public Class SolidBackgroundVObjectCreateDesigner
         _vObjectHost.CurrentLayer.VObjects.Insert(0, background)
         ' Switching designers here means a single click adds exactly one background.
         _vObjectHost.CurrentDesigner = _vObjectHost.DefaultDesigner
+        Return True
     End Function
 
     Public Function NotifyMouseMove(ByVal e As System.Windows.Forms.MouseEventArgs) As Boolean Implements IDesigner.NotifyMouseMove
