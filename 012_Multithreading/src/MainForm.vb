@@ -38,6 +38,7 @@ Partial Public Class MainForm
 	Private Sub ButtonLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonLoad.Click
 		OpenFileDialog1.Filter = Codecs.FormatManager.FilterStringForLoad
 		If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+			If Not contrast.Completed Then contrast.Abort()
 			sourceBitmap.Load(OpenFileDialog1.FileName)
 			LabelRadius.Enabled = True
 			TrackBarValue.Enabled = True
