@@ -65,6 +65,8 @@ Partial Public Class SwirlPropertyPage
                 ' Empty or non-numeric text reverts to the last good value. This assignment
                 ' raises TextChanged again, which then parses.
                 Me.TextBoxCenterX.Text = previousValue.ToString(nfi)
+            Catch oe As OverflowException
+                Me.TextBoxCenterX.Text = previousValue.ToString(nfi)
             End Try
         End If
     End Sub
@@ -76,6 +78,8 @@ Partial Public Class SwirlPropertyPage
             Try
                 centerY = Integer.Parse(TextBoxCenterY.Text, nfi)
             Catch fe As FormatException
+                Me.TextBoxCenterY.Text = previousValue.ToString(nfi)
+            Catch oe As OverflowException
                 Me.TextBoxCenterY.Text = previousValue.ToString(nfi)
             End Try
         End If

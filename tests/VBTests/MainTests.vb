@@ -134,6 +134,9 @@ Public Class MainTests
         Using form As MainForm = OpenForm()
             RunEffect(Of SwirlPropertyPage)(form, "MenuItemSwirl", Sub(page)
                                                                        Assert.Equal("20", CType(GetField(page, "TextBoxCenterY"), TextBox).Text)
+                                                                       ' A number too large for an Integer goes back to the last one.
+                                                                       CType(GetField(page, "TextBoxCenterY"), TextBox).Text = "99999999999"
+                                                                       Assert.Equal("20", CType(GetField(page, "TextBoxCenterY"), TextBox).Text)
                                                                        Slider(page, "TrackBarTextScale").Value = 50
                                                                        CType(GetField(page, "RadioButtonHigh"), RadioButton).Checked = True
                                                                    End Sub)
