@@ -135,6 +135,7 @@ Partial Public Class WavePropertyPage
 
         e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
         e.Graphics.DrawLines(pen, points)
+        pen.Dispose()
     End Sub
 
     Private Sub PictureBoxRightSaw_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBoxRightSaw.Paint
@@ -150,6 +151,7 @@ Partial Public Class WavePropertyPage
 
         e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
         e.Graphics.DrawLines(pen, points)
+        pen.Dispose()
     End Sub
 
     Private Sub PictureBoxSine_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBoxSine.Paint
@@ -166,6 +168,7 @@ Partial Public Class WavePropertyPage
 
         e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
         e.Graphics.DrawCurve(pen, points, 0.6F)
+        pen.Dispose()
     End Sub
 
     Private Sub PictureBoxSquare_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBoxSquare.Paint
@@ -182,6 +185,7 @@ Partial Public Class WavePropertyPage
 
         e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
         e.Graphics.DrawLines(pen, points)
+        pen.Dispose()
     End Sub
 
     Private Sub PictureBoxTriangle_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBoxTriangle.Paint
@@ -197,6 +201,7 @@ Partial Public Class WavePropertyPage
 
         e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
         e.Graphics.DrawLines(pen, points)
+        pen.Dispose()
     End Sub
 
 End Class
