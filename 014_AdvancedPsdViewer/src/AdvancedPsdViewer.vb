@@ -51,8 +51,10 @@ Public Class AdvancedPsdViewer
             frame.GetBitmap(_zeroFrame)
 
             ' Created only after frame 0 loads successfully, in the same Try.
-            _unknownLayerRaster = _
-                CreateTextImage("Unknown", New Size(500, 350), False)
+            If IsNothing(_unknownLayerRaster) Then
+                _unknownLayerRaster = _
+                    CreateTextImage("Unknown", New Size(500, 350), False)
+            End If
         Catch reason As System.Exception
             ' A failure can leave the reader set while frame 0 is still Nothing. Closing here
             ' restores the both-Nothing state, so IsOpened returns False instead of throwing.
@@ -80,6 +82,7 @@ Public Class AdvancedPsdViewer
         ' After Close, the "filename" key returns "", though GetFileInfo throws anyway while
         ' nothing is open.
         _psdFilename = ""
+        _layerIndex = 0
     End Sub
 
     Public ReadOnly Property IsOpened() As Boolean
@@ -350,8 +353,8 @@ Public Class AdvancedPsdViewer
     Public Function SwitchLayer(ByVal layerIndex As Integer) As Boolean
         CheckShouldBeOpened()
 
-        ' This check is the only place _layerIndex gets its range enforced. Open and Close
-        ' leave the index unchanged.
+        ' This check is the only place _layerIndex gets its range enforced. Close resets
+        ' the index to 0.
         If (layerIndex < 0 Or layerIndex >= _psdReader.FrameCount) Then
             Throw New ArgumentOutOfRangeException( _
                 "layerIndex", _
