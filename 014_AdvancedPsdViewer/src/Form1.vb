@@ -137,6 +137,7 @@ Public Class Form1
     ''' </summary>
     Private Sub UpdateFileInfo()
         _infoTreeView.Nodes.Clear()
+        _layersRootNode = Nothing
         If Not _psdViewer.IsOpened Then
             Exit Sub
         End If
