@@ -238,6 +238,7 @@ Public Class MainForm
 				Dim resourceManager As ResourceManager = New ResourceManager(GetType(MainForm))
 				MessageBox.Show(Me, resourceManager.GetString("comboBoxZoom.ErrorMessage"), "Incorrect zoom value", MessageBoxButtons.OK, MessageBoxIcon.Hand)
 				zoomToolStripComboBox.Focus()
+				isExceptionOccured = False
 			End Try
 		End If
 	End Sub
@@ -352,6 +353,7 @@ Public Class MainForm
 			i = i + 1
 			frame.Dispose()
 			thumbnail.Dispose()
+			thm.Dispose()
 
 		Next
 		' Selecting the first page raises SelectedIndexChanged, which loads that page into the

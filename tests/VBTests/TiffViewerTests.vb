@@ -217,6 +217,12 @@ Public Class TiffViewerTests
             CallMethod(form, "comboBoxZoom_KeyPressed", zoomBox, New KeyPressEventArgs(ChrW(13)))
             Assert.Equal("Enter Best Fit, Fit to Width, Fit to Height or a zoom from 1% to 3200%.", message)
             Assert.Equal(2.5F, view.Zoom)
+            ' Leaving the box after the message, with the text corrected, takes the new zoom.
+            zoomBox.Text = "huge"
+            Assert.Equal(message, MessageShownBy(Sub() CallMethod(form, "comboBoxZoom_LostFocus", zoomBox, EventArgs.Empty)))
+            zoomBox.Text = "300"
+            CallMethod(form, "comboBoxZoom_LostFocus", zoomBox, EventArgs.Empty)
+            Assert.Equal(3.0F, view.Zoom)
             zoomBox.SelectedIndex = 7
             Assert.Equal(1.0F, view.Zoom)
         End Using
