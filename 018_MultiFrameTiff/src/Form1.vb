@@ -652,7 +652,7 @@ Public Class Form1
             If sourceThumbnailListType = SELECTED_FILES_THUMBNAIL_LIST Then
                 InsertDraggedItems(items, _insertItemIndex, sourceIndices)
             Else
-                InsertDraggedItems(items, _insertItemIndex, New Integer(0) {})
+                InsertDraggedItems(items, _insertItemIndex, New Integer(-1) {})
             End If
         Else
             _thumbnailListViewSelectedFiles.Items.Add(items)
