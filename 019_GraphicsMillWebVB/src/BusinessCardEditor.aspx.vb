@@ -97,7 +97,7 @@ Public Class BusinessCardEditor
                 Else
                     ' One bitmap is reused for every plain layer and disposed once after the loop.
                     frame.GetBitmap(layerBitmap)
-                    layerBitmap.Draw(resultBitmap, frame.Left, frame.Top, 0, 0, CombineMode.Copy)
+                    layerBitmap.Draw(resultBitmap, frame.Left, frame.Top, 0, 0, CombineMode.Alpha)
                 End If
             End If
 
