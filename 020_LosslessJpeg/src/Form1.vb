@@ -567,9 +567,6 @@ Partial Public Class Form1
                 End If
             Next
 
-            ' Close jpegFile
-            _jpegFile.Close()
-
             ' Copy information about losslessjpeg from memory stream to the file
             Dim resultJpegFile As New LosslessJpegTransform(dataStreamTemp)
             Try
@@ -577,6 +574,9 @@ Partial Public Class Form1
             Finally
                 resultJpegFile.Close()
             End Try
+
+            ' Close jpegFile
+            _jpegFile.Close()
 
             ' Open JPEG file
             OpenFile(fileName)

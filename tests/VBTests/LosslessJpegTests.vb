@@ -200,8 +200,11 @@ Public Class LosslessJpegTests
         Using form As Form1 = OpenForm(file)
             MosaicAt(form)
             Using mosaic As System.Drawing.Bitmap = Viewer(form).Bitmap.ToGdiplusBitmap()
+                ' A save that fails is reported, and the next one still works.
+                AnswerFileDialog(CType(GetField(form, "_saveFileDialog"), FileDialog), IO.Path.Combine(NewFile(""), "missing.jpg"))
+                Assert.NotNull(MessageShownBy(Sub() Click(form, "_saveToolStripButton")))
                 AnswerFileDialog(CType(GetField(form, "_saveFileDialog"), FileDialog), saved)
-                Click(form, "_saveToolStripButton")
+                Assert.Null(MessageShownBy(Sub() Click(form, "_saveToolStripButton")))
                 Using original As New System.Drawing.Bitmap(file), result As New System.Drawing.Bitmap(saved)
                     ' The edited blocks show the mosaic, within the file's quantization: far nearer
                     ' to it than to the original. Every other block decodes to the very pixels of
