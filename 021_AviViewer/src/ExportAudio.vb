@@ -73,7 +73,7 @@ Public Class ExportAudio
 
         ' Accepts only 0 <= start, 0 <= duration and start + duration <= track length; e.g. a
         ' 10000 ms track allows start 4000 with duration 6000, but not 6001.
-        If start + duration > _aviAudioManager.GetDuration(_index) _
+        If CLng(start) + duration > _aviAudioManager.GetDuration(_index) _
             OrElse start < 0 OrElse duration < 0 Then
             MessageBox.Show("Specified offset and/or duration values are incorrect.")
             Exit Sub

@@ -134,6 +134,10 @@ Public Class AviViewerTests
                                         answer.Stop()
                                         Dim dialog As ExportAudio = Application.OpenForms.OfType(Of ExportAudio)().Single()
                                         Assert.Equal("12000", TextOf(dialog, "durationTextBox"))
+                                        ' Two numbers whose sum passes the Integer range are refused with the dialog's message.
+                                        CType(GetField(dialog, "startTextBox"), TextBox).Text = "2000000000"
+                                        CType(GetField(dialog, "durationTextBox"), TextBox).Text = "2000000000"
+                                        Assert.Equal("Specified offset and/or duration values are incorrect.", MessageShownBy(Sub() CType(GetField(dialog, "Button1"), Button).PerformClick()))
                                         CType(GetField(dialog, "startTextBox"), TextBox).Text = "1000"
                                         CType(GetField(dialog, "durationTextBox"), TextBox).Text = "2000"
                                         AnswerFileDialog(CType(GetField(dialog, "SaveFileDialog1"), FileDialog), fileName)
