@@ -130,6 +130,7 @@ Public Class Form1
         ' The reader must be cleared before the slider reset below. That reset raises
         ' ValueChanged, and SwitchAviFrame then returns early instead of loading a frame.
         _aviReader = Nothing
+        If Not IsNothing(_bitmapViewer.Bitmap) Then _bitmapViewer.Bitmap.Dispose()
         _bitmapViewer.Bitmap = Nothing
         _trackBar.Value = 0
         ClearTimeLabels()
@@ -249,6 +250,7 @@ Public Class Form1
         Dim audioForm As New ExportAudio(Me._aviReader)
         ' Modal: the dialog uses the open reader, which cannot be closed while it is shown.
         audioForm.ShowDialog()
+        audioForm.Dispose()
 
         Return
     End Sub
