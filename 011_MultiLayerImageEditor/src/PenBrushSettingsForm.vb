@@ -69,6 +69,7 @@ Public Class PenBrushSettingsForm
 		Dim value As Integer
 		Try
 			value = Convert.ToInt32(_penWidthTextBox.Text)
+			If value < 0 Then Throw New ArgumentOutOfRangeException("PenWidth")
 			_penWidth = value
 		Catch ex As Exception
 			_penWidthTextBox.Text = _penWidth.ToString()
