@@ -51,6 +51,7 @@ Partial Public Class WaterDropPropertyPage
                 CenterX = Integer.Parse(TextBoxCenterX.Text, nfi)
                 CenterY = Integer.Parse(TextBoxCenterY.Text, nfi)
             Catch ex As FormatException
+            Catch ex As OverflowException
             End Try
 
             ' Half the larger side, computed from the bitmap, so Bitmap must be set before reading

@@ -126,6 +126,8 @@ Public Class MainTests
             ' out, into the blue; beyond the radius of 30 nothing moves.
             Assert.Equal(Blue.ToArgb(), PixelOf(Shown(form), 14, 20).ToArgb())
             Assert.Equal(Red.ToArgb(), PixelOf(Shown(form), 40, 0).ToArgb())
+            ' A centre too large for an Integer is taken as 0, as text that is no number.
+            RunEffect(Of WaterDropPropertyPage)(form, "MenuItemWaterDrop", Sub(page) CType(GetField(page, "TextBoxCenterX"), TextBox).Text = "99999999999")
         End Using
     End Sub
 
