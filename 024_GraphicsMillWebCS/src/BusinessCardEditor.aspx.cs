@@ -141,7 +141,7 @@ namespace GraphicsMillWebCS
                     {                       
                         // Optimization: get layer's data directly into layerBitmpap to avoid memory reallocation
                         layer.GetBitmap(layerBitmap);
-                        layerBitmap.Draw(outputBitmap, layer.Left, layer.Top, 0, 0, CombineMode.Copy, 1f, InterpolationMode.HighSpeed);
+                        layerBitmap.Draw(outputBitmap, layer.Left, layer.Top, 0, 0, CombineMode.Alpha, 1f, InterpolationMode.HighSpeed);
                     }                    
                 }
 
