@@ -65,9 +65,10 @@ Public Class AnimatedGifTests
     Public Sub OpeningShowsThumbnailsTheInfoTreeAndTheFirstFrame()
         Using form As Form1 = OpenForm(MakeGif())
             Assert.Equal(3, CType(GetField(form, "_thumbnailsListView"), ListView).Items.Count)
-            Assert.Equal(3, CType(GetField(form, "_thumbnailsImageList"), ImageList).Images.Count)
+            Dim thumbnails As ImageList = CType(GetField(form, "_thumbnailsImageList"), ImageList)
+            Assert.Equal(3, thumbnails.Images.Count)
             ' Frame 0 (20 x 10) keeps its proportions: 90 x 45 in the middle of its 90 x 90 thumbnail.
-            Dim thumbnail As System.Drawing.Bitmap = CType(CType(GetField(form, "_thumbnailsImageList"), ImageList).Images(0), System.Drawing.Bitmap)
+            Dim thumbnail As System.Drawing.Bitmap = CType(thumbnails.Images(0), System.Drawing.Bitmap)
             Assert.Equal(System.Drawing.Color.White.ToArgb(), thumbnail.GetPixel(45, 10).ToArgb())
             Assert.Equal(System.Drawing.Color.Red.ToArgb(), thumbnail.GetPixel(45, 45).ToArgb())
             Assert.Equal(3, CType(GetField(form, "_layersRootNode"), TreeNode).Nodes.Count)
