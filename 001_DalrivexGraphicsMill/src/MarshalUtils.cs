@@ -11,7 +11,7 @@ namespace Dalrivex.GraphicsMill
     internal class MarshalUtils
     {
 		[DllImport("kernel32")]
-		public static extern int lstrcpynW(Delegate d, int a, int b);
+		public static extern IntPtr lstrcpynW(Delegate d, int a, int b);
         
 		/// <summary>
 		/// <b>MarshalUtils</b> is multi-static class so its constructor is private.
@@ -25,9 +25,8 @@ namespace Dalrivex.GraphicsMill
 		/// </summary>
 		/// <param name="delegate">delegate.</param>
 		/// <returns>unmanaged function pointer.</returns>
-		public static int GetUnmanagedThunk(System.Delegate @delegate)
+		public static IntPtr GetUnmanagedThunk(System.Delegate @delegate)
 		{
-			// Returns an int, so the value fits a pointer only in a 32-bit process.
 			return lstrcpynW(@delegate, 0, 0);
 		}
 

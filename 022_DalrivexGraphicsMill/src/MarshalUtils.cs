@@ -11,11 +11,11 @@ namespace Dalrivex.GraphicsMill
   {
     /// <summary>
     /// Calls lstrcpynW with zero lengths only to get the marshalled function pointer of a delegate
-    /// back as an int.
+    /// back as a pointer.
     /// </summary>
     [MethodImpl(MethodImplOptions.ForwardRef)]
     [DllImport("kernel32", EntryPoint = "lstrcpynW")]
-    public static extern int lstrcpynW(Delegate d, int a, int b);
+    public static extern IntPtr lstrcpynW(Delegate d, int a, int b);
 
     private MarshalUtils()
     {
@@ -24,7 +24,7 @@ namespace Dalrivex.GraphicsMill
     /// <summary>
     /// The returned thunk is valid only while the delegate stays reachable.
     /// </summary>
-    public static int GetUnmanagedThunk(Delegate @delegate)
+    public static IntPtr GetUnmanagedThunk(Delegate @delegate)
     {
       return MarshalUtils.lstrcpynW(@delegate, 0, 0);
     }
