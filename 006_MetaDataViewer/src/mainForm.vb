@@ -694,7 +694,7 @@ Public Class mainForm
             metaListView.Focus()
         ElseIf (e.KeyChar = Convert.ToChar(Keys.Escape)) Then
             ' Cancelling editing
-            txtValue.Text = lvi.SubItems(2).Text
+            txtValue.Text = GetRealItemMetaDataValue(lvi)
             metaListView.Focus()
         End If
 

@@ -53,6 +53,8 @@ Public Class MetaDataViewerTests
         exif.SetValue(ImageMagick.ExifTag.ResolutionUnit, CUShort(2))
         Dim iptc As New ImageMagick.IptcProfile()
         iptc.SetValue(ImageMagick.IptcTag.City, "Oslo")
+        iptc.SetValue(ImageMagick.IptcTag.Keyword, "Alps")
+        iptc.SetValue(ImageMagick.IptcTag.Keyword, "Snow")
         Using picture As New ImageMagick.MagickImage(ImageMagick.MagickColors.Red, width, height)
             picture.Orientation = ImageMagick.OrientationType.RightTop
             picture.Density = New ImageMagick.Density(300, ImageMagick.DensityUnit.PixelsPerInch)
@@ -210,6 +212,14 @@ Public Class MetaDataViewerTests
             Click(form, "menuItemDeleteTag")
             Assert.Null(Row(form, "Camera manufacturer"))
             Assert.Null(Row(form, "City"))
+
+            ' Escape leaves the two keywords as they were, not joined into one.
+            Row(form, "Keywords").Selected = True
+            CallMethod(form, "metaListView_KeyDown", List(form), New KeyEventArgs(Keys.Enter))
+            editor = List(form).Controls.OfType(Of TextBox)().Single()
+            CallMethod(form, "changeMetaDataValueTextBox_KeyPress", editor, New KeyPressEventArgs(ChrW(27)))
+            PumpUntil(Function() editor.IsDisposed)
+            Assert.Equal(2, CType(GetField(form, "iptcData"), IptcDictionary).GetItemArray(Row(form, "Keywords").Tag).Length)
         End Using
     End Sub
 
