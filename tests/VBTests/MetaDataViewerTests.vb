@@ -40,9 +40,9 @@ Public Class MetaDataViewerTests
         Return path
     End Function
 
-    ' A red picture (64 x 48) with EXIF (Make, Orientation 6, 300 dpi), IPTC (City, two keywords) and XMP, as
-    ' ImageMagick writes them (the orientation and resolution from the image's); a PSD file holds
-    ' EXIF and IPTC as image resources.
+    ' A red picture (64 x 48) with EXIF (Make, Orientation 6, 300 dpi), IPTC (City, two keywords)
+    ' and XMP, as ImageMagick writes them (the orientation and resolution from the image's); a PSD
+    ' file holds EXIF and IPTC as image resources.
     Private Shared Function Sample(ByVal extension As String, Optional ByVal width As Integer = 64, Optional ByVal height As Integer = 48) As String
         Dim path As String = NewPath(extension)
         Dim exif As New ImageMagick.ExifProfile()
